@@ -2695,6 +2695,12 @@ Public Class cLimitParam
 
 #Region "パラメータ設定"
 
+    ''' <summary>SetParam・SetRWBLの戻り値</summary>
+    Public Enum ParamReturn
+        ''' <summary>正常</summary>
+        RET_NORMAL = 1
+    End Enum
+
 #Region "ハッシュテーブルからパラメータ情報構造体を取得"
 
     '*******************************************************************************
@@ -2940,8 +2946,9 @@ Public Class cLimitParam
 #Region "コマンド指定パラメータ設定(String) ホストコマンド用"
 
     ''' <summary>
-    ''' Unlike the single-command overloads, every handler from group 1 to 13 receives the full
-    ''' arrays in turn, and success needs all of them to return 1. The first handler that
+    ''' Unlike the single-command overloads, every handler receives the full arrays in turn,
+    ''' group 10 (INP and DP) first so that the other groups scale their values with the new
+    ''' decimal count, then groups 1 to 13, and success needs all of them to return 1. The first handler that
     ''' returns 0 or throws ends the call with 0. Handlers that already ran keep whatever they
     ''' changed, and the later handlers never see the data.
     ''' </summary>
@@ -2953,6 +2960,10 @@ Public Class cLimitParam
         '  戻り値   : 1 = OK  0 = NG
         '*******************************************************************************
         Try
+            If mclsSEt10.SetParam(strCommand, strData, intBlind, intExec, intLoadFile) = 0 Then
+                Return 0
+            End If
+
             If mclsSEt01.SetParam(strCommand, strData, intBlind, intExec, intLoadFile) = 0 Then
                 Return 0
             End If
@@ -2986,10 +2997,6 @@ Public Class cLimitParam
             End If
 
             If mclsSEt09.SetParam(strCommand, strData, intBlind, intExec, intLoadFile) = 0 Then
-                Return 0
-            End If
-
-            If mclsSEt10.SetParam(strCommand, strData, intBlind, intExec, intLoadFile) = 0 Then
                 Return 0
             End If
 

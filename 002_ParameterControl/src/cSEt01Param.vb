@@ -27,7 +27,7 @@ Public Class cSEt01Param
         udtItemInfo.LimitParam.decIncriment = 1D
         udtItemInfo.LimitParam.intDecimalPlaces = 0
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPAT
-        udtItemInfo.CheckValue = mclsLimitParam.SEtParamRWBL(0)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt01ParamRWBL(0)
         ' Keys are three characters wide, so shorter names carry a leading space (" PS", " SS", "
         ' RE"). Callers must look them up with that exact spelling.
         htParam("PAT") = udtItemInfo
@@ -35,7 +35,7 @@ Public Class cSEt01Param
         '動作模式(インデックス)
         udtItemInfo = cSystemDef.ITEM_INFO.Init()
         udtItemInfo.EditValue.strIdx(0) = CStr(mclsLimitParam.IdxPS)
-        udtItemInfo.CheckValue = mclsLimitParam.SEtParamRWBL(1)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt01ParamRWBL(1)
         htParam(" PS") = udtItemInfo
 
         'スボット速度(パラメータ)
@@ -46,19 +46,19 @@ Public Class cSEt01Param
         udtItemInfo.LimitParam.decIncriment = Math.Pow(10, -1 * mclsLimitParam.ValDP)
         udtItemInfo.LimitParam.intDecimalPlaces = mclsLimitParam.ValDP
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValSS
-        udtItemInfo.CheckValue = mclsLimitParam.SEtParamRWBL(2)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt01ParamRWBL(2)
         htParam(" SS") = udtItemInfo
 
         '減速移行準備位置(インデックス)
         udtItemInfo = cSystemDef.ITEM_INFO.Init()
         udtItemInfo.EditValue.strIdx(0) = CStr(mclsLimitParam.IdxRE)
-        udtItemInfo.CheckValue = mclsLimitParam.SEtParamRWBL(3)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt01ParamRWBL(3)
         htParam(" RE") = udtItemInfo
 
         '減速開始準備位置(インデックス)
         udtItemInfo = cSystemDef.ITEM_INFO.Init()
         udtItemInfo.EditValue.strIdx(0) = CStr(mclsLimitParam.IdxERN)
-        udtItemInfo.CheckValue = mclsLimitParam.SEtParamRWBL(4)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt01ParamRWBL(4)
         htParam("ERN") = udtItemInfo
 
         '3センサー判定値(パラメータ)
@@ -93,7 +93,7 @@ Public Class cSEt01Param
 
         End If
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValTPV
-        udtItemInfo.CheckValue = mclsLimitParam.SEtParamRWBL(5)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt01ParamRWBL(5)
         htParam("TPV") = udtItemInfo
 
         Return htParam
@@ -267,14 +267,14 @@ Public Class cSEt01Param
 
                 idx(i) = Array.IndexOf(strCommand, cSystemDef.gstrCmdSet01(i))
                 ' CheckValueを取得
-                udtCheckValue = mclsLimitParam.SEtParamRWBL(i)
+                udtCheckValue = mclsLimitParam.SEt01ParamRWBL(i)
                 ' CheckValueにブラインド情報とデコード有無を設定
                 udtCheckValue.intBlind = intBlind(idx(i))
                 ' The check word of every item gets its blind and selection flag, even when its
                 ' value is not applied below.
                 udtCheckValue.blnSelected = CBool(IIf(intExec(idx(i)) = 1, True, False))
                 ' パラメータの RW/BL/SELECT = プロパティ．チェック用(CheckValue)
-                mclsLimitParam.SEtParamRWBL(i) = udtCheckValue
+                mclsLimitParam.SEt01ParamRWBL(i) = udtCheckValue
             
         Next
 
@@ -341,7 +341,7 @@ Public Class cSEt01Param
 
         ' Only the check word is replaced. The stored value is left as it is.
         If intCmdIndex >= 0 Then
-            mclsLimitParam.SEtParamRWBL(intCmdIndex) = udtCheckValue
+            mclsLimitParam.SEt01ParamRWBL(intCmdIndex) = udtCheckValue
             Return 1
 
         Else

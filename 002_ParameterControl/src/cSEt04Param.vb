@@ -32,7 +32,7 @@ Public Class cSEt04Param
         GetParam = New Hashtable
         udtItemInfo = ITEM_INFO.Init
         'SLH表示
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             ' For degC the table value is already in display units; for other inputs it is a
             ' count scaled by 10^-ValDP. The lower bound keeps SLH at least 5 degC, or 50
             ' counts, above SLL. Example: a non-degC input with ValDP 1 and SLL 0.0 gives a
@@ -50,7 +50,7 @@ Public Class cSEt04Param
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.SLH)
         GetParam.Item("SLH") = udtItemInfo
         'SLL表示
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             ' Mirror of the SLH rule. SLL stays 5 degC or 50 counts below SLH and cannot go
             ' under the table minimum for ValINP.
             udtLimitParam.decMax = mclsLimitParam.ValSLH - CDec(5)
@@ -105,7 +105,7 @@ Public Class cSEt04Param
         udtItemInfo = ITEM_INFO.Init
         ' degC only tells ValDP 0 apart from any other value, capping at 999 or 999.9. Other
         ' inputs allow 9999 counts, so ValDP 2 gives 99.99.
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             If mclsLimitParam.ValDP = 0 Then
                 udtLimitParam.decMax = CDec(999)
                 udtLimitParam.decMin = CDec(0)
@@ -221,7 +221,7 @@ Public Class cSEt04Param
         'PM1表示
         udtItemInfo = ITEM_INFO.Init
         ' PM1 must stay 5 degC or 50 counts below SLH. PM2 then ranges from PM1 up to SLH.
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             udtLimitParam.decMax = mclsLimitParam.ValSLH - CDec(5)
             udtLimitParam.decMin = mclsLimitParam.ValSLL
         Else
@@ -269,7 +269,7 @@ Public Class cSEt04Param
         '1PS表示
         udtItemInfo = ITEM_INFO.Init
         ' Same limits as ATC. 2PS, CC1 and CC2 below reuse them.
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             If mclsLimitParam.ValDP = 0 Then
                 udtLimitParam.decMax = CDec(999)
                 udtLimitParam.decMin = CDec(0)
@@ -307,7 +307,7 @@ Public Class cSEt04Param
         'CP1表示
         udtItemInfo = ITEM_INFO.Init
         ' Symmetric around zero. CP2 and DB below reuse this range.
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             If mclsLimitParam.ValDP = 0 Then
                 udtLimitParam.decMax = CDec(999)
                 udtLimitParam.decMin = CDec(-999)
@@ -408,7 +408,7 @@ Public Class cSEt04Param
         ' TH1 takes TL1 as its lower bound and TL1 takes TH1 as its upper bound, so neither
         ' can cross the other. degC caps at 2999 or 2999.9; other inputs cap at 29999 counts,
         ' so ValDP 1 gives 2999.9.
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             If mclsLimitParam.ValDP = 0 Then
                 udtLimitParam.decMax = CDec(2999)
                 udtLimitParam.decMin = mclsLimitParam.ValTL1
@@ -427,7 +427,7 @@ Public Class cSEt04Param
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.TH1)
         GetParam.Item("TH1") = udtItemInfo
         'TL1表示
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             If mclsLimitParam.ValDP = 0 Then
                 udtLimitParam.decMax = mclsLimitParam.ValTH1
                 udtLimitParam.decMin = CDec(-1999)
@@ -447,7 +447,7 @@ Public Class cSEt04Param
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.TL1)
         GetParam.Item("TL1") = udtItemInfo
         'TH2表示
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             If mclsLimitParam.ValDP = 0 Then
                 udtLimitParam.decMax = CDec(2999)
                 udtLimitParam.decMin = mclsLimitParam.ValTL2
@@ -466,7 +466,7 @@ Public Class cSEt04Param
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.TH2)
         GetParam.Item("TH2") = udtItemInfo
         'TL2表示
-        If mclsLimitParam.IsInpType = eInpType.p_degC Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             If mclsLimitParam.ValDP = 0 Then
                 udtLimitParam.decMax = mclsLimitParam.ValTH2
                 udtLimitParam.decMin = CDec(-1999)
@@ -783,7 +783,7 @@ Public Class cSEt04Param
         If intExec(intExecIndex(SEt04.TL2)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValTL2 = CInt((strData(intExecIndex(SEt04.TL2)))) * (10 ^ -mclsLimitParam.ValDP)
         'ブラインド送信
         i = Array.IndexOf(strCommand, "004")
-        mclsLimitParam.SEtBlind(eSEtBlind.SET04) = intBlind(i)
+        mclsLimitParam.SEtBlind(BLIND.IDX_SET04) = intBlind(i)
         Return (1)
     End Function
 

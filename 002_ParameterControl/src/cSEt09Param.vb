@@ -28,7 +28,7 @@ Public Class cSEt09Param
         udtItemInfo.EditValue.strIdx(0) = mclsLimitParam.ValMLF
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.MLF)
         ' The key is the command text, the same text SetParam and SetRWBL look up in gstrCmdSet09.
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MLF)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MLF)) = udtItemInfo
 
         udtItemInfo = SystemDefWrap.cSystemDef.ITEM_INFO.Init '小数位数1位
 
@@ -44,7 +44,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMH1
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.MH1)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH1)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH1)) = udtItemInfo
 
         ' The lower limit may go from 0 up to the upper limit's current value, never above it.
         udtLimitParam.decMax = mclsLimitParam.ValMH1
@@ -55,7 +55,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValML1
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.ML1)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML1)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML1)) = udtItemInfo
 
         udtLimitParam.decMax = 100
         udtLimitParam.decMin = mclsLimitParam.ValML2
@@ -65,7 +65,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMH2
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.MH2)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH2)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH2)) = udtItemInfo
 
         udtLimitParam.decMax = mclsLimitParam.ValMH2
         udtLimitParam.decMin = 0
@@ -75,7 +75,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValML2
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.ML2)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML2)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML2)) = udtItemInfo
 
         udtLimitParam.decMax = 100
         udtLimitParam.decMin = mclsLimitParam.ValML3
@@ -85,7 +85,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMH3
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.MH3)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH3)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH3)) = udtItemInfo
 
         udtLimitParam.decMax = mclsLimitParam.ValMH3
         udtLimitParam.decMin = 0
@@ -95,7 +95,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValML3
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.ML3)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML3)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML3)) = udtItemInfo
 
         udtLimitParam.decMax = 100
         udtLimitParam.decMin = mclsLimitParam.ValML4
@@ -105,7 +105,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMH4
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.MH4)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH4)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH4)) = udtItemInfo
 
         udtLimitParam.decMax = mclsLimitParam.ValMH4
         udtLimitParam.decMin = 0
@@ -115,7 +115,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValML4
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.ML4)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML4)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML4)) = udtItemInfo
 
         udtLimitParam.decMax = 100
         udtLimitParam.decMin = mclsLimitParam.ValML5
@@ -125,7 +125,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMH5
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.MH5)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH5)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH5)) = udtItemInfo
 
         udtLimitParam.decMax = mclsLimitParam.ValMH5
         udtLimitParam.decMin = 0
@@ -135,7 +135,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValML5
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.ML5)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML5)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML5)) = udtItemInfo
 
         udtLimitParam.decMax = 100
         udtLimitParam.decMin = mclsLimitParam.ValML6
@@ -145,7 +145,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMH6
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.MH6)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH6)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH6)) = udtItemInfo
 
         udtLimitParam.decMax = mclsLimitParam.ValMH6
         udtLimitParam.decMin = 0
@@ -155,7 +155,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValML6
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.ML6)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML6)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML6)) = udtItemInfo
 
         udtLimitParam.decMax = 100
         udtLimitParam.decMin = mclsLimitParam.ValML7
@@ -165,7 +165,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMH7
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.MH7)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH7)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH7)) = udtItemInfo
 
         udtLimitParam.decMax = mclsLimitParam.ValMH7
         udtLimitParam.decMin = 0
@@ -175,7 +175,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValML7
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.ML7)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML7)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML7)) = udtItemInfo
 
         udtLimitParam.decMax = 100
         udtLimitParam.decMin = mclsLimitParam.ValML8
@@ -185,7 +185,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMH8
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.MH8)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH8)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.MH8)) = udtItemInfo
 
         udtLimitParam.decMax = mclsLimitParam.ValMH8
         udtLimitParam.decMin = 0
@@ -195,7 +195,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValML8
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.ML8)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML8)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.ML8)) = udtItemInfo
 
         ' CM1 has a fixed range of 0 to 50.0, not tied to any other value.
         udtLimitParam.decMax = 50
@@ -206,7 +206,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValCM1
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.CM1)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.CM1)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.CM1)) = udtItemInfo
 
 
         ' ITEM_INFO starts from Init again. OH1 to OHB then share one 0 to 100.0 range, and each
@@ -221,48 +221,48 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOH1
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OH1)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH1)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH1)) = udtItemInfo
 
         ' OH2 to OHB keep the LimitParam set for OH1.
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOH2
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OH2)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH2)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH2)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOH3
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OH3)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH3)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH3)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOH4
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OH4)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH4)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH4)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOH5
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OH5)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH5)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH5)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOH6
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OH6)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH6)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH6)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOH7
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OH7)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH7)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH7)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOH8
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OH8)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH8)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH8)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOH9
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OH9)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH9)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OH9)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOHA
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OHA)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OHA)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OHA)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOHB
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OHB)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OHB)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OHB)) = udtItemInfo
 
         udtItemInfo = SystemDefWrap.cSystemDef.ITEM_INFO.Init
 
@@ -275,47 +275,47 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAH1
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AH1)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH1)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH1)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAH2
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AH2)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH2)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH2)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAH3
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AH3)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH3)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH3)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAH4
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AH4)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH4)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH4)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAH5
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AH5)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH5)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH5)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAH6
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AH6)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH6)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH6)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAH7
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AH7)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH7)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH7)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAH8
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AH8)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH8)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH8)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAH9
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AH9)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH9)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AH9)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAHA
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AHA)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AHA)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AHA)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAHB
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AHB)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AHB)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AHB)) = udtItemInfo
 
         udtItemInfo = SystemDefWrap.cSystemDef.ITEM_INFO.Init   'AHC
 
@@ -328,7 +328,7 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAHC
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.AHC)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AHC)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.AHC)) = udtItemInfo
 
         udtItemInfo = SystemDefWrap.cSystemDef.ITEM_INFO.Init   'OU1
 
@@ -342,11 +342,11 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOU1
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OU1)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OU1)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OU1)) = udtItemInfo
 
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOU2
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OU2)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OU2)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OU2)) = udtItemInfo
 
         udtItemInfo = SystemDefWrap.cSystemDef.ITEM_INFO.Init   'OTM
 
@@ -360,12 +360,12 @@ Public Class cSEt09Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOTM
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OTM)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OTM)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OTM)) = udtItemInfo
 
         ' OT2 keeps the 0 to 3600 integer range set for OTM.
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValOT2
         udtItemInfo.CheckValue = mclsLimitParam.SEt09ParamRWBL(SystemDefWrap.cSystemDef.SEt09.OT2)
-        GetParam(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OT2)) = udtItemInfo
+        GetParam.Item(gstrCmdSet09(SystemDefWrap.cSystemDef.SEt09.OT2)) = udtItemInfo
 
     End Function
     Public Function GetParamSendFormat() As String()
@@ -787,11 +787,11 @@ Public Class cSEt09Param
 
 
 
-        ' This reuses slot 8 of intIndex for the position of gstrCmdSet01(8) in the same input. It
-        ' must stay after every value read above, because it overwrites that slot. The blind flag
-        ' found there goes into SEtBlind(8). That command must also be present in strCommand, or
-        ' intBlind(-1) throws.
-        intIndex(8) = Array.IndexOf(strCommand, gstrCmdSet01(8))
+        ' This reuses slot 8 of intIndex for the position of the group-blind command "009"
+        ' (gstrCmdBlind(8)) in the same input. It must stay after every value read above, because
+        ' it overwrites that slot. The blind flag found there goes into SEtBlind(8). That command
+        ' must also be present in strCommand, or intBlind(-1) throws.
+        intIndex(8) = Array.IndexOf(strCommand, gstrCmdBlind(8))
         mclsLimitParam.SEtBlind(8) = intBlind(intIndex(8))
 
 

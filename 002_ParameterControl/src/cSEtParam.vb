@@ -273,8 +273,12 @@ Public Class cSEt10Param
             ' 入力チャネル
             mclsLimitParam.ValINP = CType(strData(intSetted(0)), Integer)
         End If
-        ' FSH, FSL and PVS are scaled with ValDP as it was before this call, because the DP
-        ' entry is applied last. With DP 1, "01234" becomes 123.4.
+        If intExec(intSetted(7)) = 1 OrElse intLoadFile = 1 Then
+            ' DP
+            mclsLimitParam.ValDP = CType(strData(intSetted(7)), Integer)
+        End If
+        ' FSH, FSL and PVS are scaled with the ValDP just applied above. With DP 1, "01234"
+        ' becomes 123.4.
         If intExec(intSetted(1)) = 1 OrElse intLoadFile = 1 Then
             ' Full Scale High
             mclsLimitParam.ValFSH = CType(strData(intSetted(1)), Integer) * (10 ^ -mclsLimitParam.ValDP)
@@ -298,10 +302,6 @@ Public Class cSEt10Param
         If intExec(intSetted(6)) = 1 OrElse intLoadFile = 1 Then
             'プロセス値→
             mclsLimitParam.ValPDS = CType(strData(intSetted(6)), Integer) / 10
-        End If
-        If intExec(intSetted(7)) = 1 OrElse intLoadFile = 1 Then
-            ' DP
-            mclsLimitParam.ValDP = CType(strData(intSetted(7)), Integer)
         End If
 
         ' The blind flag of the "010" entry is kept in SEtBlind(9), and "010" must also be in
@@ -583,6 +583,9 @@ Public Class cSEt12Param
         Select Case intIdx
             ' CType from Decimal rounds to the nearest whole number, half to even. With a step
             ' of 1 the edited value is already whole.
+            Case SEt12.ADR
+                'アドレス
+                mclsLimitParam.ValADR = CType(decValue, Integer)
             Case SEt12.AWT
                 ' 無反応タイムアウト時間
                 mclsLimitParam.ValAWT = CType(decValue, Integer)

@@ -228,6 +228,15 @@ Namespace SystemDefWrap
             Public LimitParam As LIMIT_PARAM
             ''' <summary>パラメータ値の有無</summary>
             Public CheckValue As CHECK_VALUE
+
+            ''' <summary>デフォルト値(コンボボックス4個分のインデックス)</summary>
+            ''' <returns>デフォルトの値</returns>
+            Public Shared Function Init() As ITEM_INFO
+                Dim DefItemInfo As ITEM_INFO
+                DefItemInfo.EditValue.strIdx = New String(3) {}
+                DefItemInfo.CheckValue = CHECK_VALUE.Init()
+                Return DefItemInfo
+            End Function
         End Structure
 
 #End Region
@@ -353,163 +362,163 @@ Namespace SystemDefWrap
 
         ''' <summary>SEt04</summary>
         Public Enum SEt04
-            IDX_SLH
-            IDX_SLL
-            IDX_CNT
-            IDX_DIR
-            IDX_MV1
-            IDX_TUN
-            IDX_ATG
-            IDX_ATC
-            IDX_AT1
-            IDX_AT2
-            IDX_AT3
-            IDX__AT
-            IDX__P1
-            IDX__I1
-            IDX__D1
-            IDX_PM1
-            IDX__P2
-            IDX__I2
-            IDX__D2
-            IDX_PM2
-            IDX__P3
-            IDX__I3
-            IDX__D3
-            IDX__T1
-            IDX_ARW
-            IDX_1PS
-            IDX_LP1
-            IDX_CMD
-            IDX_CC1
-            IDX_CP1
-            IDX_MV2
-            IDX_PC1
-            IDX_PC2
-            IDX_PC3
-            IDX__T2
-            IDX_2PS
-            IDX_LP2
-            IDX_CC2
-            IDX_CP2
-            IDX_PBB
-            IDX__DB
-            IDX_O1F
-            IDX_TR1
-            IDX_TH1
-            IDX_TL1
-            IDX_O2F
-            IDX_TR2
-            IDX_TH2
-            IDX_TL2
+            SLH
+            SLL
+            CNT
+            DIR
+            MV1
+            TUN
+            ATG
+            ATC
+            AT1
+            AT2
+            AT3
+            ATR
+            P1
+            I1
+            D1
+            PM1
+            P2
+            I2
+            D2
+            PM2
+            P3
+            I3
+            D3
+            T1
+            ARW
+            _1PS
+            LP1
+            CMD
+            CC1
+            CP1
+            MV2
+            PC1
+            PC2
+            PC3
+            T2
+            _2PS
+            LP2
+            CC2
+            CP2
+            PBB
+            DB
+            O1F
+            TR1
+            TH1
+            TL1
+            O2F
+            TR2
+            TH2
+            TL2
         End Enum
 
         ''' <summary>SEt09</summary>
         Public Enum SEt09
-            IDX_MLF
-            IDX_MH1
-            IDX_ML1
-            IDX_MH2
-            IDX_ML2
-            IDX_MH3
-            IDX_ML3
-            IDX_MH4
-            IDX_ML4
-            IDX_MH5
-            IDX_ML5
-            IDX_MH6
-            IDX_ML6
-            IDX_MH7
-            IDX_ML7
-            IDX_MH8
-            IDX_ML8
-            IDX_CM1
-            IDX_OH1
-            IDX_OH2
-            IDX_OH3
-            IDX_OH4
-            IDX_OH5
-            IDX_OH6
-            IDX_OH7
-            IDX_OH8
-            IDX_OH9
-            IDX_OHA
-            IDX_OHB
-            IDX_AH1
-            IDX_AH2
-            IDX_AH3
-            IDX_AH4
-            IDX_AH5
-            IDX_AH6
-            IDX_AH7
-            IDX_AH8
-            IDX_AH9
-            IDX_AHA
-            IDX_AHB
-            IDX_AHC
-            IDX_OU1
-            IDX_OTM
-            IDX_OU2
-            IDX_OT2
+            MLF
+            MH1
+            ML1
+            MH2
+            ML2
+            MH3
+            ML3
+            MH4
+            ML4
+            MH5
+            ML5
+            MH6
+            ML6
+            MH7
+            ML7
+            MH8
+            ML8
+            CM1
+            OH1
+            OH2
+            OH3
+            OH4
+            OH5
+            OH6
+            OH7
+            OH8
+            OH9
+            OHA
+            OHB
+            AH1
+            AH2
+            AH3
+            AH4
+            AH5
+            AH6
+            AH7
+            AH8
+            AH9
+            AHA
+            AHB
+            AHC
+            OU1
+            OTM
+            OU2
+            OT2
         End Enum
 
         ''' <summary>SEt10</summary>
         Public Enum SEt10
-            IDX_INP
-            IDX_FSH
-            IDX_FSL
-            IDX_PVG
-            IDX_PVS
-            IDX_PDF
-            IDX_PDS
-            IDX__DP
+            INP
+            FSH
+            FSL
+            PVG
+            PVS
+            PDF
+            PDS
+            DP
         End Enum
 
         ''' <summary>SEt11</summary>
         Public Enum SEt11
-            IDX_BKU
-            IDX_RES
+            BKU
+            RES
         End Enum
 
         ''' <summary>SEt12</summary>
         Public Enum SEt12
-            IDX_PRT
-            IDX_COM
-            IDX_BPS
-            IDX_ADR
-            IDX_AWT
-            IDX_MOD
-            IDX_SLV
+            PRT
+            COM
+            BPS
+            ADR
+            AWT
+            [MOD]
+            SLV
         End Enum
 
         ''' <summary>SEt13</summary>
         Public Enum SEt13
-            IDX_LM1
-            IDX_LM2
-            IDX_LM3
-            IDX_LM4
-            IDX_LC1
-            IDX_LC2
-            IDX_LC3
-            IDX_LC4
-            IDX_LC5
-            IDX_LC6
-            IDX_LC7
-            IDX_LC8
-            IDX_LC9
-            IDX_LCA
-            IDX_LCB
-            IDX_LCC
-            IDX_LS1
-            IDX_LS2
-            IDX_LS3
-            IDX_LS4
-            IDX_LS5
-            IDX_LS6
-            IDX_LS7
-            IDX_LS8
-            IDX_LS9
-            IDX_LSA
+            LM1
+            LM2
+            LM3
+            LM4
+            LC1
+            LC2
+            LC3
+            LC4
+            LC5
+            LC6
+            LC7
+            LC8
+            LC9
+            LCA
+            LCB
+            LCC
+            LS1
+            LS2
+            LS3
+            LS4
+            LS5
+            LS6
+            LS7
+            LS8
+            LS9
+            LSA
         End Enum
 
 #End Region
@@ -696,6 +705,12 @@ Namespace SystemDefWrap
             TTM04SP
         End Enum
 #End Region
+
+        ''' <summary>制御動作(CNT)の値</summary>
+        Public Enum eCNT
+            ''' <summary>ON/OFF制御</summary>
+            ONOFF = 0
+        End Enum
 
         ''' <summary>出力数の値</summary>
         Public Enum EvtLimt
