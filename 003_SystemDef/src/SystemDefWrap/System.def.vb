@@ -14,8 +14,8 @@ Namespace SystemDefWrap
     Public Class cSystemDef
 
 #Region "定数の定義"
-        Public Const [FLG_OK] As Integer = 1                    '正常値
-        Public Const [FLG_NG] As Integer = 0                    '異常値
+        Public Const [Success] As Integer = 1                   '正常値
+        Public Const [Error_] As Integer = 0                    '異常値
         Public Const [SW_ON] As Integer = 1                     'スイッチON値
         Public Const [SW_OFF] As Integer = 0                    'スイッチOFF値
 
@@ -37,6 +37,9 @@ Namespace SystemDefWrap
             JPN = 0
             ENG = 1
             SPN = 1
+            Japanese = JPN
+            LANG_JAPANESE = JPN
+            OSLANGUAGE_JAPAN = JPN
         End Enum
 
         'OSの言語の保持変数
