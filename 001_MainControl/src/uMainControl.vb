@@ -21,9 +21,29 @@ Public Class uMainControl
     ''' <remarks>時刻データが取れないときに入れる</remarks>
     Const CL_UNCONNECT As Integer = 1000001
 
+    ''' <summary>IsSendParamの命令種別(設定時)</summary>
+    Const PARAM_SET As Integer = 1
+
+    ''' <summary>オートチューニング停止</summary>
+    Public Const AP_OFF As Integer = 0
+    ''' <summary>オートチューニング自動開始</summary>
+    Public Const AP_ON As Integer = 1
+
 #End Region
 
 #Region "列挙型定数"
+    ''' <summary>送受信の段階(DoKickerのループ回数)</summary>
+    Private Enum ACCESS As Integer
+        ''' <summary>送信</summary>
+        SND = 1
+        ''' <summary>受信</summary>
+        RCV
+        ''' <summary>ブラインド送信</summary>
+        BLIND_SND
+        ''' <summary>ブラインド受信</summary>
+        BLIND_RCV
+    End Enum
+
     ''' <summary>メインコントロール状態</summary>
     ''' <remarks></remarks>
     Private Enum MAIN_STATE As Integer
@@ -400,6 +420,10 @@ Public Class uMainControl
     ''' <summary>温度取得ストップウオッチ</summary>
     ''' <remarks></remarks>
     Private mswTrend As New Stopwatch
+
+    ''' <summary>温度取得インターバル(ms)</summary>
+    ''' <remarks></remarks>
+    Private mintTrendInterval As Integer
 
     ''' <summary>プログラムパラメータ読込み時のパターン番号</summary>
     ''' <remarks></remarks>
@@ -1305,6 +1329,7 @@ Public Class uMainControl
                    AndAlso Integer.TryParse(strData(Array.IndexOf(mstrSndCmd, "MLF")), mintMLF) Then
 
                 Else
+                    mintMainStatus = MAIN_STATE.Idle
                     Return Error_
                 End If
 
@@ -1314,6 +1339,7 @@ Public Class uMainControl
 
                 'SET09設定情報を代入
                 If Me.SetSEt09Param(strData, intBlindState) <> Success Then
+                    mintMainStatus = MAIN_STATE.Idle
                     Return Error_
                 End If
 
@@ -1415,6 +1441,12 @@ Public Class uMainControl
                         mintBlindState(idx) = 1
                     End If
                 Next
+                ' Nothing left to read: the last step ends the read.
+                If idx > mstrSndCmd.Length - 1 Then
+                    mintCmdIdx = mstrSndCmd.Length - 1
+                    mintLoopCount = ACCESS.BLIND_SND
+                    BeginInvoke(delKicker)
+                End If
 
             Case ACCESS.RCV
                 ' A reply must echo the command that was sent. A mismatch is reported but the
@@ -1606,10 +1638,16 @@ Public Class uMainControl
                             RaiseEvent OnProgresStatusChanged(mintCmdIdx, mstrSndCmd.Length - 1)
                         End If
                     Next
+                    ' Nothing left to write: the last step ends the write.
+                    If idx > mstrSndCmd.Length - 1 Then
+                        mintCmdIdx = mstrSetData.Length - 1
+                        mintLoopCount = ACCESS.BLIND_SND
+                        BeginInvoke(delKicker)
+                    End If
                 Else
-                    ' Past the end of the data the counter is set to 4, and the kick increments it
-                    ' before the Select.
-                    mintLoopCount = 4
+                    ' Past the end of the data the counter is set to BLIND_SND, and the kick
+                    ' increments it to BLIND_RCV before the Select.
+                    mintLoopCount = ACCESS.BLIND_SND
                     BeginInvoke(delKicker)
                 End If
 
@@ -1694,7 +1732,7 @@ Public Class uMainControl
                 ' ctrlRs232c_OnErrorResponse) gets a second write pass.
                 If mintCmdIdx >= mstrSetData.Length - 1 Then
                     'すべて送り終わった。受信したデータを確認する。
-                    If Array.IndexOf(mintNakState, 1) > 0 Then
+                    If Array.IndexOf(mintNakState, 1) >= 0 Then
                         '受信したデータとNAKコマンドに差異がある場合はNAKコマンドを検索し、もう一度そのコマンドを送信する
                         Array.Copy(mintNakState, mintExecState, mintExecState.Length)
                         ' The NAK flags are copied into mintExecState, so the second pass writes
@@ -1900,6 +1938,100 @@ Public Class uMainControl
 
     End Function
 
+    ''' <summary>プログラムパラメータ読込み基本処理</summary>
+    ''' <param name="strCmd">受信した命令(命令+パターン番号2桁+ステップ番号2桁)</param>
+    ''' <param name="strData">受信した命令の値</param>
+    ''' <param name="blnRetry">リトライ処理かどうか</param>
+    ''' <remarks>
+    ''' パターン1～mintPatternMax、ステップ1～mintStepMaxの各ステップについて
+    ''' SSV,SWA,TS1～TS4,SML,STIを読込み、全て読み終えたらOnGetProgramCompleteを通知する。
+    ''' </remarks>
+    Private Sub DoGetProgram(ByVal strCmd As String, ByVal strData As String, ByVal blnRetry As Boolean)
+        If mintMainStatus <> MAIN_STATE.GetProgram Then
+            Exit Sub
+        End If
+
+        Dim intStt As Integer = COM_RESULT.IDLE '処理中でない
+        mdelRetry = New RetryDelegate(AddressOf DoGetProgram)
+        Dim delKicker As New DoKickerDelegate(AddressOf DoKicker)
+
+        If blnRetry = False Then mintLoopCount += 1
+
+        ' Odd steps send one of mstrDriveSkipPro, the even step after it takes the reply.
+        Dim strStepCmd As String = String.Empty
+        If mintLoopCount >= PROG_STEP.IDX_SSV_SND AndAlso mintLoopCount <= PROG_STEP.IDX_STI_RCV Then
+            strStepCmd = mstrDriveSkipPro((mintLoopCount - 1) \ 2)
+        End If
+        Select Case mintLoopCount
+            Case PROG_STEP.IDX_SSV_SND, PROG_STEP.IDX_SWA_SND, PROG_STEP.IDX_TS1_SND, PROG_STEP.IDX_TS2_SND, _
+                 PROG_STEP.IDX_TS3_SND, PROG_STEP.IDX_TS4_SND, PROG_STEP.IDX_SML_SND, PROG_STEP.IDX_STI_SND
+                If ctrlRs232c.SendReadRequest(ADDR, strStepCmd, mintPattern, mintStep) = Success Then
+                    intStt = COM_RESULT.SEND_OK
+                Else
+                    intStt = COM_RESULT.SEND_ERROR
+                End If
+
+            Case PROG_STEP.IDX_SSV_RCV, PROG_STEP.IDX_SWA_RCV, PROG_STEP.IDX_TS1_RCV, PROG_STEP.IDX_TS2_RCV, _
+                 PROG_STEP.IDX_TS3_RCV, PROG_STEP.IDX_TS4_RCV, PROG_STEP.IDX_SML_RCV, PROG_STEP.IDX_STI_RCV
+                ' After a NAK the user chose to go on: strCmd is empty and the value stays unread.
+                If strCmd = strStepCmd & Format(mintPattern, "00") & Format(mintStep, "00") Then
+                    Select Case mintLoopCount
+                        Case PROG_STEP.IDX_SSV_RCV
+                            mudtStepInfo(mintPattern - 1, mintStep - 1).strSetTemp = strData
+                        Case PROG_STEP.IDX_SWA_RCV
+                            mudtStepInfo(mintPattern - 1, mintStep - 1).strWait = strData
+                        Case PROG_STEP.IDX_TS1_RCV
+                            mudtStepInfo(mintPattern - 1, mintStep - 1).strTimer1 = strData
+                        Case PROG_STEP.IDX_TS2_RCV
+                            mudtStepInfo(mintPattern - 1, mintStep - 1).strTimer2 = strData
+                        Case PROG_STEP.IDX_TS3_RCV
+                            mudtStepInfo(mintPattern - 1, mintStep - 1).strTimer3 = strData
+                        Case PROG_STEP.IDX_TS4_RCV
+                            mudtStepInfo(mintPattern - 1, mintStep - 1).strTimer4 = strData
+                        Case PROG_STEP.IDX_SML_RCV
+                            mudtStepInfo(mintPattern - 1, mintStep - 1).strML = strData
+                        Case PROG_STEP.IDX_STI_RCV
+                            mudtStepInfo(mintPattern - 1, mintStep - 1).strSetTime = strData
+                    End Select
+                    intStt = COM_RESULT.RECIEVED_OK
+                End If
+
+                If mintLoopCount = PROG_STEP.IDX_STI_RCV Then
+                    '次のステップへ
+                    RaiseEvent OnProgresStatusChanged((mintPattern - 1) * mintStepMax + mintStep, mintPatternMax * mintStepMax)
+                    mintLoopCount = PROG_STEP.IDX_IDLE
+                    mintStep += 1
+                    If mintStep > mintStepMax Then
+                        mintStep = 1
+                        mintPattern += 1
+                    End If
+                    If mintPattern > mintPatternMax Then
+                        '全パターン読込み完了
+                        mintMainStatus = MAIN_STATE.Idle
+                        RaiseEvent OnGetProgramComplete(mudtStepInfo)
+                        Exit Sub
+                    End If
+                End If
+                BeginInvoke(delKicker)
+
+            Case Else
+                mintMainStatus = MAIN_STATE.Idle
+                RaiseEvent OnCommunicationError()
+        End Select
+
+        Select Case intStt
+            Case COM_RESULT.SEND_ERROR
+                mintRetryCount += 1
+                If mintRetryCount <= ctrlRs232c.ComSettings.intMaxRetry Then
+                    BeginInvoke(mdelRetry, True)
+                Else
+                    RaiseEvent OnCommunicationError()
+                End If
+            Case COM_RESULT.RECIEVED_OK
+                mintRetryCount = 0
+        End Select
+    End Sub
+
     ''' <summary>プログラムパラメータ基本処理</summary>
     ''' <param name="blnRetry">リトライ処理かどうか</param>
     ''' <remarks></remarks>
@@ -1977,10 +2109,9 @@ Public Class uMainControl
             Case 1
                 If mstrPrgData.Length > mintStep Then
                     If ctrlRs232c.SendWriteRequest(ADDR, strCmd, intPat, intStp, strData) = Success Then
-                        ' mintStep moves on only after a successful send. A failed send raises
+                        ' mintStep moves on with the reply (step 2). A failed send raises
                         ' OnSetProgramError, and no reply arrives to drive the next step.
-                        mintStep += 1
-                        RaiseEvent OnProgresStatusChanged(mintStep, mstrPrgData.Length)
+                        RaiseEvent OnProgresStatusChanged(mintStep + 1, mstrPrgData.Length)
                     Else
                         RaiseEvent OnSetProgramError(strCmd, intPat, intStp)
                     End If
@@ -1988,6 +2119,7 @@ Public Class uMainControl
                     BeginInvoke(delKicker)
                 End If
             Case 2
+                mintStep += 1
                 If mstrPrgData.Length > mintStep Then
                     mintLoopCount = 0
                     RaiseEvent OnProgresStatusChanged(mintStep, mstrPrgData.Length)
@@ -2069,8 +2201,12 @@ Public Class uMainControl
         If mintMainStatus = MAIN_STATE.Idle Then
             ' Single write with no ATR check. The write reply goes to AtStart (DoAtCommand) or
             ' AtStop (OnAtCommandComplete(AP_OFF)).
+            mintApSw = intSw
+            mdelRetry = New RetryDelegate(AddressOf DoAtSwitch)
             If Me.ctrlRs232c.SendWriteRequest(ADDR, " AT", Format(intSw, "00000")) = Success Then
                 If intSw = AP_ON Then
+                    ' The write reply then runs the last step of AtStart (RCV_AT).
+                    mintLoopCount = AT_COMMAND.SND_AT
                     mintMainStatus = MAIN_STATE.AtStart
                 Else
                     mintMainStatus = MAIN_STATE.AtStop
@@ -2163,6 +2299,7 @@ Public Class uMainControl
                     Else
                         mintMainStatus = MAIN_STATE.Idle
                         RaiseEvent OnCommunicationError()
+                        Exit Sub
                     End If
                 End If
 
@@ -2206,6 +2343,16 @@ Public Class uMainControl
         End Select
     End Sub
 
+    ''' <summary>オートチューニング開始・停止の書込み(リトライ用)</summary>
+    ''' <param name="blnRetry"></param>
+    ''' <remarks></remarks>
+    Private Sub DoAtSwitch(ByVal blnRetry As Boolean)
+        If Me.ctrlRs232c.SendWriteRequest(ADDR, " AT", Format(mintApSw, "00000")) <> Success Then
+            mintMainStatus = MAIN_STATE.Idle
+            RaiseEvent OnCommunicationError()
+        End If
+    End Sub
+
     ''' <summary>オートチューニング開始リトライ処理</summary>
     ''' <param name="blnRetry"></param>
     ''' <remarks></remarks>
@@ -2238,12 +2385,13 @@ Public Class uMainControl
 
     ''' <summary>バックアップを実行する</summary>
     ''' <remarks></remarks>
-    Private Sub DoBackup()
+    Private Sub DoBackup(Optional ByVal blnRetry As Boolean = False)
         If mintMainStatus <> MAIN_STATE.Backup Then
             Exit Sub
         End If
 
-        mintLoopCount += 1
+        mdelRetry = New RetryDelegate(AddressOf DoBackup)
+        If blnRetry = False Then mintLoopCount += 1
         Select Case mintLoopCount
             Case ACCESS.SND
                 ' The fixed value "17600" is sent with BKU; the write reply completes the backup.
@@ -2284,12 +2432,13 @@ Public Class uMainControl
 
     ''' <summary>値を工場出荷時の値にする</summary>
     ''' <remarks></remarks>
-    Private Sub DoInitialize()
+    Private Sub DoInitialize(Optional ByVal blnRetry As Boolean = False)
         If mintMainStatus <> MAIN_STATE.Initialize Then
             Exit Sub
         End If
 
-        mintLoopCount += 1
+        mdelRetry = New RetryDelegate(AddressOf DoInitialize)
+        If blnRetry = False Then mintLoopCount += 1
         Select Case mintLoopCount
             Case ACCESS.SND
                 If Me.ctrlRs232c.SendWriteRequest(ADDR, "RES", "17600") <> Success Then
@@ -2479,16 +2628,19 @@ Public Class uMainControl
         End If
 
         If mintMainStatus = MAIN_STATE.Idle Then
-            mintMainStatus = MAIN_STATE.GetTrend
             mintLoopCount = 0
             ' Addresses and commands must pair up one to one. These arrays are kept by reference.
             If intAddr.Length = strCommand.Length Then
                 '対象アドレスと命令の数が一致していれば処理が可能
+                mintMainStatus = MAIN_STATE.GetTrend
+                mintTrendInterval = intInterval
+                tmrRetry.Stop()
                 mintTrendAdr = intAddr
                 mstrTrendCmd = strCommand
                 mintCmdIdx = 0
                 ReDim mudtTrendInfo(intAddr.Length - 1)
                 mTransferTrend = New TransferTrendData(strCommand.Length - 1)
+                ReDim mstrReadData(strCommand.Length - 1)
 
                 '履歴下限値(PA)読込み用命令を設定
                 mstrTrendPA = CStr(1)
@@ -2544,7 +2696,7 @@ Public Class uMainControl
             '処理対象ファイルで同一のアドレスは重複取得しない
             If mudtTrendInfo(itm).intAddr = mintTrendAdr(intIdx) Then
                 'アドレス情報を設定
-                mudtTrendInfo(intIdx).intAddr = mintTrendAdr(itm)
+                mudtTrendInfo(intIdx).intAddr = mintTrendAdr(intIdx)
                 '小数点を調整
                 mudtTrendInfo(intIdx).intValDP = mudtTrendInfo(itm).intValDP
                 mudtTrendInfo(intIdx).strType = mudtTrendInfo(itm).strType
@@ -2579,6 +2731,153 @@ Public Class uMainControl
         Return intTmp
 
     End Function
+
+    ''' <summary>温度データ取得基本処理</summary>
+    ''' <param name="strCmd">受信した命令</param>
+    ''' <param name="strData">受信した命令の値</param>
+    ''' <param name="blnRetry">リトライフラグ</param>
+    ''' <remarks>
+    ''' 初回(mintTrendInit=1)はアドレス毎に型式と小数点を１回読込みOnGetTrendInfoを通知する。
+    ''' 以降の各周期は対象毎にデータと小数点を読込み、モニタアドレスの履歴(PA,STP)を読込む。
+    ''' 周期はGetTrendに渡されたインターバルで決まる。
+    ''' </remarks>
+    Private Sub DoGetTrend(ByVal strCmd As String, ByVal strData As String, ByVal blnRetry As Boolean)
+        If mintMainStatus <> MAIN_STATE.GetTrend Then
+            Exit Sub
+        End If
+
+        Dim intStt As Integer = COM_RESULT.IDLE '処理中でない
+        mdelRetry = New RetryDelegate(AddressOf DoGetTrend)
+        Dim delKicker As New DoKickerDelegate(AddressOf DoKicker)
+
+        If blnRetry = False Then mintLoopCount += 1
+
+        Select Case mintLoopCount
+            Case GET_TREND.TYPE_REQ
+                If mintCmdIdx = 0 Then mswTrend.Restart()
+                ' An address already read lends its type and DP, and the slot needs no traffic.
+                If CheckTrendAddr(mintCmdIdx) = 0 Then
+                    mintLoopCount = GET_TREND.DP_1ST_RCV
+                    NextTrendInfo()
+                    Exit Sub
+                End If
+                If ctrlRs232c.SendReadRequest(mintTrendAdr(mintCmdIdx), "TTM") = Success Then
+                    intStt = COM_RESULT.SEND_OK
+                Else
+                    intStt = COM_RESULT.SEND_ERROR
+                End If
+
+            Case GET_TREND.TYPE_RCV
+                mudtTrendInfo(mintCmdIdx).strType = strData
+                BeginInvoke(delKicker)
+
+            Case GET_TREND.DP_1ST_REQ, GET_TREND.DP_2ND_REQ
+                If ctrlRs232c.SendReadRequest(mintTrendAdr(mintCmdIdx), " DP") = Success Then
+                    intStt = COM_RESULT.SEND_OK
+                Else
+                    intStt = COM_RESULT.SEND_ERROR
+                End If
+
+            Case GET_TREND.DP_1ST_RCV
+                If IsNumeric(strData) Then
+                    mudtTrendInfo(mintCmdIdx).intValDP = CInt(strData)
+                End If
+                mudtTrendInfo(mintCmdIdx).intAddr = mintTrendAdr(mintCmdIdx)
+                NextTrendInfo()
+
+            Case GET_TREND.DATA_REQ
+                If ctrlRs232c.SendReadRequest(mintTrendAdr(mintCmdIdx), mstrTrendCmd(mintCmdIdx)) = Success Then
+                    intStt = COM_RESULT.SEND_OK
+                Else
+                    intStt = COM_RESULT.SEND_ERROR
+                End If
+
+            Case GET_TREND.DATA_RCV
+                ' With an empty strCmd the NAK or format error handler has already marked the
+                ' reading.
+                If strCmd <> String.Empty Then
+                    mstrReadData(mintCmdIdx) = strData
+                End If
+                BeginInvoke(delKicker)
+
+            Case GET_TREND.DP_2ND_RCV
+                If strData = CL_UNCONNECT.ToString() Then
+                    mstrReadData(mintCmdIdx) = strData
+                ElseIf IsNumeric(strData) Then
+                    mudtTrendInfo(mintCmdIdx).intValDP = CInt(strData)
+                End If
+                mTransferTrend.SetTransferTrend(mintCmdIdx, mstrReadData(mintCmdIdx), mudtTrendInfo(mintCmdIdx).intValDP)
+
+                If mintCmdIdx < mstrTrendCmd.Length - 1 Then
+                    mintCmdIdx += 1
+                    mintLoopCount = GET_TREND.DP_1ST_RCV
+                End If
+                BeginInvoke(delKicker)
+
+            Case GET_TREND.PA_REQ, GET_TREND.STP_REQ
+                If ctrlRs232c.SendReadRequest(mintTrendMonitorAdr, IIf(mintLoopCount = GET_TREND.PA_REQ, " PA", "STP")) = Success Then
+                    intStt = COM_RESULT.SEND_OK
+                Else
+                    intStt = COM_RESULT.SEND_ERROR
+                End If
+
+            Case GET_TREND.PA_RCV
+                If strCmd = " PA" AndAlso strData <> CL_UNCONNECT.ToString() Then
+                    mstrTrendPA = strData
+                    RaiseEvent OnTrendPAStatusChanged(mintTrendMonitorAdr, strData)
+                End If
+                BeginInvoke(delKicker)
+
+            Case GET_TREND.STP_RCV
+                If strCmd = "STP" AndAlso strData <> CL_UNCONNECT.ToString() Then
+                    mstrTrendStp = strData
+                    RaiseEvent OnTrendStpStatusChanged(mintTrendMonitorAdr, strData)
+                End If
+                RaiseEvent OnTrendComplete(mstrReadData)
+
+                '次の周期はインターバル経過後に開始する
+                mintCmdIdx = 0
+                mintLoopCount = GET_TREND.DP_1ST_RCV
+                tmrRetry.Interval = CInt(Math.Max(1, mintTrendInterval - mswTrend.ElapsedMilliseconds))
+                tmrRetry.Start()
+
+            Case Else
+                mintMainStatus = MAIN_STATE.Idle
+                RaiseEvent OnCommunicationError()
+        End Select
+
+        Select Case intStt
+            Case COM_RESULT.SEND_ERROR
+                mintRetryCount += 1
+                If mintRetryCount <= ctrlRs232c.ComSettings.intMaxRetry Then
+                    BeginInvoke(mdelRetry, True)
+                Else
+                    RaiseEvent OnCommunicationError()
+                End If
+        End Select
+    End Sub
+
+    ''' <summary>初回の型式・小数点読込みを次の対象へ進める</summary>
+    ''' <remarks>全対象を読み終えたらOnGetTrendInfoを通知してデータ読込みへ移る</remarks>
+    Private Sub NextTrendInfo()
+        If mintCmdIdx < mstrTrendCmd.Length - 1 Then
+            mintCmdIdx += 1
+            mintLoopCount = GET_TREND.IDLE
+        Else
+            mintCmdIdx = 0
+            mintTrendInit = 0
+            RaiseEvent OnGetTrendInfo(mudtTrendInfo)
+        End If
+        BeginInvoke(New DoKickerDelegate(AddressOf DoKicker))
+    End Sub
+
+    ''' <summary>温度取得インターバル経過</summary>
+    ''' <remarks>次の周期のデータ読込みを開始する</remarks>
+    Private Sub tmrRetry_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrRetry.Tick
+        tmrRetry.Stop()
+        mswTrend.Restart()
+        DoGetTrend("", "", False)
+    End Sub
 
     ''' <summary>基本取得処理(リトライ用)</summary>
     ''' <param name="blnRetry">リトライフラグ</param>
