@@ -235,7 +235,7 @@ Namespace SystemDefWrap
             ''' <summary>デフォルト値(コンボボックス4個分のインデックス)</summary>
             ''' <returns>デフォルトの値</returns>
             Public Shared Function Init() As ITEM_INFO
-                Dim DefItemInfo As ITEM_INFO
+                Dim DefItemInfo As New ITEM_INFO
                 DefItemInfo.EditValue.strIdx = New String(3) {}
                 DefItemInfo.CheckValue = CHECK_VALUE.Init()
                 Return DefItemInfo
