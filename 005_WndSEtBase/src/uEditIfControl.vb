@@ -28,6 +28,20 @@ Public Class uEditIfControl
     ''' control needs both a new index and a new array entry.
     ''' </summary>
     Private Const LOCK_IDX_TEXT As Integer = 8
+    ''' <summary>設定項目の種類(ItemType)</summary>
+    Public Enum ItemTypeCST
+        ITEM_TYPE_NUMERIC = INP_IF.NUMERIC
+        ITEM_TYPE_SELECT = INP_IF.COMBO
+    End Enum
+    ''' <summary>ComboBoxの位置(ComboPosition) 0:横に並べる, 1:上から順に配置</summary>
+    Public Enum ComboPositionCST
+        COMBO_OPEN_DOWN
+        COMBO_OPEN_RIGHT
+    End Enum
+    ''' <summary>ControlVisibleのインデックス</summary>
+    Public Enum ComboControlIndexCST
+        COMBO_INDEX
+    End Enum
 
     '****************************************************************************************************
     ' Private Members

@@ -128,6 +128,10 @@ Namespace SystemDefWrap
             IDLE
             SET_NG
             GET_NG
+            P_ST
+            SEND_STATUS_UNKNOWN
+            NORMAL = IDLE
+            N_ST = SET_NG
         End Enum
 
         ''' <summary>パラメータやイベントリミットの値の有無</summary>
