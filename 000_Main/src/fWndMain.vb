@@ -1,6 +1,7 @@
 Imports SystemDef.SystemDefWrap.cSystemDef
 Imports MainControl
 Imports ParameterControl
+Imports WndSEtBase
 
 ''' <summary>
 ''' メイン画面：uMainControlとcLimitParamを生成して結び付け、各処理をメニューから実行する
@@ -33,6 +34,8 @@ Public Class fWndMain
     Private mstrType As String = String.Empty
     ''' <summary>ファイル読込み中(1)は全ての値を反映する</summary>
     Private mintLoadFile As Integer
+    ''' <summary>SEt毎の設定画面(SET_WNDの番号)</summary>
+    Private mfrmSEt([Enum].GetNames(GetType(SET_WND)).Length - 1) As fWndSEtBase
     ''' <summary>モニタ値の表示ラベル</summary>
     Private mlblMonitor([Enum].GetNames(GetType(MONITOR)).Length - 1) As Label
 
@@ -217,7 +220,15 @@ Public Class fWndMain
         mintLoadFile = 0
     End Sub
 
+    ''' <summary>SEtの設定画面を開く(開いていれば前面に出す)</summary>
     Private Sub mnuSEt_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim intSEtNo As Integer = CType([Enum].Parse(GetType(SET_WND), CType(sender, ToolStripMenuItem).Text), Integer)
+        If mfrmSEt(intSEtNo) Is Nothing OrElse mfrmSEt(intSEtNo).IsDisposed Then
+            mfrmSEt(intSEtNo) = mSEtWindow.CreateSEtWindow(intSEtNo, mclsLimitParam, mintOsLanguage)
+            mfrmSEt(intSEtNo).Show(Me)
+        Else
+            mfrmSEt(intSEtNo).Activate()
+        End If
     End Sub
 #End Region
 
@@ -283,6 +294,12 @@ Public Class fWndMain
     Private Sub ctrlMain_OnParamReceivedComplete(ByVal strData() As String, ByVal intBlind() As Integer, ByVal intExec() As Integer) Handles ctrlMain.OnParamReceivedComplete
         ShowStatus(Msg("設定値を読込みました。", "Settings read."), Msg("読込んだ設定値を反映できません。", "The settings read cannot be applied."), _
                    mclsLimitParam.SetParam(mstrCommand, strData, intBlind, intExec, mintLoadFile) = cLimitParam.ParamReturn.RET_NORMAL)
+        '開いている設定画面に反映
+        For Each frmSEt As fWndSEtBase In mfrmSEt
+            If frmSEt IsNot Nothing AndAlso Not frmSEt.IsDisposed Then
+                frmSEt.RefleshValue()
+            End If
+        Next
     End Sub
 
     Private Sub ctrlMain_OnReadTypeComplete(ByVal strVersion As String, ByVal strType As String) Handles ctrlMain.OnReadTypeComplete
