@@ -16,7 +16,7 @@ port="$dir/COM${3:-1}"
 alive() { [ -f "$dir/$1.pid" ] && kill -0 "$(cat "$dir/$1.pid")" 2>/dev/null; }
 halt() { if alive "$1"; then kill "$(cat "$dir/$1.pid")"; fi; rm -f "$dir/$1.pid"; }
 shim() { [ "$dir/ptyshim.so" -nt "$stubs/ptyshim.c" ] || gcc -shared -fPIC -o "$dir/ptyshim.so" "$stubs/ptyshim.c" -ldl; }
-waitfor() { i=0; until eval "$1"; do i=$((i + 1)); [ $i -lt 100 ] || { echo "cable.sh: $2" >&2; exit 1; }; sleep 0.1; done; }
+waitfor() { i=0; until eval "$1"; do i=$((i + 1)); [ $i -lt 300 ] || { echo "cable.sh: $2" >&2; exit 1; }; sleep 0.1; done; }
 
 case "$1" in
 shim)

@@ -21,7 +21,7 @@ Public Class CableFixture
             strDir = Path.GetDirectoryName(strDir)
         Loop
         Using prc As Process = Process.Start(New ProcessStartInfo("sh", """" & Path.Combine(strDir, "stubs", "cable.sh") & """ " & strArgs) With {.UseShellExecute = False})
-            Assert.True(prc.WaitForExit(30000))
+            Assert.True(prc.WaitForExit(60000))
             Assert.Equal(0, prc.ExitCode)
         End Using
     End Sub

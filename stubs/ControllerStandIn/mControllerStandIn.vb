@@ -19,7 +19,7 @@ Module mControllerStandIn
     Private mobjPort As SerialPort
     ''' <summary>自局アドレス</summary>
     Private mintAddr As Integer
-    ''' <summary>BCCの有無(COMの1文字目 B:有 N:無)</summary>
+    ''' <summary>BCCの有無(COMの1文字目 N:無 それ以外:有、uMainControlの解釈と同じ)</summary>
     Private mblnBcc As Boolean
     ''' <summary>識別子ごとの値(5文字)</summary>
     Private mdicValue As Dictionary(Of String, String)
@@ -92,7 +92,7 @@ Module mControllerStandIn
     ''' <summary>COM(例 " B8N2")・BPS(百bps単位)・ADRの値を通信設定に反映する</summary>
     Private Sub ApplyCom()
         Dim strCom As String = mdicValue("COM")
-        mblnBcc = strCom.Substring(1, 1) = "B"
+        mblnBcc = strCom.Substring(1, 1) <> "N"
         mobjPort.DataBits = CInt(strCom.Substring(2, 1))
         mobjPort.Parity = CType("NOE".IndexOf(strCom.Substring(3, 1)), Parity)
         mobjPort.StopBits = CType(CInt(strCom.Substring(4, 1)), StopBits)
