@@ -3,6 +3,8 @@ Imports Rs232cControl
 Imports SystemDef.SystemDefWrap.cSystemDef
 Imports Xunit
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The stand-in cable and controller (stubs/cable.sh) in the test host's working folder, where
 ''' the control opens "COM1". The test host runs with the cable's pty shim preloaded (Tests.vbproj).
@@ -31,9 +33,16 @@ Public Class CableFixture
     End Sub
 End Class
 
+''' <summary>Test classes on the stand-in cable share one cable; the tests run one at a time.</summary>
+<CollectionDefinition("Cable")>
+Public Class CableCollection
+    Implements ICollectionFixture(Of CableFixture)
+End Class
+
 ''' <summary>A real uRs232cControl (created, not shown) against the stand-in controller.</summary>
+<Collection("Cable")>
 Public Class uRs232cControlTest
-    Implements IClassFixture(Of CableFixture), IDisposable
+    Implements IDisposable
 
     Private WithEvents mctlRs232c As uRs232cControl
     ''' <summary>The events that ended the request, e.g. "Read: DP=00000"</summary>

@@ -1,0 +1,12 @@
+#!/bin/sh
+# Starts the program against the stand-in controller (stubs/): builds the solution, starts the
+# stand-in cable and controller with the port link COM1 (My.Settings PortNo) in run/, runs the
+# program there with the cable's pty shim preloaded, and stops the stand-ins when it ends.
+set -e
+cd "$(dirname "$0")"
+dotnet build TempController.sln -nologo -v q
+mkdir -p run
+stubs/cable.sh start run 1
+trap 'stubs/cable.sh stop run' EXIT
+cd run
+LD_PRELOAD="$PWD/ptyshim.so" MONO_IOMAP=all mono ../000_Main/src/bin/Debug/net48/TempController.exe
