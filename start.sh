@@ -4,9 +4,10 @@
 # program there with the cable's pty shim preloaded, and stops the stand-ins when it ends.
 set -e
 cd "$(dirname "$0")"
+root=$(pwd)
 dotnet build TempController.sln -nologo -v q
 mkdir -p run
 stubs/cable.sh start run 1
-trap 'stubs/cable.sh stop run' EXIT
+trap '"$root/stubs/cable.sh" stop "$root/run"' EXIT
 cd run
 LD_PRELOAD="$PWD/ptyshim.so" MONO_IOMAP=all mono ../000_Main/src/bin/Debug/net48/TempController.exe
