@@ -1,8 +1,6 @@
 Partial Public Class fWndTrend
     Inherits System.Windows.Forms.Form
 
-    Private Declare Auto Function BitBlt Lib "gdi32.dll" (ByVal hdcDest As IntPtr, ByVal nXDest As Integer, ByVal nYDest As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hdcSrc As IntPtr, ByVal nXSrc As Integer, ByVal nYSrc As Integer, ByVal dwRop As Integer) As Boolean
-
 
 #Region "Private Method"
     ''' <summary>

@@ -23,7 +23,7 @@ Partial Public Class fWndTrend
             ' index 100 with the newest sample 100 s after start give 59899 + 100 = 59999 s, shown
             ' as 16h : 39m : 59s.
             lngTemp = mTrendMemo.gTrendSetting.intCircle * (59999 - mTrendMemo.gTrendInfo.intDataIndex)
-            lngTemp = lngTemp + mTrendMemo.gTrendInfo.dteData(mTrendMemo.gTrendInfo.intDataIndex).Subtract(mTrendMemo.gTrendInfo.dteTrendStart).TotalSeconds
+            lngTemp = lngTemp + mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).Subtract(mTrendMemo.gTrendInfo.dteTrendStart).TotalSeconds
         Else
             lngTemp = mTrendMemo.gTrendSetting.intCircle * 59999
         End If
@@ -64,9 +64,9 @@ Partial Public Class fWndTrend
                 ' The first plotted time is taken from the shared time list. Without plotted
                 ' points the trend start is used.
                 If (ChartDO.ChartGroups(1).ChartData.SeriesList(0).X.Length > 0) Then
-                    xValue = (mTrendMemo.gTrendInfo.dteData(mTrendMemo.gTrendInfo.intDataIndex).ToOADate() - ChartDO.ChartGroups(1).ChartData.SeriesList(0).X(0)) * 1440
+                    xValue = (mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).ToOADate() - ChartDO.ChartGroups(1).ChartData.SeriesList(0).X(0)) * 1440
                 Else
-                    xValue = mTrendMemo.gTrendInfo.dteData(mTrendMemo.gTrendInfo.intDataIndex).Subtract(mTrendMemo.gTrendInfo.dteTrendStart).TotalMinutes
+                    xValue = mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).Subtract(mTrendMemo.gTrendInfo.dteTrendStart).TotalMinutes
                 End If
 
                 ' For range 7, the span of the data picks the interval. For example, 45 minutes of
@@ -111,13 +111,13 @@ Partial Public Class fWndTrend
             ' sample. The window then ends at the newest sample and starts dblInterval minutes
             ' earlier.
             If mdteGraphStartTime = System.DateTime.MinValue Then
-                dblMaxDate = mTrendMemo.gTrendInfo.dteData(mTrendMemo.gTrendInfo.intDataIndex).ToOADate
-                dblMinDate = mTrendMemo.gTrendInfo.dteData(mTrendMemo.gTrendInfo.intDataIndex).AddMinutes(-dblInterval).ToOADate
+                dblMaxDate = mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).ToOADate
+                dblMinDate = mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).AddMinutes(-dblInterval).ToOADate
             Else
                 dblMinDate = mdteGraphStartTime.ToOADate
 
                 If (mTrendMemo.gTrendSetting.intXRangeIdx = 7) Then
-                    dblMaxDate = mTrendMemo.gTrendInfo.dteData(mTrendMemo.gTrendInfo.intDataIndex).ToOADate
+                    dblMaxDate = mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).ToOADate
                     ' If the fixed start is at or after the newest sample, the fixed interval is
                     ' used so that Max stays above Min.
                     If (dblMinDate >= dblMaxDate) Then
@@ -364,7 +364,7 @@ Partial Public Class fWndTrend
             'データ格納
             ReDim dblTimeArray(intEIdx - intSIdx)
             For intTimeArrayIndex = intSIdx To intEIdx
-                dblTimeArray(intTimeArrayIndex - intSIdx) = mTrendMemo.gTrendInfo.dteData(intTimeArrayIndex).ToOADate
+                dblTimeArray(intTimeArrayIndex - intSIdx) = mTrendMemo.gTrendInfo.dteXData(intTimeArrayIndex).ToOADate
                 dblXArray(intOldDataArrayCount + intTimeArrayIndex - intSIdx) = dblTimeArray(intTimeArrayIndex - intSIdx)
             Next intTimeArrayIndex
 
@@ -431,7 +431,7 @@ Partial Public Class fWndTrend
                         Else
                             dblVal = mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex)
                             ' G_SUB values are rescaled before clamping.
-                            If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intType = dlnTRENDSET.AIDO_TYPE.G_SUB Then
+                            If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intType = mTrendMemo.TREND_TYPE_TIME Then
                                 dblVal = convGdata(dblVal, intYAxis)
                             End If
 
@@ -598,7 +598,7 @@ Partial Public Class fWndTrend
         'データ格納
         ReDim dblTimeArray(mTrendMemo.gTrendInfo.intDataIndex)
         For intTimeArrayIndex = 0 To mTrendMemo.gTrendInfo.intDataIndex
-            dblTimeArray(intTimeArrayIndex) = mTrendMemo.gTrendInfo.dteData(intTimeArrayIndex).ToOADate
+            dblTimeArray(intTimeArrayIndex) = mTrendMemo.gTrendInfo.dteXData(intTimeArrayIndex).ToOADate
         Next intTimeArrayIndex
         ChartAI.ChartGroups(1).ChartData.SeriesList(16).X.CopyDataIn(dblTimeArray)
 
@@ -624,7 +624,7 @@ Partial Public Class fWndTrend
                         End If
                     Else
                         dblVal = mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex)
-                        If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intType = dlnTRENDSET.AIDO_TYPE.G_SUB Then
+                        If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intType = mTrendMemo.TREND_TYPE_TIME Then
                             dblVal = convGdata(dblVal, mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intYAxis)
                         End If
 

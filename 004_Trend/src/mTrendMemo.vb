@@ -1528,6 +1528,157 @@ Module mTrendMemo
     End Function
 
     '---------------------------------------------------------------------------------------------------------------------
+    ''' <summary>
+    ''' Reads back a file that TrendData_SaveFile wrote: the settings, start and end time, PA/STP, the type
+    ''' and D.P. per address, and the rows ("" no data, HHHHH over, LLLLL under, * error). The file's
+    ''' separator and decimal symbol are used. Returns 1 on success, or 0 after showing an error.
+    ''' </summary>
+    Public Function TrendData_LoadFile(ByVal strFileName As String) As Integer
+        Dim objSR As StreamReader = Nothing
+        Dim ptn As String()
+        Dim strLine As String
+        Dim strCsvSeparator As String
+        Dim strDecimalSymbol As String
+        Dim strTypeTag As String()
+        Dim i As Integer
+        Dim intIdx As Integer
+
+        Try
+            objSR = New StreamReader(strFileName, Encoding.GetEncoding(932))
+            InitilizeData()
+            'CSVの区切り、小数点の記号: 行の最後の1文字
+            strLine = objSR.ReadLine()
+            strCsvSeparator = strLine.Substring(strLine.Length - 1)
+            strLine = objSR.ReadLine()
+            strDecimalSymbol = strLine.Substring(strLine.Length - 1)
+            '収集開始時刻とアドレス毎の型式、収集終了時刻
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            gTrendInfo.dteTrendStart = Date.ParseExact(ptn(1), FORMATSTRING_TIMEDATE, Nothing)
+            strTypeTag = ptn.Skip(3).ToArray()
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            gTrendInfo.dteTrendEnd = Date.ParseExact(ptn(1), FORMATSTRING_TIMEDATE, Nothing)
+            '設定ＡＩ(アドレス、項目、軸)、設定ＤＯ(アドレス、項目、タイトル)
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            For i = 0 To TREND_MAX_AIIDX
+                gTrendSetting.AISet(i).intAdr = CInt(ptn(i * 3 + 1))
+                gTrendSetting.AISet(i).intSelIdx = CInt(ptn(i * 3 + 2))
+                gTrendSetting.AISet(i).intYAxis = CInt(ptn(i * 3 + 3))
+            Next
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            For i = 0 To TREND_MAX_DOIDX
+                gTrendSetting.DOSet(i).intAdr = CInt(ptn(i * 3 + 1))
+                gTrendSetting.DOSet(i).intSelIdx = CInt(ptn(i * 3 + 2))
+                gTrendSetting.DOSet(i).strTitle = ptn(i * 3 + 3)
+            Next
+            '周期、軸の上下限、色(AI 16、DO 7、背景AI、背景DO)
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            gTrendSetting.intCircle = CInt(ptn(1))
+            gTrendSetting.dblYLeftMin = CDec(Replace(ptn(3), strDecimalSymbol, gTransToTrend.strOsDecimalSymbol))
+            gTrendSetting.dblYLeftMax = CDec(Replace(ptn(5), strDecimalSymbol, gTransToTrend.strOsDecimalSymbol))
+            gTrendSetting.dblYRightMin = CDec(Replace(ptn(7), strDecimalSymbol, gTransToTrend.strOsDecimalSymbol))
+            gTrendSetting.dblYRightMax = CDec(Replace(ptn(9), strDecimalSymbol, gTransToTrend.strOsDecimalSymbol))
+            For i = 0 To TREND_MAX_AIIDX
+                gTrendSetting.AISet(i).objColor = ColorTranslator.FromOle(CInt(ptn(10 + i)))
+            Next
+            For i = 0 To TREND_MAX_DOIDX
+                gTrendSetting.DOSet(i).objColor = ColorTranslator.FromOle(CInt(ptn(26 + i)))
+            Next
+            gTrendSetting.objAIBackColor = ColorTranslator.FromOle(CInt(ptn(33)))
+            gTrendSetting.objDOBackColor = ColorTranslator.FromOle(CInt(ptn(34)))
+            'AI Y軸のタイトル
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            gTrendSetting.strYLeftTitle = ptn(1)
+            gTrendSetting.strYRightTitle = ptn(2)
+            'モニタアドレス、PA、STP
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            gTrendSetting.intMonitorAdr = CInt(ptn(1))
+            gTrendInfo.intMonitorPANo = CInt(ptn(3))
+            gTrendInfo.intMonitorStepNo = CInt(ptn(5))
+            '軸時間幅、軸表示開始時間(データ数は行を数える)
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            gTrendSetting.intXRangeIdx = CInt(ptn(3))
+            gTrendSetting.dteXStartDate = Date.ParseExact(ptn(5), "yyyy/MM/dd", Nothing)
+            gTrendSetting.intXStartHourIdx = CInt(ptn(6))
+            gTrendSetting.intXStartMinIdx = CInt(ptn(7))
+            '種類(AI 16、DO 7)、アドレス毎の小数点; 型式と小数点は同じアドレスの全スロットに入れる
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            For i = 0 To TREND_MAX_AIIDX
+                gTrendSetting.AISet(i).intType = CInt(ptn(i + 1))
+            Next
+            For i = 0 To TREND_MAX_DOIDX
+                gTrendSetting.DOSet(i).intType = CInt(ptn(i + TREND_MAX_AIIDX + 2))
+            Next
+            SetSlotByAddress(strTypeTag, Sub(objData, strValue) objData.strType = strValue)
+            SetSlotByAddress(ptn.Skip(TREND_MAX_AIIDX + TREND_MAX_DOIDX + 3), Sub(objData, strValue) objData.intchValDP = CInt(strValue))
+            '見出し: "番号:タイトル" 23個、有効チェック 23個
+            ptn = Split(objSR.ReadLine(), strCsvSeparator)
+            For i = 0 To TREND_MAX_AIIDX
+                gTrendSetting.AISet(i).strTitle = ptn(i + 2).Substring(ptn(i + 2).IndexOf(STR_SEPARATOR) + 1)
+                gTrendSetting.AISet(i).blnCheck = (ptn(i + 25) = "1")
+            Next
+            For i = 0 To TREND_MAX_DOIDX
+                gTrendSetting.DOSet(i).blnCheck = (ptn(i + 41) = "1")
+            Next
+            'データ行: 番号、日時、AI 16、DO 7
+            intIdx = -1
+            Do While objSR.Peek() <> -1 And intIdx < TREND_MAX_DATA
+                ptn = Split(objSR.ReadLine(), strCsvSeparator)
+                intIdx = intIdx + 1
+                gTrendInfo.dteXData(intIdx) = Date.ParseExact(ptn(1), FORMATSTRING_TIMEDATE, Nothing)
+                For i = 0 To TREND_MAX_AIIDX + TREND_MAX_DOIDX + 1
+                    Dim decValue As Decimal
+                    Select Case ptn(i + 2)
+                        Case "" : decValue = TREND_NODATA
+                        Case TREND_OVER_STR : decValue = TREND_OVER
+                        Case TREND_UNDER_STR : decValue = TREND_UNDER
+                        Case TREND_ERROR_STR : decValue = TREND_ERROR
+                        Case Else : decValue = CDec(Replace(ptn(i + 2), strDecimalSymbol, gTransToTrend.strOsDecimalSymbol))
+                    End Select
+                    If i > TREND_MAX_AIIDX Then
+                        gTrendInfo.DOData(i - TREND_MAX_AIIDX - 1).decData(intIdx) = decValue
+                    Else
+                        gTrendInfo.AIData(i).decData(intIdx) = decValue
+                    End If
+                Next
+            Loop
+            gTrendInfo.intDataIndex = intIdx
+            objSR.Close()
+            TrendData_LoadFile = 1
+        Catch ex As Exception
+            'トレンドデータファイル読込み時エラー
+            Dim msgText As String = "トレンドデータファイルを読取り時、エラーが発生しました。" & vbCrLf & ex.Message()
+            Dim msgCap As String = "読取りエラー"
+            If gTransToTrend.intOsLanguage <> SystemDef.SystemDefWrap.cSystemDef.OS_LANGUAGE.OSLanguage_Japan Then
+                msgText = "Error occurred while reading trend data file."
+                msgCap = "Read Error"
+            End If
+            MessageBox.Show(msgText, msgCap, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If objSR IsNot Nothing Then
+                objSR.Close()
+            End If
+            TrendData_LoadFile = 0
+        End Try
+    End Function
+
+    '---------------------------------------------------------------------------------------------------------------------
+    ''' <summary>
+    ''' Hands the value of each "chNN:value" tag to every AI and DO slot whose address is NN.
+    ''' </summary>
+    Private Sub SetSlotByAddress(ByVal strTag As IEnumerable(Of String), ByVal delSet As Action(Of TREND_DATA, String))
+        Dim i As Integer
+        For Each strOne As String In strTag
+            Dim intAdr As Integer = CInt(strOne.Substring(2, strOne.IndexOf(STR_SEPARATOR) - 2))
+            Dim strValue As String = strOne.Substring(strOne.IndexOf(STR_SEPARATOR) + 1)
+            For i = 0 To TREND_MAX_AIIDX
+                If gTrendSetting.AISet(i).intAdr = intAdr Then delSet(gTrendInfo.AIData(i), strValue)
+            Next
+            For i = 0 To TREND_MAX_DOIDX
+                If gTrendSetting.DOSet(i).intAdr = intAdr Then delSet(gTrendInfo.DOData(i), strValue)
+            Next
+        Next
+    End Sub
+
+    '---------------------------------------------------------------------------------------------------------------------
     Public Function GetOneRowTrendData(ByVal intIdx As Integer, ByVal intNo As Integer, _
                                        ByVal strCsvSeparator As String) As String
         Dim i As Integer
