@@ -30,7 +30,7 @@ Public Class mThreadDataSave
             Dim strSavePath As String
             strSavePath = Environment.CurrentDirectory
             ' The file is named per second under AutoSave_TestData in the current directory.
-            strSavePath = strSavePath & "\AutoSave_TestData\" & Format(Now(), "yyyyMMdd-HHmmss") & ".CSV"
+            strSavePath = IO.Path.Combine(strSavePath, "AutoSave_TestData", Format(Now(), "yyyyMMdd-HHmmss") & ".CSV")
 
             gTrendInfo.dteTrendEnd = Format(Now, "yyyy/MM/dd HH:mm:ss")
             TrendData_SaveFile(strSavePath)

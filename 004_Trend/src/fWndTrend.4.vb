@@ -723,14 +723,14 @@ Partial Public Class fWndTrend
 
 #Region "'メニューの処理"
 #Region "終了の処理"
-    Private Sub mnuEnd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnuEnd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEnd.Click
         Close()
     End Sub
 #End Region
 
 #Region "モニタ用の処理"
     'モニタオープンの処理
-    Private Sub mnuMonitorOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnRead.Click
+    Private Sub mnuMonitorOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnRead.Click, mnuMonitorOpen.Click
         Dim fResult As DialogResult
 
         dlgOpen.InitialDirectory = System.Environment.CurrentDirectory
@@ -748,8 +748,8 @@ Partial Public Class fWndTrend
 
             ' Only a result of 1 counts as a successful load.
             If mTrendMemo.TrendData_LoadFile(dlgOpen.FileName) = 1 Then
-                ' Only the part after the last backslash is kept for the title.
-                mTrendMemo.gTrendInfo.StrFileName = dlgOpen.FileName.Substring(dlgOpen.FileName.LastIndexOf("\") + 1)
+                ' Only the part after the last folder separator is kept for the title.
+                mTrendMemo.gTrendInfo.StrFileName = IO.Path.GetFileName(dlgOpen.FileName)
                 mTrendMemo.SetParamDPValue()
                 ' Order matters here: clear the old series, apply the parameters, reset the axes,
                 ' then draw.
@@ -768,7 +768,7 @@ Partial Public Class fWndTrend
 
     End Sub
     'モニタセーブの処理
-    Private Sub mnuMonitorSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnWrite.Click
+    Private Sub mnuMonitorSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnWrite.Click, mnuMonitorSave.Click
         mDataFileSaveProcess()
     End Sub
 
@@ -787,7 +787,7 @@ Partial Public Class fWndTrend
 
             mTrendMemo.TrendData_SaveFile(dlgSave.FileName)
 
-            mTrendMemo.gTrendInfo.StrFileName = dlgSave.FileName.Substring(dlgSave.FileName.LastIndexOf("\") + 1)
+            mTrendMemo.gTrendInfo.StrFileName = IO.Path.GetFileName(dlgSave.FileName)
             '開始終了のタイトルを付ける処理(リアルタイムの終了時に行う処理と同じ)
             SetTimeAxisTitle()
 

@@ -40,7 +40,7 @@ Partial Public Class fWndTrend
     ''' The dialog writes gTrendSetting directly, so the old cycle and address are captured first to
     ''' detect changes. blnClearGraph is reset so that only this dialog can request a clear.
     ''' </summary>
-    Private Sub mnuOptSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet.Click
+    Private Sub mnuOptSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet.Click, mnuOptSet.Click
         Dim fSetting As fDlgSet
         Dim oldCircle As Integer
         Dim oldMonitorAdr As Integer
@@ -187,16 +187,16 @@ Partial Public Class fWndTrend
     Private Sub btnZoomIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZoomIn.Click
         mChangeGraph(GRAPH_TYPE_IDX.ZOOMIN)
     End Sub
-    Private Sub btnRight1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRight1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRight1.Click
         mChangeGraph(GRAPH_TYPE_IDX.RIGHT1)
     End Sub
-    Private Sub btnRight2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRight2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRight2.Click
         mChangeGraph(GRAPH_TYPE_IDX.RIGHT2)
     End Sub
-    Private Sub btnright3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnright3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnright3.Click
         mChangeGraph(GRAPH_TYPE_IDX.RIGHT3)
     End Sub
-    Private Sub btnLeft1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnLeft1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLeft1.Click
         mChangeGraph(GRAPH_TYPE_IDX.LEFT1)
     End Sub
     Private Sub btnLeft2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLeft2.Click
@@ -250,7 +250,7 @@ Partial Public Class fWndTrend
     ''' <summary>
     ''' Starts monitoring when none is running, otherwise stops it.
     ''' </summary>
-    Private Sub mnuMonitorTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMonitorTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click, mnuMonitorTest.Click
         Dim intAryMoniter(0) As Integer
         Dim strMsgTitle As String
         Dim strAryCmd(0) As String
@@ -298,13 +298,34 @@ Partial Public Class fWndTrend
             End If
 
             mctrlMain.TrendMonitorAdr = gTrendSetting.intMonitorAdr
-            ' A return of 1 means the controller accepted the request. The toolbar, menu and close
-            ' box stay locked until monitoring stops.
+            ' A return of 1 means the controller accepted the request. Open, End and the close
+            ' box stay locked until monitoring stops; the toolbar and menu keep Stop reachable.
             If mctrlMain.GetTrend(gTrendSetting.intCircle * 1000, intAryMoniter, strAryCmd) = 1 Then
-                pnlToolBar.Enabled = False
-                mnuBase.Enabled = False
                 Me.ControlBox = False
                 SetFormControlEnableParam(False)
+                ' A fresh data set; the time axis follows the new data.
+                InitilizeData()
+                gTrendInfo.blnTrend = True
+                blnSaveFile = False
+                mblnGraphRateFlag = False
+                mClearChartGraph()
+                mnuMonitorTest.Text = "停止"
+                If gTransToTrend.intOsLanguage <> SystemDef.SystemDefWrap.cSystemDef.OS_LANGUAGE.Japanese Then
+                    mnuMonitorTest.Text = "Stop"
+                End If
+                btnTest.Text = mnuMonitorTest.Text
+                mTMeasureClass = New mThreadMeasure
+                mTMeasureClass.CtrlMain = mctrlMain
+                mTMeasure = New Threading.Thread(AddressOf mTMeasureClass.tMeasure)
+                mTMeasure.IsBackground = True
+                mTMeasure.Start()
+                If gTransToTrend.blnTrendAutoSave = True Then
+                    mTDataSaveClass = New mThreadDataSave
+                    mTDataSave = New Threading.Thread(AddressOf mTDataSaveClass.ThreadMethod)
+                    mTDataSave.IsBackground = True
+                    mTDataSave.Start()
+                End If
+                tmrDraw.Enabled = True
             End If
 
         Else
@@ -375,6 +396,7 @@ Partial Public Class fWndTrend
                 btnTest.Text = mnuMonitorTest.Text
                 gTrendInfo.dteTrendEnd = Format(Now, "yyyy/MM/dd HH:mm:ss")
                 SetFormControlEnableParam(True)
+                Me.ControlBox = True
                 ' The timer is stopped before the final redraw, so the last samples are drawn once
                 ' with no timer tick following.
                 tmrDraw.Enabled = False
@@ -411,6 +433,18 @@ Partial Public Class fWndTrend
         txtPA.Text = gTrendInfo.intMonitorPANo
         ChartAI.Focus()
     End Sub
+    ''' <summary>
+    ''' Keeps the type and D.P. that GetTrend read per slot (0 to 15 AI, 16 to 22 DO) for the CSV
+    ''' header. Nothing means the read failed; the values then stay as they were.
+    ''' </summary>
+    Private Sub mctrlMain_OnGetTrendInfo(ByVal udtTrendInfo() As SystemDef.SystemDefWrap.cSystemDef.TrendInfo) Handles mctrlMain.OnGetTrendInfo
+        If udtTrendInfo Is Nothing Then Exit Sub
+        For intIdx As Integer = 0 To Math.Min(udtTrendInfo.Length, 23) - 1
+            Dim objData As TREND_DATA = If(intIdx > 15, gTrendInfo.DOData(intIdx - 16), gTrendInfo.AIData(intIdx))
+            objData.strType = udtTrendInfo(intIdx).strType
+            objData.intchValDP = udtTrendInfo(intIdx).intValDP
+        Next
+    End Sub
     Private Sub mctrlMain_OnTrendError(ByVal strErrMsg As String) Handles mctrlMain.OnTrendError
         ' Only one error window exists; a new error replaces the text shown in it.
         If mfrmErrorMsg Is Nothing Then
@@ -419,7 +453,7 @@ Partial Public Class fWndTrend
         End If
         mfrmErrorMsg.ErrorMessage = strErrMsg
     End Sub
-    Private Sub ChartAI_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ChartAI_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ChartAI.MouseDown
         If My.Computer.Keyboard.AltKeyDown Or My.Computer.Keyboard.ShiftKeyDown Then
             mblnMouseDownFlag = True
         End If
@@ -428,7 +462,7 @@ Partial Public Class fWndTrend
     ''' After an Alt/Shift drag, the Y major units are recomputed and then the two charts' X ranges
     ''' are synchronised.
     ''' </summary>
-    Private Sub ChartAI_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ChartAI_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ChartAI.MouseUp
         Try
             If mblnMouseDownFlag = True Then
                 SetAIYAxisUnitMajor(mTrendMemo.YAXIS.AXISLEFT)
@@ -456,7 +490,7 @@ Partial Public Class fWndTrend
             MessageBox.Show(ex.Message, "AI Exception", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
-    Private Sub ChartAI_DrawDataSeries(ByVal sender As Object, ByVal e As C1.Win.C1Chart.DrawDataSeriesEventArgs)
+    Private Sub ChartAI_DrawDataSeries(ByVal sender As Object, ByVal e As C1.Win.C1Chart.DrawDataSeriesEventArgs) Handles ChartAI.DrawDataSeries
         ' Only the 16 channel series (0 to 15) get the configured colour; other series keep the
         ' chart's pen.
         If e.SeriesIndex > 15 Then Exit Sub
@@ -468,7 +502,7 @@ Partial Public Class fWndTrend
         e.Pen = myPen
     End Sub
 
-    Private Sub ChartDO_DrawDataSeries(ByVal sender As Object, ByVal e As C1.Win.C1Chart.DrawDataSeriesEventArgs)
+    Private Sub ChartDO_DrawDataSeries(ByVal sender As Object, ByVal e As C1.Win.C1Chart.DrawDataSeriesEventArgs) Handles ChartDO.DrawDataSeries
         ' Only the 7 DO channels (0 to 6) are recoloured.
         If e.SeriesIndex > 6 Then Exit Sub
 
@@ -478,7 +512,7 @@ Partial Public Class fWndTrend
         myPen.LineJoin = Drawing.Drawing2D.LineJoin.Bevel
         e.Pen = myPen
     End Sub
-    Private Sub ChartDO_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ChartDO_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ChartDO.MouseDown
         If My.Computer.Keyboard.AltKeyDown Or My.Computer.Keyboard.ShiftKeyDown Then
             mblnMouseDownFlag = True
         End If
@@ -486,7 +520,7 @@ Partial Public Class fWndTrend
     ''' <summary>
     ''' Same as the AI MouseUp handler with the roles swapped, but without recomputing the Y axes.
     ''' </summary>
-    Private Sub ChartDO_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ChartDO_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ChartDO.MouseUp
         Try
             If mblnMouseDownFlag = True Then
                 mblnGraphRateFlag = True

@@ -937,7 +937,7 @@ Module mTrendMemo
                 TrendPara_LoadFile = 0
                 Exit Function
             End If
-            Dim sr As StreamReader = New StreamReader(strFileName, Encoding.Default)
+            Dim sr As StreamReader = New StreamReader(strFileName, Encoding.GetEncoding(932))
             'CSVの区切り
             If sr.Peek() <> -1 Then
                 strLine = sr.ReadLine()
@@ -1265,9 +1265,9 @@ Module mTrendMemo
         Dim strCsvSeparator As String = gTransToTrend.strOSCsvSeparator
 
         Try
-            ' A name without "\" makes LastIndexOf return -1, so Substring throws and the function
+            ' A name without a folder gives an empty path, so CreateDirectory throws and the function
             ' returns 0.
-            Dim strPath As String = strFileName.Substring(0, strFileName.LastIndexOf("\"))
+            Dim strPath As String = Path.GetDirectoryName(strFileName)
             If Directory.Exists(strPath) = False Then
                 Directory.CreateDirectory(strPath)
             End If
