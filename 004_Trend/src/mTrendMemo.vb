@@ -2,7 +2,7 @@ Option Explicit On
 Imports System.IO
 Imports System.Text
 
-Module mTrendMemo
+Public Module mTrendMemo
     Public gTrendSetting As TREND_SETTINGS
     ''' <summary>
     ''' InitilizeSetting gives AISet TREND_MAX_AIIDX + 1 = 16 entries and DOSet 7; until then both
