@@ -521,6 +521,8 @@ Partial Public Class fWndTrend
             ' Clean up  
             g1.ReleaseHdc(dc1)
             g2.ReleaseHdc(dc2)
+            g1.Dispose()
+            g2.Dispose()
         Catch ex As Exception
             Me.bitmapImage = Nothing
         End Try
