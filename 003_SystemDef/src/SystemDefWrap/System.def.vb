@@ -128,6 +128,10 @@ Namespace SystemDefWrap
             IDLE
             SET_NG
             GET_NG
+            P_ST
+            SEND_STATUS_UNKNOWN
+            NORMAL = IDLE
+            N_ST = SET_NG
         End Enum
 
         ''' <summary>パラメータやイベントリミットの値の有無</summary>
@@ -235,7 +239,7 @@ Namespace SystemDefWrap
             ''' <summary>デフォルト値(コンボボックス4個分のインデックス)</summary>
             ''' <returns>デフォルトの値</returns>
             Public Shared Function Init() As ITEM_INFO
-                Dim DefItemInfo As ITEM_INFO
+                Dim DefItemInfo As New ITEM_INFO
                 DefItemInfo.EditValue.strIdx = New String(3) {}
                 DefItemInfo.CheckValue = CHECK_VALUE.Init()
                 Return DefItemInfo
