@@ -1,7 +1,18 @@
 Imports System.Windows.Forms
+Imports C1.Win.C1Chart
+Imports MainControl
 Imports SystemDef.SystemDefWrap
+Imports SystemDef.SystemDefWrap.cSystemDef
 Imports Trend
 Imports Xunit
+
+''' <summary>
+''' The trend tests share the trend module's settings and data, and the start/stop test the stand-in
+''' cable in the test host's folder: they run one at a time, after the other tests.
+''' </summary>
+<CollectionDefinition("Trend", DisableParallelization:=True)>
+Public Class TrendCollection
+End Class
 
 ''' <summary>
 ''' The trend window driven the way a user's click reaches it; modal windows it opens are answered by
@@ -9,10 +20,20 @@ Imports Xunit
 ''' </summary>
 <Collection("Trend")>
 Public Class fWndTrendTest
+    Implements IClassFixture(Of CableFixture)
+
+    Private Shared ReadOnly mudtTransToTrend As New cSystemDef.TransToTrendInfo With {.intOsLanguage = cSystemDef.OS_LANGUAGE.ENG, _
+                                                      .strVersion = "1.0", .strOsDecimalSymbol = ".", .strOSCsvSeparator = ","}
+
+    ''' <summary>Each test opens the window on the default settings (TrendPara.txt holds them).</summary>
+    Public Sub New()
+        gTransToTrend = mudtTransToTrend
+        InitilizeSetting(gTrendSetting)
+        TrendPara_SaveFile()
+    End Sub
 
     Private Shared Function Open() As fWndTrend
-        Dim frmTrend As New fWndTrend(New cSystemDef.TransToTrendInfo With {.intOsLanguage = cSystemDef.OS_LANGUAGE.ENG, _
-                                      .strVersion = "1.0", .strOsDecimalSymbol = ".", .strOSCsvSeparator = ","})
+        Dim frmTrend As New fWndTrend(mudtTransToTrend)
         frmTrend.Show()
         Application.DoEvents()
         Return frmTrend
@@ -32,6 +53,90 @@ Public Class fWndTrendTest
                                      subAnswer(frmModal)
                                  End Sub
         tmrWait.Start()
+    End Sub
+
+    ''' <summary>Pumps messages until blnDone says so (60 s at most).</summary>
+    Private Shared Sub PumpUntil(ByVal blnDone As Func(Of Boolean))
+        Dim datEnd As DateTime = DateTime.Now.AddSeconds(60)
+        Do Until blnDone() OrElse DateTime.Now > datEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ''' <summary>A real uMainControl (handle made) on the stand-in cable, port open.</summary>
+    Private Shared Function Connect() As uMainControl
+        Dim ctrlMain As New uMainControl
+        Dim hCtrl As IntPtr = ctrlMain.Handle
+        ctrlMain.ComSettings = New COM_SETTINGS With {.intPortNo = 1, .intBaudrate = 9600, .intStopBit = 2, .strParity = "N", _
+                                                      .intDataLen = 8, .intBcc = 1, .intAddr = 1, .intTimeOut = 200}
+        ctrlMain.CtrlEnabled = True
+        Assert.True(ctrlMain.CtrlEnabled)
+        Return ctrlMain
+    End Function
+
+    <Fact>
+    Public Sub StartAndStopMonitorThroughTheStandInController()
+        Dim ctrlMain As uMainControl = Connect()
+        ' The pattern and step that the stand-in then reports at the monitor address.
+        Dim blnWritten As Boolean
+        AddHandler ctrlMain.ctrlRs232c.OnWriteResponse, Sub() blnWritten = True
+        For Each strWrite As String() In New String()() {New String() {" PA", "00002"}, New String() {"STP", "00005"}}
+            blnWritten = False
+            Assert.Equal(Success, ctrlMain.ctrlRs232c.SendWriteRequest(1, strWrite(0), strWrite(1)))
+            PumpUntil(Function() blnWritten)
+        Next
+        Using frmTrend As fWndTrend = Open()
+            frmTrend.CtrlMain = ctrlMain
+            Dim btnTest As Button = Find(Of Button)(frmTrend, "btnTest")
+            AnswerNextModal(Sub(frmBox) frmBox.DialogResult = DialogResult.Yes)
+            btnTest.PerformClick()
+            Assert.True(gTrendInfo.blnTrend)
+            Assert.Equal("Stop", btnTest.Text)
+            Assert.False(Find(Of Button)(frmTrend, "btnRead").Enabled)
+
+            PumpUntil(Function() Find(Of TextBox)(frmTrend, "txtSTP").Text = "5" AndAlso gTrendInfo.intDataIndex >= 1)
+            Assert.Equal("2", Find(Of TextBox)(frmTrend, "txtPA").Text)
+            Assert.Equal("5", Find(Of TextBox)(frmTrend, "txtSTP").Text)
+            ' SV of the stand-in is 100 with no decimal place; PV1 moves toward it.
+            Assert.Equal(100D, gTrendInfo.AIData(1).decData(gTrendInfo.intDataIndex))
+            Assert.InRange(gTrendInfo.AIData(0).decData(gTrendInfo.intDataIndex), 0D, 100D)
+            Dim chtAI As C1Chart = Find(Of C1Chart)(frmTrend, "ChartAI")
+            PumpUntil(Function() chtAI.ChartGroups(0).ChartData.SeriesList(1).Y.Length > 0)
+            Assert.Equal(100.0, chtAI.ChartGroups(0).ChartData.SeriesList(1).Y(0))
+
+            AnswerNextModal(Sub(frmBox) frmBox.DialogResult = DialogResult.Yes)
+            btnTest.PerformClick()
+            Assert.False(gTrendInfo.blnTrend)
+            Assert.Equal("Start", btnTest.Text)
+            Assert.True(Find(Of Button)(frmTrend, "btnRead").Enabled)
+            Assert.Equal(0, ctrlMain.MainStatus)
+            ' Closing with data not saved asks whether to save it.
+            AnswerNextModal(Sub(frmBox) frmBox.DialogResult = DialogResult.No)
+            frmTrend.Close()
+        End Using
+        ctrlMain.CtrlEnabled = False
+        ctrlMain.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub MonitoringEndsWhenTheTypeCannotBeRead()
+        Dim ctrlMain As uMainControl = Connect()
+        Using frmTrend As fWndTrend = Open()
+            frmTrend.CtrlMain = ctrlMain
+            ' No controller answers at address 2.
+            gTrendSetting.AISet(0).intAdr = 2
+            AnswerNextModal(Sub(frmBox) frmBox.DialogResult = DialogResult.Yes)
+            Find(Of Button)(frmTrend, "btnTest").PerformClick()
+            Assert.True(gTrendInfo.blnTrend)
+
+            PumpUntil(Function() Not gTrendInfo.blnTrend)
+            Assert.Equal("Start", Find(Of Button)(frmTrend, "btnTest").Text)
+            Assert.Contains(Application.OpenForms.Cast(Of Form)(), Function(frm) TypeOf frm Is fWndErrorMsg)
+            frmTrend.Close()
+        End Using
+        ctrlMain.CtrlEnabled = False
+        ctrlMain.Dispose()
     End Sub
 
     <Fact>

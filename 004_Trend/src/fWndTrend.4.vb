@@ -702,9 +702,9 @@ Partial Public Class fWndTrend
         If blnInitialize Then
             blnInitialize = False
 
-            ' On the first tick the timer is stopped, the interval is reset to 1 s and the chart
-            ' layout is adjusted.
-            tmrDraw.Enabled = False
+            ' On the first tick the timer is stopped unless monitoring has already started, the
+            ' interval is reset to 1 s and the chart layout is adjusted.
+            tmrDraw.Enabled = mTrendMemo.gTrendInfo.blnTrend
             tmrDraw.Interval = 1000
 
             mAdjustChart()

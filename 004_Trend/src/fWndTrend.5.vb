@@ -343,66 +343,73 @@ Partial Public Class fWndTrend
             ' After a successful stop, each worker thread gets a bounded wait to finish its
             ' current cycle before Abort. ThreadCanEnd is nonzero only between cycles.
             If mctrlMain.StopTrend = 1 Then
-                If (Not mTMeasure Is Nothing) Then
-                    Dim dteStartTime As Date
-                    Dim dteWait As Date
-
-                    dteStartTime = Now()
-                    While True
-                        If (mTMeasureClass.ThreadCanEnd <> 0) Then
-                            Exit While
-                        End If
-                        dteWait = Now()
-                        ' Waits at most 3 seconds for a measurement cycle.
-                        If (dteWait.Subtract(dteStartTime).TotalSeconds >= 3) Then
-                            Exit While
-                        End If
-                    End While
-
-                    mTMeasure.Abort()
-                    mTMeasure = Nothing
-                    mTMeasureClass.CtrlMain = Nothing
-                    mTMeasureClass = Nothing
-                End If
-
-                If gTransToTrend.blnTrendAutoSave = True Then
-                    If (Not mTDataSave Is Nothing) Then
-                        Dim dteStartTime As Date
-                        Dim dteWait As Date
-
-                        dteStartTime = Now()
-                        While True
-                            If (mTDataSaveClass.ThreadCanEnd <> 0) Then
-                                Exit While
-                            End If
-                            dteWait = Now()
-                            ' Waits at most 8 seconds, allowing for a CSV save in progress.
-                            If (dteWait.Subtract(dteStartTime).TotalSeconds >= 8) Then
-                                Exit While
-                            End If
-                        End While
-
-                        mTDataSave.Abort()
-                        mTDataSave = Nothing
-                        mTDataSaveClass = Nothing
-                    End If
-                End If
-
-                gTrendInfo.blnTrend = False
-                mnuMonitorTest.Text = "開始"
-                If gTransToTrend.intOsLanguage <> SystemDef.SystemDefWrap.cSystemDef.OS_LANGUAGE.Japanese Then
-                    mnuMonitorTest.Text = "Start"
-                End If
-                btnTest.Text = mnuMonitorTest.Text
-                gTrendInfo.dteTrendEnd = Format(Now, "yyyy/MM/dd HH:mm:ss")
-                SetFormControlEnableParam(True)
-                Me.ControlBox = True
-                ' The timer is stopped before the final redraw, so the last samples are drawn once
-                ' with no timer tick following.
-                tmrDraw.Enabled = False
-                mRealTimeDrawGraph()
+                mEndMonitor()
             End If
         End If
+    End Sub
+    ''' <summary>
+    ''' Ends the window's side of monitoring: stops the worker threads, shows Start again, keeps the
+    ''' end time and draws the last samples.
+    ''' </summary>
+    Private Sub mEndMonitor()
+        If (Not mTMeasure Is Nothing) Then
+            Dim dteStartTime As Date
+            Dim dteWait As Date
+
+            dteStartTime = Now()
+            While True
+                If (mTMeasureClass.ThreadCanEnd <> 0) Then
+                    Exit While
+                End If
+                dteWait = Now()
+                ' Waits at most 3 seconds for a measurement cycle.
+                If (dteWait.Subtract(dteStartTime).TotalSeconds >= 3) Then
+                    Exit While
+                End If
+            End While
+
+            mTMeasure.Abort()
+            mTMeasure = Nothing
+            mTMeasureClass.CtrlMain = Nothing
+            mTMeasureClass = Nothing
+        End If
+
+        If gTransToTrend.blnTrendAutoSave = True Then
+            If (Not mTDataSave Is Nothing) Then
+                Dim dteStartTime As Date
+                Dim dteWait As Date
+
+                dteStartTime = Now()
+                While True
+                    If (mTDataSaveClass.ThreadCanEnd <> 0) Then
+                        Exit While
+                    End If
+                    dteWait = Now()
+                    ' Waits at most 8 seconds, allowing for a CSV save in progress.
+                    If (dteWait.Subtract(dteStartTime).TotalSeconds >= 8) Then
+                        Exit While
+                    End If
+                End While
+
+                mTDataSave.Abort()
+                mTDataSave = Nothing
+                mTDataSaveClass = Nothing
+            End If
+        End If
+
+        gTrendInfo.blnTrend = False
+        mnuMonitorTest.Text = "開始"
+        If gTransToTrend.intOsLanguage <> SystemDef.SystemDefWrap.cSystemDef.OS_LANGUAGE.Japanese Then
+            mnuMonitorTest.Text = "Start"
+        End If
+        btnTest.Text = mnuMonitorTest.Text
+        gTrendInfo.dteTrendEnd = Format(Now, "yyyy/MM/dd HH:mm:ss")
+        SetFormControlEnableParam(True)
+        Me.ControlBox = True
+        ' The timer is stopped before the final redraw, so the last samples are drawn once
+        ' with no timer tick following.
+        tmrDraw.Enabled = False
+        mRealTimeDrawGraph()
     End Sub
     Public WriteOnly Property CtrlMain() As MainControl.uMainControl
         Set(ByVal value As MainControl.uMainControl)
@@ -435,10 +442,17 @@ Partial Public Class fWndTrend
     End Sub
     ''' <summary>
     ''' Keeps the type and D.P. that GetTrend read per slot (0 to 15 AI, 16 to 22 DO) for the CSV
-    ''' header. Nothing means the read failed; the values then stay as they were.
+    ''' header. Nothing means the read failed and GetTrend gave up: monitoring ends here too.
     ''' </summary>
     Private Sub mctrlMain_OnGetTrendInfo(ByVal udtTrendInfo() As SystemDef.SystemDefWrap.cSystemDef.TrendInfo) Handles mctrlMain.OnGetTrendInfo
-        If udtTrendInfo Is Nothing Then Exit Sub
+        If udtTrendInfo Is Nothing Then
+            If gTrendInfo.blnTrend Then mEndMonitor()
+            mctrlMain_OnTrendError("トレンドの型式と小数点を読めませんでした。")
+            If gTransToTrend.intOsLanguage <> SystemDef.SystemDefWrap.cSystemDef.OS_LANGUAGE.Japanese Then
+                mctrlMain_OnTrendError("The type and D.P. for the trend could not be read.")
+            End If
+            Exit Sub
+        End If
         For intIdx As Integer = 0 To Math.Min(udtTrendInfo.Length, 23) - 1
             Dim objData As TREND_DATA = If(intIdx > 15, gTrendInfo.DOData(intIdx - 16), gTrendInfo.AIData(intIdx))
             objData.strType = udtTrendInfo(intIdx).strType
