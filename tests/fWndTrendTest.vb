@@ -69,7 +69,7 @@ Public Class fWndTrendTest
         Dim ctrlMain As New uMainControl
         Dim hCtrl As IntPtr = ctrlMain.Handle
         ctrlMain.ComSettings = New COM_SETTINGS With {.intPortNo = 1, .intBaudrate = 9600, .intStopBit = 2, .strParity = "N", _
-                                                      .intDataLen = 8, .intBcc = 1, .intAddr = 1, .intTimeOut = 200}
+                                                      .intDataLen = 8, .intBcc = 1, .intAddr = 1, .intTimeOut = 200, .intMaxRetry = 1}
         ctrlMain.CtrlEnabled = True
         Assert.True(ctrlMain.CtrlEnabled)
         Return ctrlMain
