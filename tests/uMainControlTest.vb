@@ -217,17 +217,19 @@ Public Class uMainControlTest
     <Fact>
     Public Sub TrendReadsEverySlotAndTheMonitorHistory()
         mctrlMain.TrendMonitorAdr = 1
-        Assert.Equal(Success, mctrlMain.GetTrend(200, New Integer() {1, 1, 1}, New String() {"PV1", " SV", "ZZZ"}))
+        Assert.Equal(Success, mctrlMain.GetTrend(200, New Integer() {1, 1, 1, 0}, New String() {"PV1", " SV", "ZZZ", ""}))
         WaitFor("TrendInfo")
         WaitFor("Stp:1=00001")
         Assert.Contains("Pa:1=00001", mlstEvent)
         ' One address is read once: every slot shares its type and DP.
-        Assert.Equal(3, mudtTrendInfo.Length)
-        Assert.True(mudtTrendInfo.All(Function(t) t.intAddr = 1 AndAlso t.strType = "SIM01" AndAlso t.intValDP = 0))
+        Assert.Equal(4, mudtTrendInfo.Length)
+        Assert.True(mudtTrendInfo.Take(3).All(Function(t) t.intAddr = 1 AndAlso t.strType = "SIM01" AndAlso t.intValDP = 0))
         Dim udtData() As TREND_DATA_INFO = mctrlMain.GetTrendData()
         Assert.Equal("00100", udtData(1).strData)
         ' An unknown command is marked as NAK and the trend goes on.
         Assert.Equal("1000000", udtData(2).strData)
+        ' A slot with no command is not read.
+        Assert.Equal("", udtData(3).strData)
         Assert.Contains("TrendError", mlstEvent)
         mlstEvent.Clear()
         WaitFor("Stp:1=00001")

@@ -36,6 +36,8 @@ Public Class fWndMain
     Private mintLoadFile As Integer
     ''' <summary>SEt毎の設定画面(SET_WNDの番号)</summary>
     Private mfrmSEt([Enum].GetNames(GetType(SET_WND)).Length - 1) As fWndSEtBase
+    ''' <summary>トレンド画面(同時に１つ)</summary>
+    Private mfrmTrend As Trend.fWndTrend
     ''' <summary>モニタ値の表示ラベル</summary>
     Private mlblMonitor([Enum].GetNames(GetType(MONITOR)).Length - 1) As Label
 
@@ -61,6 +63,7 @@ Public Class fWndMain
                 mnuWindow.DropDownItems.Add(New ToolStripMenuItem(strSEt, Nothing, AddressOf mnuSEt_Click) With {.Name = "mnu" & strSEt})
             End If
         Next
+        mnuWindow.DropDownItems.Add(New ToolStripMenuItem(Msg("トレンド", "Trend"), Nothing, AddressOf mnuTrend_Click) With {.Name = "mnuTrend"})
 
         'メインコントロールの設定
         mstrCommand = SendCommand()
@@ -229,6 +232,26 @@ Public Class fWndMain
         Else
             mfrmSEt(intSEtNo).Activate()
         End If
+    End Sub
+    ''' <summary>トレンド画面を開く(開いていれば前面に出す)</summary>
+    ''' <remarks>トレンドの取得は待機中にしか始まらないのでモニタは止める</remarks>
+    Private Sub mnuTrend_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If mfrmTrend IsNot Nothing AndAlso Not mfrmTrend.IsDisposed Then
+            mfrmTrend.Activate()
+            Exit Sub
+        End If
+        ctrlMain.PoolingEnabled = False
+        mnuMonitor.Checked = False
+        Dim udtTrans As TransToTrendInfo
+        udtTrans.intOsLanguage = mintOsLanguage
+        udtTrans.strVersion = My.Application.Info.Version.ToString()
+        udtTrans.strOsDecimalSymbol = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+        udtTrans.strOSCsvSeparator = System.Globalization.CultureInfo.CurrentCulture.TextInfo.ListSeparator
+        udtTrans.blnTrendAutoSave = My.Settings.TrendAutoSave
+        udtTrans.intTrendAutoSaveInterval = My.Settings.TrendAutoSaveInterval
+        mfrmTrend = New Trend.fWndTrend(udtTrans)
+        mfrmTrend.CtrlMain = ctrlMain
+        mfrmTrend.Show()
     End Sub
 #End Region
 

@@ -2665,6 +2665,7 @@ Public Class uMainControl
     Public Function StopTrend() As Integer
         If mintMainStatus = MAIN_STATE.GetTrend Then
             mintMainStatus = MAIN_STATE.Idle
+            ctrlRs232c.RetryCancel()
             Return Success
         End If
 
@@ -2755,8 +2756,9 @@ Public Class uMainControl
         Select Case mintLoopCount
             Case GET_TREND.TYPE_REQ
                 If mintCmdIdx = 0 Then mswTrend.Restart()
-                ' An address already read lends its type and DP, and the slot needs no traffic.
-                If CheckTrendAddr(mintCmdIdx) = 0 Then
+                ' An address already read lends its type and DP, and the slot needs no traffic;
+                ' neither does a slot with no command.
+                If CheckTrendAddr(mintCmdIdx) = 0 OrElse mstrTrendCmd(mintCmdIdx) = String.Empty Then
                     mintLoopCount = GET_TREND.DP_1ST_RCV
                     NextTrendInfo()
                     Exit Sub
@@ -2786,6 +2788,13 @@ Public Class uMainControl
                 NextTrendInfo()
 
             Case GET_TREND.DATA_REQ
+                ' An empty command marks a slot that is not read: it gets no data.
+                If mstrTrendCmd(mintCmdIdx) = String.Empty Then
+                    mstrReadData(mintCmdIdx) = String.Empty
+                    mintLoopCount = GET_TREND.DP_2ND_REQ
+                    DoGetTrend("", "", False)
+                    Exit Sub
+                End If
                 If ctrlRs232c.SendReadRequest(mintTrendAdr(mintCmdIdx), mstrTrendCmd(mintCmdIdx)) = Success Then
                     intStt = COM_RESULT.SEND_OK
                 Else
