@@ -1957,22 +1957,19 @@ Public Class uMainControl
 
         If blnRetry = False Then mintLoopCount += 1
 
-        ' Odd steps send one of mstrDriveSkipPro, the even step after it takes the reply.
-        Dim strStepCmd As String = String.Empty
-        If mintLoopCount >= PROG_STEP.IDX_SSV_SND AndAlso mintLoopCount <= PROG_STEP.IDX_STI_RCV Then
-            strStepCmd = mstrDriveSkipPro((mintLoopCount - 1) \ 2)
-        End If
         Select Case mintLoopCount
-            Case PROG_STEP.IDX_SSV_SND, PROG_STEP.IDX_SWA_SND, PROG_STEP.IDX_TS1_SND, PROG_STEP.IDX_TS2_SND, _
-                 PROG_STEP.IDX_TS3_SND, PROG_STEP.IDX_TS4_SND, PROG_STEP.IDX_SML_SND, PROG_STEP.IDX_STI_SND
-                If ctrlRs232c.SendReadRequest(ADDR, strStepCmd, mintPattern, mintStep) = Success Then
-                    intStt = COM_RESULT.SEND_OK
-                Else
-                    intStt = COM_RESULT.SEND_ERROR
+            Case PROG_STEP.IDX_SSV_SND To PROG_STEP.IDX_STI_RCV
+                ' Odd steps send one of mstrDriveSkipPro, the even step after it takes the reply.
+                Dim strStepCmd As String = mstrDriveSkipPro((mintLoopCount - 1) \ 2)
+                If mintLoopCount Mod 2 = 1 Then
+                    If ctrlRs232c.SendReadRequest(ADDR, strStepCmd, mintPattern, mintStep) = Success Then
+                        intStt = COM_RESULT.SEND_OK
+                    Else
+                        intStt = COM_RESULT.SEND_ERROR
+                    End If
+                    Exit Select
                 End If
 
-            Case PROG_STEP.IDX_SSV_RCV, PROG_STEP.IDX_SWA_RCV, PROG_STEP.IDX_TS1_RCV, PROG_STEP.IDX_TS2_RCV, _
-                 PROG_STEP.IDX_TS3_RCV, PROG_STEP.IDX_TS4_RCV, PROG_STEP.IDX_SML_RCV, PROG_STEP.IDX_STI_RCV
                 ' After a NAK the user chose to go on: strCmd is empty and the value stays unread.
                 If strCmd = strStepCmd & Format(mintPattern, "00") & Format(mintStep, "00") Then
                     Select Case mintLoopCount
