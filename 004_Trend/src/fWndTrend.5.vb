@@ -447,10 +447,11 @@ Partial Public Class fWndTrend
     Private Sub mctrlMain_OnGetTrendInfo(ByVal udtTrendInfo() As SystemDef.SystemDefWrap.cSystemDef.TrendInfo) Handles mctrlMain.OnGetTrendInfo
         If udtTrendInfo Is Nothing Then
             If gTrendInfo.blnTrend Then mEndMonitor()
-            mctrlMain_OnTrendError("トレンドの型式と小数点を読めませんでした。")
+            Dim strMsg As String = "トレンドの型式と小数点を読めませんでした。"
             If gTransToTrend.intOsLanguage <> SystemDef.SystemDefWrap.cSystemDef.OS_LANGUAGE.Japanese Then
-                mctrlMain_OnTrendError("The type and D.P. for the trend could not be read.")
+                strMsg = "The type and D.P. for the trend could not be read."
             End If
+            mctrlMain_OnTrendError(strMsg)
             Exit Sub
         End If
         For intIdx As Integer = 0 To Math.Min(udtTrendInfo.Length, 23) - 1
