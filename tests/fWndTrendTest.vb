@@ -55,15 +55,6 @@ Public Class fWndTrendTest
         tmrWait.Start()
     End Sub
 
-    ''' <summary>Pumps messages until blnDone says so (60 s at most).</summary>
-    Private Shared Sub PumpUntil(ByVal blnDone As Func(Of Boolean))
-        Dim datEnd As DateTime = DateTime.Now.AddSeconds(60)
-        Do Until blnDone() OrElse DateTime.Now > datEnd
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
     ''' <summary>A real uMainControl (handle made) on the stand-in cable, port open.</summary>
     Private Shared Function Connect() As uMainControl
         Dim ctrlMain As New uMainControl

@@ -35,24 +35,14 @@ Public Class uMainControlTest
     Public Sub Dispose() Implements IDisposable.Dispose
         ' A step already queued with BeginInvoke would reopen the port of a disposed control.
         mctrlMain.ExecCancel()
-        WaitUntil(Function() False, 1)
+        PumpUntil(Function() False, 1)
         mtmrAnswer.Stop()
         mctrlMain.Dispose()
     End Sub
 
-    ''' <summary>Pumps messages until the condition holds (at most intSeconds).</summary>
-    Private Function WaitUntil(ByVal fncDone As Func(Of Boolean), ByVal intSeconds As Integer) As Boolean
-        Dim datEnd As DateTime = DateTime.Now.AddSeconds(intSeconds)
-        Do Until fncDone() OrElse DateTime.Now > datEnd
-            Application.DoEvents()
-            Threading.Thread.Sleep(5)
-        Loop
-        Return fncDone()
-    End Function
-
     ''' <summary>Pumps messages until the event is reported (at most intSeconds).</summary>
     Private Sub WaitFor(ByVal strEvent As String, Optional ByVal intSeconds As Integer = 20)
-        WaitUntil(Function() mlstEvent.Contains(strEvent), intSeconds)
+        PumpUntil(Function() mlstEvent.Contains(strEvent), intSeconds)
         Assert.Contains(strEvent, mlstEvent)
     End Sub
 
@@ -143,10 +133,7 @@ Public Class uMainControlTest
         Dim del As Rs232cControl.uRs232cControl.OnReadResponseEventHandler = Sub(c, d) strBlind = d
         AddHandler mctrlMain.ctrlRs232c.OnReadResponse, del
         Assert.Equal(Success, mctrlMain.ctrlRs232c.SendReadBlindRequest(1, strCmd))
-        Dim datEnd As DateTime = DateTime.Now.AddSeconds(5)
-        Do While strBlind Is Nothing AndAlso DateTime.Now < datEnd
-            Application.DoEvents()
-        Loop
+        PumpUntil(Function() strBlind IsNot Nothing, 5)
         RemoveHandler mctrlMain.ctrlRs232c.OnReadResponse, del
         Return strBlind
     End Function
@@ -244,7 +231,7 @@ Public Class uMainControlTest
         WaitFor("Stp:1=00001")
         CableFixture.Cable("stop . controller")
         Try
-            Assert.True(WaitUntil(Function() mctrlMain.GetTrendData()(0).strData = "1000001", 20))
+            Assert.True(PumpUntil(Function() mctrlMain.GetTrendData()(0).strData = "1000001", 20))
             Assert.Contains("TrendError", mlstEvent)
             Assert.Equal(Success, mctrlMain.StopTrend())
         Finally

@@ -39,6 +39,19 @@ Public Class CableCollection
     Implements ICollectionFixture(Of CableFixture)
 End Class
 
+''' <summary>Waiting in tests whose controls raise their events from the message loop.</summary>
+Public Module mPump
+    ''' <summary>Pumps messages until fncDone holds (intSeconds at most) and returns whether it does.</summary>
+    Public Function PumpUntil(ByVal fncDone As Func(Of Boolean), Optional ByVal intSeconds As Integer = 60) As Boolean
+        Dim datEnd As DateTime = DateTime.Now.AddSeconds(intSeconds)
+        Do Until fncDone() OrElse DateTime.Now > datEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
+        Return fncDone()
+    End Function
+End Module
+
 ''' <summary>A real uRs232cControl (created, not shown) against the stand-in controller.</summary>
 <Collection("Cable")>
 Public Class uRs232cControlTest
@@ -69,11 +82,7 @@ Public Class uRs232cControlTest
 
     ''' <summary>Pumps messages until an event ends the request (5 s at most) and returns it.</summary>
     Private Function WaitEnd() As String
-        Dim datEnd As DateTime = DateTime.Now.AddSeconds(5)
-        Do While mstrEvent Is Nothing AndAlso DateTime.Now < datEnd
-            Application.DoEvents()
-            Threading.Thread.Sleep(5)
-        Loop
+        PumpUntil(Function() mstrEvent IsNot Nothing, 5)
         WaitEnd = mstrEvent
         mstrEvent = Nothing
     End Function
