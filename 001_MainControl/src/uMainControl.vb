@@ -16,10 +16,10 @@ Public Class uMainControl
 #Region "定数"
     ''' <summary>Not acknowledge対応値(正常通信)</summary>
     ''' <remarks>時刻データが取れないときに入れる</remarks>
-    Const CL_NAK As Integer = 1000000
+    Public Const CL_NAK As Integer = 1000000
     ''' <summary>Not acknowledge対応値(異常通信)</summary>
     ''' <remarks>時刻データが取れないときに入れる</remarks>
-    Const CL_UNCONNECT As Integer = 1000001
+    Public Const CL_UNCONNECT As Integer = 1000001
 
     ''' <summary>IsSendParamの命令種別(設定時)</summary>
     Const PARAM_SET As Integer = 1

@@ -4,9 +4,6 @@ Option Strict On
 Imports SystemDef.SystemDefWrap
 
 Partial Public Class mThreadMeasure
-    Private Const CL_NAK As String = "1000000"
-    Private Const CL_UNCONNECT As String = "1000001"
-
     ''' <summary>
     ''' 1周期分の読込み値(スロット0～15がAI、16～22がDO)をgTrendInfoの次の位置に取り込む。
     ''' AIは小数点無しの値を10^小数点桁数で割った値、DOは項目が選ぶ命令値のビット(0/1)。
@@ -42,9 +39,9 @@ Partial Public Class mThreadMeasure
             Select Case strValue
                 Case ""
                     objData.decData(intIdx) = TREND_NODATA
-                Case CL_NAK
+                Case CStr(MainControl.uMainControl.CL_NAK)
                     objData.decData(intIdx) = TREND_NAK
-                Case CL_UNCONNECT
+                Case CStr(MainControl.uMainControl.CL_UNCONNECT)
                     objData.decData(intIdx) = TREND_ERROR
                 Case TREND_OVER_STR
                     objData.decData(intIdx) = TREND_OVER
