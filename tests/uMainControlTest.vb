@@ -128,6 +128,17 @@ Public Class uMainControlTest
         Assert.Equal(CStr(BLND_OFF), ReadBlind("012"))
     End Sub
 
+    <Fact>
+    Public Sub SetParamFiltersGroup9ByTheCntBeingWritten()
+        ' Nothing has been read: the write of group 9 follows the CNT in the data it writes.
+        Dim cls As New cLimitParam
+        cls.ValOH1 = 500D
+        cls.SetRWBL("OH1", New CHECK_VALUE(True, BLND_OFF))
+        Assert.Equal(Success, mctrlMain.SetParam(mParamData.SendData(cls), mParamData.ExecState(cls), mParamData.BlindState(cls)))
+        WaitFor("ProgramWritten")
+        Assert.Equal(mParamData.SendData(cls)(Array.IndexOf(mParamData.SendCommand(), "OH1")), ReadBack("OH1"))
+    End Sub
+
     Private Function ReadBlind(ByVal strCmd As String) As String
         Dim strBlind As String = Nothing
         Dim del As Rs232cControl.uRs232cControl.OnReadResponseEventHandler = Sub(c, d) strBlind = d

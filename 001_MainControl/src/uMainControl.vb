@@ -1619,7 +1619,7 @@ Public Class uMainControl
                             Exit Sub
                         End If
                         If mintExecState(idx) = 1 Then
-                            If Not IsSEt09GetCommand(mstrSndCmd(idx)) Then
+                            If Not IsSEt09SetCommand(mstrSndCmd(idx)) Then
                                 mintLoopCount = 0
                                 mintCmdIdx += 1
                                 BeginInvoke(delKicker)
