@@ -167,7 +167,7 @@ Public Module mParamData
     End Sub
 
     ''' <summary>設定ファイルの読込み</summary>
-    ''' <returns>Success:読込み完了 Error_:コマンドが揃っていない</returns>
+    ''' <returns>Success:読込み完了 Error_:コマンドが揃っていない、または列の足りない行がある</returns>
     Public Function LoadParamFile(ByVal strPath As String, ByRef strData() As String, ByRef intBlind() As Integer, _
                                   ByRef intExec() As Integer, ByRef udtProgram(,) As StepInfo, _
                                   ByRef strVersion As String, ByRef strType As String) As Integer
@@ -179,34 +179,39 @@ Public Module mParamData
         ReDim intExec(strCmd.Length - 1)
         Dim intFound As Integer = 0
 
-        For Each strLine As String In File.ReadAllLines(strPath, Encoding.UTF8)
-            Dim strItem() As String = strLine.Split(CSV_SEPARATOR.ToCharArray())
-            Dim intIdx As Integer = Array.IndexOf(strCmd, strItem(0))
-            If strItem(0) = "VER" Then
-                strVersion = strItem(1)
-            ElseIf strItem(0) = "TTM" Then
-                strType = strItem(1)
-            ElseIf strItem(0) = "PRG" Then
-                lstStep.Add(strItem)
-                intPatMax = Math.Max(intPatMax, CInt(strItem(1)))
-                intStpMax = Math.Max(intStpMax, CInt(strItem(2)))
-            ElseIf intIdx >= 0 Then
-                strData(intIdx) = strItem(1)
-                intBlind(intIdx) = CInt(strItem(2))
-                intExec(intIdx) = CInt(strItem(3))
-                intFound += 1
-            End If
-        Next
-
-        udtProgram = Nothing
-        If lstStep.Count > 0 Then
-            ReDim udtProgram(intPatMax - 1, intStpMax - 1)
-            For Each strItem As String() In lstStep
-                Dim strValue(strItem.Length - 4) As String
-                Array.Copy(strItem, 3, strValue, 0, strValue.Length)
-                udtProgram(CInt(strItem(1)) - 1, CInt(strItem(2)) - 1) = StepInfoOf(strValue)
+        Try
+            For Each strLine As String In File.ReadAllLines(strPath, Encoding.UTF8)
+                Dim strItem() As String = strLine.Split(CSV_SEPARATOR.ToCharArray())
+                Dim intIdx As Integer = Array.IndexOf(strCmd, strItem(0))
+                If strItem(0) = "VER" Then
+                    strVersion = strItem(1)
+                ElseIf strItem(0) = "TTM" Then
+                    strType = strItem(1)
+                ElseIf strItem(0) = "PRG" Then
+                    lstStep.Add(strItem)
+                    intPatMax = Math.Max(intPatMax, CInt(strItem(1)))
+                    intStpMax = Math.Max(intStpMax, CInt(strItem(2)))
+                ElseIf intIdx >= 0 Then
+                    strData(intIdx) = strItem(1)
+                    intBlind(intIdx) = CInt(strItem(2))
+                    intExec(intIdx) = CInt(strItem(3))
+                    intFound += 1
+                End If
             Next
-        End If
+
+            udtProgram = Nothing
+            If lstStep.Count > 0 Then
+                ReDim udtProgram(intPatMax - 1, intStpMax - 1)
+                For Each strItem As String() In lstStep
+                    Dim strValue(strItem.Length - 4) As String
+                    Array.Copy(strItem, 3, strValue, 0, strValue.Length)
+                    udtProgram(CInt(strItem(1)) - 1, CInt(strItem(2)) - 1) = StepInfoOf(strValue)
+                Next
+            End If
+        Catch ex As IndexOutOfRangeException
+            '列の足りない行がある
+            Return Error_
+        End Try
 
         If intFound < strCmd.Length Then
             Return Error_
