@@ -33,6 +33,8 @@ Partial Class fWndMain
         Me.mnuExec = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuAtStart = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuAtStop = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuAtManualStart = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuAtManualStop = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuBackup = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuInitialize = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuReadType = New System.Windows.Forms.ToolStripMenuItem()
@@ -78,10 +80,12 @@ Partial Class fWndMain
         '
         'mnuExec
         '
-        Me.mnuExec.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuAtStart, Me.mnuAtStop, Me.mnuBackup, Me.mnuInitialize, Me.mnuReadType})
+        Me.mnuExec.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuAtStart, Me.mnuAtStop, Me.mnuAtManualStart, Me.mnuAtManualStop, Me.mnuBackup, Me.mnuInitialize, Me.mnuReadType})
         Me.mnuExec.Name = "mnuExec"
         Me.mnuAtStart.Name = "mnuAtStart"
         Me.mnuAtStop.Name = "mnuAtStop"
+        Me.mnuAtManualStart.Name = "mnuAtManualStart"
+        Me.mnuAtManualStop.Name = "mnuAtManualStop"
         Me.mnuBackup.Name = "mnuBackup"
         Me.mnuInitialize.Name = "mnuInitialize"
         Me.mnuReadType.Name = "mnuReadType"
@@ -158,6 +162,8 @@ Partial Class fWndMain
     Friend WithEvents mnuExec As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuAtStart As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuAtStop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAtManualStart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAtManualStop As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuBackup As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuInitialize As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuReadType As System.Windows.Forms.ToolStripMenuItem

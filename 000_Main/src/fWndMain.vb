@@ -52,18 +52,23 @@ Public Class fWndMain
 
         'モニタ値の表示欄
         For Each intItem As MONITOR In [Enum].GetValues(GetType(MONITOR))
-            mlblMonitor(intItem) = New Label With {.AutoSize = True, .Text = "-"}
-            tlpMonitor.Controls.Add(New Label With {.AutoSize = True, .Text = intItem.ToString()})
+            Dim lblName As New Label
+            lblName.AutoSize = True
+            lblName.Text = intItem.ToString()
+            mlblMonitor(intItem) = New Label
+            mlblMonitor(intItem).AutoSize = True
+            mlblMonitor(intItem).Text = "-"
+            tlpMonitor.Controls.Add(lblName)
             tlpMonitor.Controls.Add(mlblMonitor(intItem))
         Next
 
         'SEt毎の設定画面
         For Each strSEt As String In [Enum].GetNames(GetType(SET_WND))
             If strSEt <> SET_WND.SEt00.ToString() Then
-                mnuWindow.DropDownItems.Add(New ToolStripMenuItem(strSEt, Nothing, AddressOf mnuSEt_Click) With {.Name = "mnu" & strSEt})
+                mnuWindow.DropDownItems.Add(strSEt, Nothing, AddressOf mnuSEt_Click).Name = "mnu" & strSEt
             End If
         Next
-        mnuWindow.DropDownItems.Add(New ToolStripMenuItem(Msg("トレンド", "Trend"), Nothing, AddressOf mnuTrend_Click) With {.Name = "mnuTrend"})
+        mnuWindow.DropDownItems.Add(Msg("トレンド", "Trend"), Nothing, AddressOf mnuTrend_Click).Name = "mnuTrend"
 
         'メインコントロールの設定
         mstrCommand = SendCommand()
@@ -118,6 +123,8 @@ Public Class fWndMain
         mnuExec.Text = Msg("実行(&E)", "&Execute")
         mnuAtStart.Text = Msg("オートチューニング開始", "Start auto-tuning")
         mnuAtStop.Text = Msg("オートチューニング停止", "Stop auto-tuning")
+        mnuAtManualStart.Text = Msg("オートチューニング手動開始", "Start manual auto-tuning")
+        mnuAtManualStop.Text = Msg("オートチューニング手動停止", "Stop manual auto-tuning")
         mnuBackup.Text = Msg("バックアップ", "Backup")
         mnuInitialize.Text = Msg("初期化", "Initialize")
         mnuReadType.Text = Msg("型式読込み", "Read type")
@@ -180,6 +187,16 @@ Public Class fWndMain
         ShowStarted(mnuAtStop.Text, ctrlMain.ExecAtCommand(uMainControl.AP_OFF))
     End Sub
 
+    ''' <summary>手動実行開始(2)：ATRを確かめてからAPnに書込む</summary>
+    Private Sub mnuAtManualStart_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAtManualStart.Click
+        ShowStarted(mnuAtManualStart.Text, ctrlMain.ExecAtCommand(2, uMainControl.AP_ON))
+    End Sub
+
+    ''' <summary>停止(停止するAPの番号はATRから)</summary>
+    Private Sub mnuAtManualStop_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAtManualStop.Click
+        ShowStarted(mnuAtManualStop.Text, ctrlMain.ExecAtCommand(2, uMainControl.AP_OFF))
+    End Sub
+
     Private Sub mnuBackup_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuBackup.Click
         ShowStarted(mnuBackup.Text, ctrlMain.ExecBackup())
     End Sub
@@ -200,8 +217,12 @@ Public Class fWndMain
 
     Private Sub mnuFileSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFileSave.Click
         If dlgSave.ShowDialog(Me) = DialogResult.OK Then
-            SaveParamFile(dlgSave.FileName, mclsLimitParam, mudtProgram, mstrVersion, mstrType)
-            tslStatus.Text = Msg("保存しました：", "Saved: ") & dlgSave.FileName
+            Try
+                SaveParamFile(dlgSave.FileName, mclsLimitParam, mudtProgram, mstrVersion, mstrType)
+                tslStatus.Text = Msg("保存しました：", "Saved: ") & dlgSave.FileName
+            Catch ex As Exception
+                tslStatus.Text = Msg("保存できません：", "Not saved: ") & dlgSave.FileName & " (" & ex.Message & ")"
+            End Try
         End If
     End Sub
 
@@ -234,13 +255,15 @@ Public Class fWndMain
         End If
     End Sub
     ''' <summary>トレンド画面を開く(開いていれば前面に出す)</summary>
-    ''' <remarks>トレンドの取得は待機中にしか始まらないのでモニタは止める</remarks>
+    ''' <remarks>トレンドの取得は待機中にしか始まらないのでモニタ中ならモニタは止める</remarks>
     Private Sub mnuTrend_Click(ByVal sender As Object, ByVal e As EventArgs)
         If mfrmTrend IsNot Nothing AndAlso Not mfrmTrend.IsDisposed Then
             mfrmTrend.Activate()
             Exit Sub
         End If
-        ctrlMain.PoolingEnabled = False
+        If ctrlMain.PoolingEnabled Then
+            ctrlMain.PoolingEnabled = False
+        End If
         mnuMonitor.Checked = False
         Dim udtTrans As TransToTrendInfo
         udtTrans.intOsLanguage = mintOsLanguage

@@ -44,7 +44,7 @@ Public Class uRs232cControl
     ''' <summary>シリアルポート(閉じている時はNothing)</summary>
     Private mobjPort As SerialPort
     ''' <summary>受信ポーリング用タイマー</summary>
-    Private WithEvents tmrReceive As New System.Windows.Forms.Timer With {.Interval = 10}
+    Private WithEvents tmrReceive As New System.Windows.Forms.Timer
     ''' <summary>応答タイムアウト用タイマー</summary>
     Private WithEvents tmrTimeOut As New System.Windows.Forms.Timer
     ''' <summary>受信途中の文字列</summary>
@@ -74,6 +74,7 @@ Public Class uRs232cControl
                                               CType("NOE".IndexOf(mudtComSettings.strParity), Parity), _
                                               mudtComSettings.intDataLen, CType(mudtComSettings.intStopBit, StopBits))
                     mobjPort.Open()
+                    tmrReceive.Interval = 10
                     tmrReceive.Start()
                 Catch ex As Exception
                     mobjPort = Nothing
