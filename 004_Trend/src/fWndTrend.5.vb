@@ -243,8 +243,8 @@ Partial Public Class fWndTrend
             Exit Sub
         End If
         Clipboard.Clear()
+        ' Not disposed: Mono's clipboard keeps the bitmap and converts it only when another program asks.
         Clipboard.SetImage(bitmapImage)
-        bitmapImage.Dispose()
     End Sub
 
     ''' <summary>
