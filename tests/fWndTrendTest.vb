@@ -44,7 +44,7 @@ Public Class fWndTrendTest
     End Function
 
     ''' <summary>Runs subAnswer on the next modal window (dialog or message box) once it is up.</summary>
-    Private Shared Sub AnswerNextModal(ByVal subAnswer As Action(Of Form))
+    Friend Shared Sub AnswerNextModal(ByVal subAnswer As Action(Of Form))
         Dim tmrWait As New Timer With {.Interval = 50}
         AddHandler tmrWait.Tick, Sub()
                                      Dim frmModal As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(frm) frm.Modal AndAlso frm.Visible)

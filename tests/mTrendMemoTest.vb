@@ -111,4 +111,21 @@ Public Class mTrendMemoTest
         Assert.Equal(TREND_ERROR, gTrendInfo.AIData(0).decData(3))
         Directory.Delete(Path.GetDirectoryName(strFile), True)
     End Sub
+
+    <Fact>
+    Public Sub AFailedLoadKeepsTheDataAndSettings()
+        Dim udtData(22) As cSystemDef.TREND_DATA_INFO
+        udtData(0) = Reading("0200", 1)
+        Call New mThreadMeasure().OnTrendComplete(udtData)
+        ' Not a trend file: it breaks off in the AI settings, after the first channel's address.
+        Dim strFile As String = Path.GetTempFileName()
+        File.WriteAllLines(strFile, New String() {"x,", "y.", "Start,2024/01/01 00:00:00", "End,2024/01/01 00:00:00", "AI,5,1"})
+        fWndTrendTest.AnswerNextModal(Sub(frmBox) frmBox.Close())
+        Assert.Equal(0, TrendData_LoadFile(strFile))
+
+        Assert.Equal(TREND_ADRMIN, gTrendSetting.AISet(0).intAdr)
+        Assert.Equal(0, gTrendInfo.intDataIndex)
+        Assert.Equal(20D, gTrendInfo.AIData(0).decData(0))
+        File.Delete(strFile)
+    End Sub
 End Class

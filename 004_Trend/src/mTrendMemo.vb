@@ -1542,10 +1542,14 @@ Public Module mTrendMemo
         Dim strTypeTag As String()
         Dim i As Integer
         Dim intIdx As Integer
+        Dim objOldInfo As TREND_INFO = gTrendInfo
+        Dim udtOldSetting As TREND_SETTINGS = gTrendSetting
 
         Try
             objSR = New StreamReader(strFileName, Encoding.GetEncoding(932))
             InitilizeData()
+            gTrendSetting.AISet = CType(gTrendSetting.AISet.Clone(), TREND_GRAPH())
+            gTrendSetting.DOSet = CType(gTrendSetting.DOSet.Clone(), TREND_GRAPH())
             'CSVの区切り、小数点の記号: 行の最後の1文字
             strLine = objSR.ReadLine()
             strCsvSeparator = strLine.Substring(strLine.Length - 1)
@@ -1645,7 +1649,9 @@ Public Module mTrendMemo
             objSR.Close()
             TrendData_LoadFile = 1
         Catch ex As Exception
-            'トレンドデータファイル読込み時エラー
+            'トレンドデータファイル読込み時エラー: 読込み前のデータと設定に戻す
+            gTrendInfo = objOldInfo
+            gTrendSetting = udtOldSetting
             Dim msgText As String = "トレンドデータファイルを読取り時、エラーが発生しました。" & vbCrLf & ex.Message()
             Dim msgCap As String = "読取りエラー"
             If gTransToTrend.intOsLanguage <> SystemDef.SystemDefWrap.cSystemDef.OS_LANGUAGE.OSLanguage_Japan Then
