@@ -92,15 +92,17 @@ Public Class fDlgSet
         AddLabel(Txt("下限", "Min"), DO_LEFT + 160, intY + 4)
         AddLabel(Txt("上限", "Max"), DO_LEFT + 236, intY + 4)
         AddLabel(Txt("タイトル", "Title"), DO_LEFT + 312, intY + 4)
+        'Y軸(YAXIS: 0 左、1 右)ごとの見出し・下限・上限・タイトル
+        Dim strAxis As String() = {Txt("左軸", "Left axis"), Txt("右軸", "Right axis")}
+        Dim decYMin As Decimal() = {gTrendSetting.dblYLeftMin, gTrendSetting.dblYRightMin}
+        Dim decYMax As Decimal() = {gTrendSetting.dblYLeftMax, gTrendSetting.dblYRightMax}
+        Dim strYTitle As String() = {gTrendSetting.strYLeftTitle, gTrendSetting.strYRightTitle}
         For intIdx = 0 To 1
             intY += ROW_HEIGHT
-            AddLabel(If(intIdx = YAXIS.AXISLEFT, Txt("左軸", "Left axis"), Txt("右軸", "Right axis")), DO_LEFT, intY + 4)
-            mnumYMin(intIdx) = AddNumber("numYMin" & intIdx, DO_LEFT + 160, intY, 72, TREND_AXISMIN, TREND_AXISMAX, 1, _
-                                         If(intIdx = YAXIS.AXISLEFT, gTrendSetting.dblYLeftMin, gTrendSetting.dblYRightMin))
-            mnumYMax(intIdx) = AddNumber("numYMax" & intIdx, DO_LEFT + 236, intY, 72, TREND_AXISMIN, TREND_AXISMAX, 1, _
-                                         If(intIdx = YAXIS.AXISLEFT, gTrendSetting.dblYLeftMax, gTrendSetting.dblYRightMax))
-            mtxtYTitle(intIdx) = AddText("txtYTitle" & intIdx, DO_LEFT + 312, intY, 88, TREND_MAX_AXISTITLE, _
-                                         If(intIdx = YAXIS.AXISLEFT, gTrendSetting.strYLeftTitle, gTrendSetting.strYRightTitle))
+            AddLabel(strAxis(intIdx), DO_LEFT, intY + 4)
+            mnumYMin(intIdx) = AddNumber("numYMin" & intIdx, DO_LEFT + 160, intY, 72, TREND_AXISMIN, TREND_AXISMAX, 1, decYMin(intIdx))
+            mnumYMax(intIdx) = AddNumber("numYMax" & intIdx, DO_LEFT + 236, intY, 72, TREND_AXISMIN, TREND_AXISMAX, 1, decYMax(intIdx))
+            mtxtYTitle(intIdx) = AddText("txtYTitle" & intIdx, DO_LEFT + 312, intY, 88, TREND_MAX_AXISTITLE, strYTitle(intIdx))
         Next
         intY += ROW_HEIGHT
         AddLabel(Txt("背景色 AI", "Back color AI"), DO_LEFT, intY + 4)
@@ -193,14 +195,23 @@ Public Class fDlgSet
     End Function
 
     Private Sub AddLabel(ByVal strText As String, ByVal intX As Integer, ByVal intY As Integer)
-        Controls.Add(New Label With {.Text = strText, .Location = New Point(intX, intY), .AutoSize = True})
+        Dim lblText As New Label
+        lblText.Text = strText
+        lblText.Location = New Point(intX, intY)
+        lblText.AutoSize = True
+        Controls.Add(lblText)
     End Sub
 
     ''' <summary>数値の欄(範囲外の値は範囲に収める)</summary>
     Private Function AddNumber(ByVal strName As String, ByVal intX As Integer, ByVal intY As Integer, ByVal intWidth As Integer, _
                                ByVal decMin As Decimal, ByVal decMax As Decimal, ByVal intDecimal As Integer, ByVal decValue As Decimal) As NumericUpDown
-        Dim numValue As New NumericUpDown With {.Name = strName, .Location = New Point(intX, intY), .Width = intWidth, _
-                                                .Minimum = decMin, .Maximum = decMax, .DecimalPlaces = intDecimal}
+        Dim numValue As New NumericUpDown
+        numValue.Name = strName
+        numValue.Location = New Point(intX, intY)
+        numValue.Width = intWidth
+        numValue.Minimum = decMin
+        numValue.Maximum = decMax
+        numValue.DecimalPlaces = intDecimal
         numValue.Value = Math.Max(decMin, Math.Min(decMax, decValue))
         Controls.Add(numValue)
         Return numValue
@@ -208,8 +219,11 @@ Public Class fDlgSet
 
     Private Function AddCombo(ByVal strName As String, ByVal intX As Integer, ByVal intY As Integer, ByVal intWidth As Integer, _
                               ByVal strItem As String(), ByVal intSelIdx As Integer) As ComboBox
-        Dim cboItem As New ComboBox With {.Name = strName, .Location = New Point(intX, intY), .Width = intWidth, _
-                                          .DropDownStyle = ComboBoxStyle.DropDownList}
+        Dim cboItem As New ComboBox
+        cboItem.Name = strName
+        cboItem.Location = New Point(intX, intY)
+        cboItem.Width = intWidth
+        cboItem.DropDownStyle = ComboBoxStyle.DropDownList
         cboItem.Items.AddRange(strItem)
         cboItem.SelectedIndex = intSelIdx
         Controls.Add(cboItem)
@@ -218,23 +232,34 @@ Public Class fDlgSet
 
     Private Function AddText(ByVal strName As String, ByVal intX As Integer, ByVal intY As Integer, ByVal intWidth As Integer, _
                              ByVal intMaxLength As Integer, ByVal strText As String) As TextBox
-        Dim txtValue As New TextBox With {.Name = strName, .Location = New Point(intX, intY), .Width = intWidth, _
-                                          .MaxLength = intMaxLength, .Text = strText}
+        Dim txtValue As New TextBox
+        txtValue.Name = strName
+        txtValue.Location = New Point(intX, intY)
+        txtValue.Width = intWidth
+        txtValue.MaxLength = intMaxLength
+        txtValue.Text = strText
         Controls.Add(txtValue)
         Return txtValue
     End Function
 
     Private Function AddColor(ByVal strName As String, ByVal intX As Integer, ByVal intY As Integer, ByVal objColor As Color) As Button
-        Dim btnColor As New Button With {.Name = strName, .Location = New Point(intX, intY), .Size = New Size(40, 22), _
-                                         .FlatStyle = FlatStyle.Flat, .BackColor = objColor}
+        Dim btnColor As New Button
+        btnColor.Name = strName
+        btnColor.Location = New Point(intX, intY)
+        btnColor.Size = New Size(40, 22)
+        btnColor.FlatStyle = FlatStyle.Flat
+        btnColor.BackColor = objColor
         AddHandler btnColor.Click, AddressOf mbtnColor_Click
         Controls.Add(btnColor)
         Return btnColor
     End Function
 
     Private Function AddButton(ByVal strName As String, ByVal strText As String, ByVal intX As Integer) As Button
-        Dim btnWork As New Button With {.Name = strName, .Text = strText, .Location = New Point(intX, ClientSize.Height - 34), _
-                                        .Size = New Size(84, 26)}
+        Dim btnWork As New Button
+        btnWork.Name = strName
+        btnWork.Text = strText
+        btnWork.Location = New Point(intX, ClientSize.Height - 34)
+        btnWork.Size = New Size(84, 26)
         Controls.Add(btnWork)
         Return btnWork
     End Function

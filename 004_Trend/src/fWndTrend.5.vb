@@ -455,7 +455,8 @@ Partial Public Class fWndTrend
             Exit Sub
         End If
         For intIdx As Integer = 0 To Math.Min(udtTrendInfo.Length, 23) - 1
-            Dim objData As TREND_DATA = If(intIdx > 15, gTrendInfo.DOData(intIdx - 16), gTrendInfo.AIData(intIdx))
+            Dim objData As TREND_DATA
+            If intIdx > 15 Then objData = gTrendInfo.DOData(intIdx - 16) Else objData = gTrendInfo.AIData(intIdx)
             objData.strType = udtTrendInfo(intIdx).strType
             objData.intchValDP = udtTrendInfo(intIdx).intValDP
         Next

@@ -16,7 +16,11 @@ Partial Public Class mThreadMeasure
         Dim intSelIdx As Integer
         Dim objData As TREND_DATA
 
-        If udtData Is Nothing OrElse udtData.All(Function(udt) udt.strData Is Nothing) Then Exit Sub
+        If udtData Is Nothing Then Exit Sub
+        For intSlot = 0 To udtData.Length - 1
+            If udtData(intSlot).strData IsNot Nothing Then Exit For
+        Next
+        If intSlot = udtData.Length Then Exit Sub
 
         intIdx = gTrendInfo.intDataIndex + 1
         If intIdx > TREND_MAX_DATA Then

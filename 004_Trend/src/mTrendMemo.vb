@@ -1558,7 +1558,7 @@ Public Module mTrendMemo
             '収集開始時刻とアドレス毎の型式、収集終了時刻
             ptn = Split(objSR.ReadLine(), strCsvSeparator)
             gTrendInfo.dteTrendStart = Date.ParseExact(ptn(1), FORMATSTRING_TIMEDATE, Nothing)
-            strTypeTag = ptn.Skip(3).ToArray()
+            strTypeTag = ptn
             ptn = Split(objSR.ReadLine(), strCsvSeparator)
             gTrendInfo.dteTrendEnd = Date.ParseExact(ptn(1), FORMATSTRING_TIMEDATE, Nothing)
             '設定ＡＩ(アドレス、項目、軸)、設定ＤＯ(アドレス、項目、タイトル)
@@ -1612,8 +1612,8 @@ Public Module mTrendMemo
             For i = 0 To TREND_MAX_DOIDX
                 gTrendSetting.DOSet(i).intType = CInt(ptn(i + TREND_MAX_AIIDX + 2))
             Next
-            SetSlotByAddress(strTypeTag, Sub(objData, strValue) objData.strType = strValue)
-            SetSlotByAddress(ptn.Skip(TREND_MAX_AIIDX + TREND_MAX_DOIDX + 3), Sub(objData, strValue) objData.intchValDP = CInt(strValue))
+            SetSlotByAddress(strTypeTag, 3, False)
+            SetSlotByAddress(ptn, TREND_MAX_AIIDX + TREND_MAX_DOIDX + 3, True)
             '見出し: "番号:タイトル" 23個、有効チェック 23個
             ptn = Split(objSR.ReadLine(), strCsvSeparator)
             For i = 0 To TREND_MAX_AIIDX
@@ -1668,18 +1668,22 @@ Public Module mTrendMemo
 
     '---------------------------------------------------------------------------------------------------------------------
     ''' <summary>
-    ''' Hands the value of each "chNN:value" tag to every AI and DO slot whose address is NN.
+    ''' Hands the value of each "chNN:value" tag from strTag(intFirst) on to every AI and DO slot whose
+    ''' address is NN: as its D.P. (intchValDP) when blnDP, else as its type (strType).
     ''' </summary>
-    Private Sub SetSlotByAddress(ByVal strTag As IEnumerable(Of String), ByVal delSet As Action(Of TREND_DATA, String))
+    Private Sub SetSlotByAddress(ByVal strTag As String(), ByVal intFirst As Integer, ByVal blnDP As Boolean)
         Dim i As Integer
-        For Each strOne As String In strTag
+        For intTag As Integer = intFirst To strTag.Length - 1
+            Dim strOne As String = strTag(intTag)
             Dim intAdr As Integer = CInt(strOne.Substring(2, strOne.IndexOf(STR_SEPARATOR) - 2))
             Dim strValue As String = strOne.Substring(strOne.IndexOf(STR_SEPARATOR) + 1)
             For i = 0 To TREND_MAX_AIIDX
-                If gTrendSetting.AISet(i).intAdr = intAdr Then delSet(gTrendInfo.AIData(i), strValue)
+                If gTrendSetting.AISet(i).intAdr = intAdr And blnDP Then gTrendInfo.AIData(i).intchValDP = CInt(strValue)
+                If gTrendSetting.AISet(i).intAdr = intAdr And Not blnDP Then gTrendInfo.AIData(i).strType = strValue
             Next
             For i = 0 To TREND_MAX_DOIDX
-                If gTrendSetting.DOSet(i).intAdr = intAdr Then delSet(gTrendInfo.DOData(i), strValue)
+                If gTrendSetting.DOSet(i).intAdr = intAdr And blnDP Then gTrendInfo.DOData(i).intchValDP = CInt(strValue)
+                If gTrendSetting.DOSet(i).intAdr = intAdr And Not blnDP Then gTrendInfo.DOData(i).strType = strValue
             Next
         Next
     End Sub
