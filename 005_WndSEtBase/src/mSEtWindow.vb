@@ -26,8 +26,9 @@ Public Module mSEtWindow
                                     ByVal intOsLanguage As cSystemDef.OS_LANGUAGE) As fWndSEtBase
         Dim strFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ITEM_FILE_NAME)
         Dim lstRow As New List(Of String())
-        For Each strLine As String In File.ReadAllLines(strFile, Encoding.UTF8).Skip(1)
-            Dim strCol() As String = strLine.Split(","c)
+        Dim strLine() As String = File.ReadAllLines(strFile, Encoding.UTF8)
+        For j As Integer = 1 To strLine.Length - 1      '1行目は見出し
+            Dim strCol() As String = strLine(j).Split(","c)
             If strCol(0) = CStr(intSEtNo) Then lstRow.Add(strCol)
         Next
 
