@@ -8,6 +8,7 @@ Imports Xunit
 ''' fWndSEtBase opened through CreateSEtWindow on a real cLimitParam, driven the way a user's
 ''' action reaches it. Needs a display (xvfb-run).
 ''' </summary>
+<Collection("Cable")>
 Public Class fWndSEtBaseTest
 
     ''' <summary>Opens and shows the window of group intSEtNo (showing loads the values).</summary>
@@ -146,6 +147,25 @@ Public Class fWndSEtBaseTest
                 Assert.Equal(CType(intSEtNo, cSystemDef.SET_WND).ToString, frmSEt.Text)
             End Using
         Next
+    End Sub
+
+    <Fact>
+    Public Sub AChangeInOneWindowShowsInTheOtherOpenWindows()
+        Using frmMain As New TempController.fWndMain
+            frmMain.Show()
+            Dim mnuWindow As ToolStripMenuItem = CType(frmMain.MainMenuStrip.Items("mnuWindow"), ToolStripMenuItem)
+            mnuWindow.DropDownItems("mnuSEt10").PerformClick()
+            mnuWindow.DropDownItems("mnuSEt04").PerformClick()
+            Dim frmSEt10 As fWndSEtBase = CType(frmMain.OwnedForms(0), fWndSEtBase)
+            Dim ctrlSLH As uEditIfControl = Editor(CType(frmMain.OwnedForms(1), fWndSEtBase), "SLH")
+            Dim ctrlINP As uEditIfControl = Editor(frmSEt10, "INP")
+            ctrlINP.IsComboSelectedIndex(0) = Array.IndexOf(ctrlINP.ComboValue(0), "15:15")
+            Editor(frmSEt10, " DP").IsComboSelectedIndex(0) = 1
+            Application.DoEvents()
+            ' SLH 1200 at input 15 is rescaled to 120.0 by the decimal point.
+            Assert.Equal(120D, ctrlSLH.IsNumericValue)
+            Assert.Equal(1, ctrlSLH.NumericInfo.DecimalPlaces)
+        End Using
     End Sub
 
     Private Shared Function Row05(ByVal intRow As Integer) As String()

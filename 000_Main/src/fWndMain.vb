@@ -228,6 +228,8 @@ Public Class fWndMain
         Dim intSEtNo As Integer = CType([Enum].Parse(GetType(SET_WND), CType(sender, ToolStripMenuItem).Text), Integer)
         If mfrmSEt(intSEtNo) Is Nothing OrElse mfrmSEt(intSEtNo).IsDisposed Then
             mfrmSEt(intSEtNo) = mSEtWindow.CreateSEtWindow(intSEtNo, mclsLimitParam, mintOsLanguage)
+            AddHandler mfrmSEt(intSEtNo).OnComboSelectedIndexChanged, AddressOf frmSEt_OnComboSelectedIndexChanged
+            AddHandler mfrmSEt(intSEtNo).OnNumericValueChanged, AddressOf frmSEt_OnNumericValueChanged
             mfrmSEt(intSEtNo).Show(Me)
         Else
             mfrmSEt(intSEtNo).Activate()
@@ -317,12 +319,7 @@ Public Class fWndMain
     Private Sub ctrlMain_OnParamReceivedComplete(ByVal strData() As String, ByVal intBlind() As Integer, ByVal intExec() As Integer) Handles ctrlMain.OnParamReceivedComplete
         ShowStatus(Msg("設定値を読込みました。", "Settings read."), Msg("読込んだ設定値を反映できません。", "The settings read cannot be applied."), _
                    mclsLimitParam.SetParam(mstrCommand, strData, intBlind, intExec, mintLoadFile) = cLimitParam.ParamReturn.RET_NORMAL)
-        '開いている設定画面に反映
-        For Each frmSEt As fWndSEtBase In mfrmSEt
-            If frmSEt IsNot Nothing AndAlso Not frmSEt.IsDisposed Then
-                frmSEt.RefleshValue()
-            End If
-        Next
+        RefleshSEtWindow()
     End Sub
 
     Private Sub ctrlMain_OnReadTypeComplete(ByVal strVersion As String, ByVal strType As String) Handles ctrlMain.OnReadTypeComplete
@@ -374,6 +371,27 @@ Public Class fWndMain
 
     Private Sub ctrlMain_OnInitializeComplete() Handles ctrlMain.OnInitializeComplete
         tslStatus.Text = Msg("初期化が完了しました。", "Initialization completed.")
+    End Sub
+#End Region
+
+#Region "設定画面のイベント"
+    ''' <summary>開いている設定画面に設定値を反映する</summary>
+    Private Sub RefleshSEtWindow()
+        For Each frmSEt As fWndSEtBase In mfrmSEt
+            If frmSEt IsNot Nothing AndAlso Not frmSEt.IsDisposed Then
+                frmSEt.RefleshValue()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>選択の変更で他の項目の値・範囲が変わるので、開いている設定画面に反映する</summary>
+    Private Sub frmSEt_OnComboSelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs, ByVal intComboIndex As Integer, ByVal intSelectedIndex As Integer)
+        RefleshSEtWindow()
+    End Sub
+
+    ''' <summary>値の変更で他の項目の値・範囲が変わるので、開いている設定画面に反映する</summary>
+    Private Sub frmSEt_OnNumericValueChanged(ByVal sender As Object, ByVal e As EventArgs, ByVal decValue As Decimal)
+        RefleshSEtWindow()
     End Sub
 #End Region
 

@@ -569,8 +569,8 @@ Public Class fWndSEtBase
     '値が変更された場合のイベント
     Private Sub mctrlValue_OnNumericValueChanged(ByVal sender As Object, ByVal e As System.EventArgs, _
     ByVal decValue As Decimal)
-        '更新中は抜ける
-        If mblnRefleshFlg Then Exit Sub
+        '更新中は抜ける。値の変更は後から届く(BeginInvoke)ので、表示中の値と違う古い値も抜ける
+        If mblnRefleshFlg OrElse decValue <> CType(sender, uEditIfControl).IsNumericValue Then Exit Sub
 
         Dim ctrlValue As uEditIfControl
         Dim intRet As Integer
