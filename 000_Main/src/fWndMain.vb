@@ -230,6 +230,7 @@ Public Class fWndMain
             mfrmSEt(intSEtNo) = mSEtWindow.CreateSEtWindow(intSEtNo, mclsLimitParam, mintOsLanguage)
             AddHandler mfrmSEt(intSEtNo).OnComboSelectedIndexChanged, AddressOf frmSEt_OnComboSelectedIndexChanged
             AddHandler mfrmSEt(intSEtNo).OnNumericValueChanged, AddressOf frmSEt_OnNumericValueChanged
+            AddHandler mfrmSEt(intSEtNo).OnHelpButtonClick, AddressOf frmSEt_OnHelpButtonClick
             mfrmSEt(intSEtNo).Show(Me)
         Else
             mfrmSEt(intSEtNo).Activate()
@@ -392,6 +393,20 @@ Public Class fWndMain
     ''' <summary>値の変更で他の項目の値・範囲が変わるので、開いている設定画面に反映する</summary>
     Private Sub frmSEt_OnNumericValueChanged(ByVal sender As Object, ByVal e As EventArgs, ByVal decValue As Decimal)
         RefleshSEtWindow()
+    End Sub
+
+    ''' <summary>項目のヘルプ(項目名・コマンド・単位・範囲)を表示する</summary>
+    Private Sub frmSEt_OnHelpButtonClick(ByVal sender As Object, ByVal e As EventArgs)
+        Dim ctrlValue As uEditIfControl = CType(sender, uEditIfControl)
+        Dim strRange As String = ctrlValue.LimitParam.decMin & Msg(" ～ ", " to ") & ctrlValue.LimitParam.decMax
+        If ctrlValue.ItemType = uEditIfControl.ItemTypeCST.ITEM_TYPE_SELECT Then
+            strRange = String.Empty
+            For k As Integer = 0 To ctrlValue.ComboCount - 1
+                strRange &= vbCrLf & String.Join(", ", ctrlValue.ComboValue(k))
+            Next
+        End If
+        MessageBox.Show(Msg("項目：", "Item: ") & ctrlValue.CaptionTitle & vbCrLf & Msg("コマンド：", "Command: ") & ctrlValue.Command & vbCrLf & _
+                        Msg("単位：", "Unit: ") & ctrlValue.IsUnit & vbCrLf & Msg("範囲：", "Range: ") & strRange, ctrlValue.CaptionButton)
     End Sub
 #End Region
 
