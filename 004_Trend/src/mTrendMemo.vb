@@ -1678,14 +1678,17 @@ Public Module mTrendMemo
             Dim intAdr As Integer = CInt(strOne.Substring(2, strOne.IndexOf(STR_SEPARATOR) - 2))
             Dim strValue As String = strOne.Substring(strOne.IndexOf(STR_SEPARATOR) + 1)
             For i = 0 To TREND_MAX_AIIDX
-                If gTrendSetting.AISet(i).intAdr = intAdr And blnDP Then gTrendInfo.AIData(i).intchValDP = CInt(strValue)
-                If gTrendSetting.AISet(i).intAdr = intAdr And Not blnDP Then gTrendInfo.AIData(i).strType = strValue
+                If gTrendSetting.AISet(i).intAdr = intAdr Then SetSlot(gTrendInfo.AIData(i), strValue, blnDP)
             Next
             For i = 0 To TREND_MAX_DOIDX
-                If gTrendSetting.DOSet(i).intAdr = intAdr And blnDP Then gTrendInfo.DOData(i).intchValDP = CInt(strValue)
-                If gTrendSetting.DOSet(i).intAdr = intAdr And Not blnDP Then gTrendInfo.DOData(i).strType = strValue
+                If gTrendSetting.DOSet(i).intAdr = intAdr Then SetSlot(gTrendInfo.DOData(i), strValue, blnDP)
             Next
         Next
+    End Sub
+
+    ''' <summary>Sets the slot's D.P. (intchValDP) when blnDP, else its type (strType).</summary>
+    Private Sub SetSlot(ByVal objData As TREND_DATA, ByVal strValue As String, ByVal blnDP As Boolean)
+        If blnDP Then objData.intchValDP = CInt(strValue) Else objData.strType = strValue
     End Sub
 
     '---------------------------------------------------------------------------------------------------------------------
