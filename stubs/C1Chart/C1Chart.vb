@@ -132,7 +132,8 @@ Namespace C1.Win.C1Chart
             Dim intLeft As Integer = rcArea.Left + ChartArea.Margins.Left + ChartArea.AxisY.Width()
             Dim intRight As Integer = rcArea.Right - ChartArea.Margins.Right - ChartArea.AxisY2.Width()
             Dim intTop As Integer = rcArea.Top + Font.Height \ 2 + 2
-            Dim intBottom As Integer = rcArea.Bottom - Font.Height - If(ChartArea.AxisX.Text = "", 0, Font.Height) - 4
+            Dim intBottom As Integer = rcArea.Bottom - Font.Height - 4
+            If ChartArea.AxisX.Text <> "" Then intBottom -= Font.Height
             Return Rectangle.FromLTRB(intLeft, intTop, Math.Max(intLeft + 1, intRight), Math.Max(intTop + 1, intBottom))
         End Function
 
@@ -168,7 +169,8 @@ Namespace C1.Win.C1Chart
                 For Each objLabel As ValueLabel In objAxis.ValueLabels.Items
                     If objLabel.NumericValue >= objAxis.Min AndAlso objLabel.NumericValue <= objAxis.Max Then
                         Dim objSize As Size = objLabel.Rectangle.Size
-                        Dim intX As Integer = If(blnLeft, rcPlot.Left - 2 - objSize.Width, rcPlot.Right + 2)
+                        Dim intX As Integer = rcPlot.Right + 2
+                        If blnLeft Then intX = rcPlot.Left - 2 - objSize.Width
                         Dim intY As Integer = CInt(MapY(objLabel.NumericValue, objAxis, rcPlot)) - objSize.Height \ 2
                         objLabel.Rectangle = New Rectangle(New Point(intX, intY), objSize)
                         TextRenderer.DrawText(g, objLabel.Text, Font, objLabel.Rectangle, objAxis.ForeColor)
@@ -217,7 +219,8 @@ Namespace C1.Win.C1Chart
         Private Sub DrawSeries(ByVal g As Graphics, ByVal rcPlot As Rectangle)
             If ChartArea.AxisX.Max <= ChartArea.AxisX.Min Then Return
             For intGroup As Integer = 0 To 1
-                Dim objAxisY As Axis = If(intGroup = 0, ChartArea.AxisY, ChartArea.AxisY2)
+                Dim objAxisY As Axis = ChartArea.AxisY
+                If intGroup = 1 Then objAxisY = ChartArea.AxisY2
                 Dim objData As ChartData = mGroups(intGroup).ChartData
                 If objAxisY.Max <= objAxisY.Min Then Continue For
                 For intIdx As Integer = 0 To objData.SeriesList.Count - 1
@@ -586,7 +589,8 @@ Namespace C1.Win.C1Chart
                 Return mstrText
             End Get
             Set(ByVal value As String)
-                mstrText = If(value, "")
+                mstrText = value
+                If value Is Nothing Then mstrText = ""
                 mOwner.Invalidate()
             End Set
         End Property

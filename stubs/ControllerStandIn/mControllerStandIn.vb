@@ -44,7 +44,8 @@ Module mControllerStandIn
             Dim strRaw As String = mobjPort.ReadTo(ETX)
             Dim strReply As String = Answer(strRaw.Substring(strRaw.LastIndexOf(STX) + 1))
             If strReply IsNot Nothing Then
-                mobjPort.Write(STX & strReply & If(mblnBcc, Bcc(strReply), "") & ETX)
+                If mblnBcc Then strReply &= Bcc(strReply)
+                mobjPort.Write(STX & strReply & ETX)
                 If mblnApplyCom Then ApplyCom()
             End If
         Loop
@@ -62,13 +63,17 @@ Module mControllerStandIn
             ' グループ11(BKU,RES)はParamSendFormatがNothingを返すので"00000"
             Dim strValues As String() = clsParam.ParamSendFormat(intSEt)
             For intIdx As Integer = 0 To strGroups(intSEt - 1).Length - 1
-                Add(strGroups(intSEt - 1)(intIdx), If(strValues Is Nothing, "00000", strValues(intIdx)))
+                Dim strValue As String = "00000"
+                If strValues IsNot Nothing Then strValue = strValues(intIdx)
+                Add(strGroups(intSEt - 1)(intIdx), strValue)
             Next
         Next
-        For Each strCmd As String In gstrCmdBlind.Concat(gstrCmdProg).Concat( _
+        For Each strCmds As String() In New String()() {gstrCmdBlind, gstrCmdProg, _
                 New String() {" CF", "PV1", "CSV", " SV", "OM1", "OM2", "OM3", "EM1", "EM2", "STP", "TIM", _
-                              "ATR", "AP1", "AP2", "AP3", "AP4", "MMD", "WDS", "STR", "VER", "TTM"})
-            If Not mdicValue.ContainsKey(strCmd) Then Add(strCmd, "00000")
+                              "ATR", "AP1", "AP2", "AP3", "AP4", "MMD", "WDS", "STR", "VER", "TTM"}}
+            For Each strCmd As String In strCmds
+                If Not mdicValue.ContainsKey(strCmd) Then Add(strCmd, "00000")
+            Next
         Next
         mdicValue(" SV") = "00100"
         mdicValue(" PA") = "00001"
@@ -81,7 +86,11 @@ Module mControllerStandIn
 
     ''' <summary>グループ5～8(gstrCmdSet05の1行)の識別子</summary>
     Private Function Row05(ByVal intRow As Integer) As String()
-        Return Enumerable.Range(0, gstrCmdSet05.GetLength(1)).Select(Function(i) gstrCmdSet05(intRow, i)).ToArray()
+        Dim strRow(gstrCmdSet05.GetLength(1) - 1) As String
+        For intIdx As Integer = 0 To strRow.Length - 1
+            strRow(intIdx) = gstrCmdSet05(intRow, intIdx)
+        Next
+        Return strRow
     End Function
 
     Private Sub Add(ByVal strCmd As String, ByVal strValue As String)
@@ -134,14 +143,18 @@ Module mControllerStandIn
         Select Case strType
             Case "R"
                 If strId = "PV1" Then UpdatePv()
-                Return strAck & mdicValue(If(strId = "CSV", " SV", strId))
+                If strId = "CSV" Then strId = " SV"
+                Return strAck & mdicValue(strId)
             Case "W"
                 mdicValue(strId) = strData
                 If strId = "RES" Then Seed()
                 mblnApplyCom = strId = "COM" OrElse strId = "BPS" OrElse strId = "ADR" OrElse strId = "RES"
                 ' オートチューニング: " AT"はAP1、APnはAPnの実行状態をATRに反映(0:停止)
                 If strId = " AT" OrElse strId.StartsWith("AP") Then
-                    mdicValue("ATR") = Format(If(Val(strData) = 0, 0, If(strId = " AT", 1, Val(strId.Substring(2)))), "00000")
+                    Dim intAp As Integer = 0
+                    If Val(strData) <> 0 AndAlso strId = " AT" Then intAp = 1
+                    If Val(strData) <> 0 AndAlso strId <> " AT" Then intAp = CInt(Val(strId.Substring(2)))
+                    mdicValue("ATR") = Format(intAp, "00000")
                 End If
                 Return strAck
             Case "r"
