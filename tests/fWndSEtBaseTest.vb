@@ -126,13 +126,10 @@ Public Class fWndSEtBaseTest
     <Fact>
     Public Sub EachGroupOpensWithItsItemsFromTheDataFile()
         Dim clsParam As New cLimitParam
-        Dim strCmdSet()() As String = {cSystemDef.gstrCmdSet01, cSystemDef.gstrCmdSet02, cSystemDef.gstrCmdSet03, _
-            cSystemDef.gstrCmdSet04, Row05(0), Row05(1), Row05(2), Row05(3), cSystemDef.gstrCmdSet09, _
-            cSystemDef.gstrCmdSet10, cSystemDef.gstrCmdSet11, cSystemDef.gstrCmdSet12, cSystemDef.gstrCmdSet13}
         For intSEtNo As Integer = 1 To 13
             Dim htParam As Hashtable = clsParam.GetParam(intSEtNo)
             Using frmSEt As fWndSEtBase = CreateSEtWindow(intSEtNo, clsParam, cSystemDef.OS_LANGUAGE.JPN)
-                Assert.Equal(strCmdSet(intSEtNo - 1), frmSEt.CommandString)
+                Assert.Equal(TempController.mParamData.SEtCommand(intSEtNo), frmSEt.CommandString)
                 For Each ctrlValue As uEditIfControl In frmSEt.EditIfControl()
                     Dim udtItem As cSystemDef.ITEM_INFO = CType(htParam(ctrlValue.Command), cSystemDef.ITEM_INFO)
                     ' An item is a combo exactly when GetParam fills strIdx, and every code it fills is listed.
@@ -167,9 +164,5 @@ Public Class fWndSEtBaseTest
             Assert.Equal(1, ctrlSLH.NumericInfo.DecimalPlaces)
         End Using
     End Sub
-
-    Private Shared Function Row05(ByVal intRow As Integer) As String()
-        Return Enumerable.Range(0, cSystemDef.gstrCmdSet05.GetLength(1)).Select(Function(i) cSystemDef.gstrCmdSet05(intRow, i)).ToArray
-    End Function
 
 End Class
