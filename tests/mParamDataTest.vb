@@ -94,8 +94,16 @@ Public Class mParamDataTest
             Assert.Equal(mParamData.ExecState(cls), intExec)
             Assert.Equal(Program(), udtProgram)
 
-            File.WriteAllText(strPath, "VER,1" & vbCrLf & "PAT,00001,1,1")
-            Assert.Equal(Error_, mParamData.LoadParamFile(strPath, strData, intBlind, intExec, udtProgram, strVer, strType))
+            ' A short line, a letter in a number column, a program step missing or renumbered.
+            Dim strSaved() As String = File.ReadAllLines(strPath)
+            Dim Swapped As Func(Of String, String, String()) = _
+                Function(f, t) strSaved.Select(Function(l) If(l.StartsWith(f), t & l.Substring(f.Length), l)).ToArray()
+            For Each strBad As String() In New String()() {New String() {"VER,1", "PAT,00001,1,1"}, _
+                    strSaved.Select(Function(l) If(l.StartsWith(" P1,"), l & "x", l)).ToArray(), Swapped("PRG,1,2,", "PRG,1,xx,"), _
+                    strSaved.Where(Function(l) Not l.StartsWith("PRG,1,2,")).ToArray(), Swapped("PRG,1,2,", "PRG,1,200,")}
+                File.WriteAllLines(strPath, strBad)
+                Assert.Equal(Error_, mParamData.LoadParamFile(strPath, strData, intBlind, intExec, udtProgram, strVer, strType))
+            Next
         Finally
             File.Delete(strPath)
         End Try

@@ -167,7 +167,7 @@ Public Module mParamData
     End Sub
 
     ''' <summary>設定ファイルの読込み</summary>
-    ''' <returns>Success:読込み完了 Error_:コマンドが揃っていない、または列の足りない行がある</returns>
+    ''' <returns>Success:読込み完了 Error_:コマンドが揃っていない、列の足りない行か数値でない数値の列がある、またはプログラムにステップが欠けている</returns>
     Public Function LoadParamFile(ByVal strPath As String, ByRef strData() As String, ByRef intBlind() As Integer, _
                                   ByRef intExec() As Integer, ByRef udtProgram(,) As StepInfo, _
                                   ByRef strVersion As String, ByRef strType As String) As Integer
@@ -207,9 +207,18 @@ Public Module mParamData
                     Array.Copy(strItem, 3, strValue, 0, strValue.Length)
                     udtProgram(CInt(strItem(1)) - 1, CInt(strItem(2)) - 1) = StepInfoOf(strValue)
                 Next
+                For Each udtStep As StepInfo In udtProgram
+                    If udtStep.strSetTemp Is Nothing Then
+                        'PRG行の無いステップがある
+                        Return Error_
+                    End If
+                Next
             End If
         Catch ex As IndexOutOfRangeException
             '列の足りない行がある
+            Return Error_
+        Catch ex As InvalidCastException
+            '数値の列に数値でない値がある
             Return Error_
         End Try
 
