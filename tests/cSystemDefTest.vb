@@ -98,6 +98,29 @@ Public Class cSystemDefTest
     End Sub
 
     <Fact>
+    Public Sub NumberBoxTakesTheTypedTextWhenFocusLeaves()
+        Using frm As New Form
+            Dim nud As New NotWheelNumericUpDown With {.Maximum = 100, .Value = 7}
+            Dim btn As New Button With {.Top = 50}
+            Dim strSeen As String = Nothing
+            AddHandler nud.LostFocus, Sub(s, e) strSeen = nud.Text
+            frm.Controls.AddRange(New Control() {nud, btn})
+            frm.Show()
+            ' Under Mono every second one-key edit was left in the text only; over the maximum the
+            ' LostFocus handlers see the typed text before it is brought into range.
+            For Each strKey As String In New String() {"2", "5", "500"}
+                nud.Focus()
+                Application.DoEvents()
+                nud.Text = strKey
+                btn.Focus()
+                Application.DoEvents()
+                Assert.Equal(strKey, strSeen)
+                Assert.Equal(Math.Min(CDec(strKey), 100D), nud.Value)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PushAndDisabledButtonRendererFillsAndCentresText()
         Using bmp As New Bitmap(100, 30)
             Using g As Graphics = Graphics.FromImage(bmp)

@@ -26,4 +26,10 @@ Public Class NotWheelNumericUpDown
         If m.Msg = WM_MOUSEWHEEL Then Return
         MyBase.WndProc(m)
     End Sub
+
+    Protected Overrides Sub OnLostFocus(ByVal e As EventArgs)
+        MyBase.OnLostFocus(e)
+        ' Mono does not always take a one-key edit when focus leaves (Windows does): take the typed text after the LostFocus handlers.
+        ValidateEditText()
+    End Sub
 End Class

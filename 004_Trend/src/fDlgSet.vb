@@ -205,7 +205,7 @@ Public Class fDlgSet
     ''' <summary>数値の欄(範囲外の値は範囲に収める)</summary>
     Private Function AddNumber(ByVal strName As String, ByVal intX As Integer, ByVal intY As Integer, ByVal intWidth As Integer, _
                                ByVal decMin As Decimal, ByVal decMax As Decimal, ByVal intDecimal As Integer, ByVal decValue As Decimal) As NumericUpDown
-        Dim numValue As New NumericUpDown
+        Dim numValue As New SystemDef.NotWheelNumericUpDown
         numValue.Name = strName
         numValue.Location = New Point(intX, intY)
         numValue.Width = intWidth
