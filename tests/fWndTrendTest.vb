@@ -111,6 +111,26 @@ Public Class fWndTrendTest
     End Sub
 
     <Fact>
+    Public Sub StopEndsMonitoringAfterTheMainWindowCancelled()
+        Dim ctrlMain As uMainControl = Connect()
+        Using frmTrend As fWndTrend = Open()
+            frmTrend.CtrlMain = ctrlMain
+            Dim btnTest As Button = Find(Of Button)(frmTrend, "btnTest")
+            AnswerNextModal(Sub(frmBox) frmBox.DialogResult = DialogResult.Yes)
+            btnTest.PerformClick()
+            PumpUntil(Function() gTrendInfo.intDataIndex >= 0)
+            ' Communication > Cancel of the main window ends the control's trend read.
+            ctrlMain.ExecCancel()
+            AnswerNextModal(Sub(frmBox) frmBox.DialogResult = DialogResult.Yes)
+            btnTest.PerformClick()
+            Assert.False(gTrendInfo.blnTrend)
+            Assert.Equal("Start", btnTest.Text)
+        End Using
+        ctrlMain.CtrlEnabled = False
+        ctrlMain.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub MonitoringEndsWhenTheTypeCannotBeRead()
         Dim ctrlMain As uMainControl = Connect()
         Using frmTrend As fWndTrend = Open()

@@ -340,11 +340,11 @@ Partial Public Class fWndTrend
                 Exit Sub
             End If
 
-            ' After a successful stop, each worker thread gets a bounded wait to finish its
-            ' current cycle before Abort. ThreadCanEnd is nonzero only between cycles.
-            If mctrlMain.StopTrend = 1 Then
-                mEndMonitor()
-            End If
+            ' Each worker thread gets a bounded wait to finish its current cycle before Abort.
+            ' ThreadCanEnd is nonzero only between cycles. StopTrend fails when the main window's
+            ' Cancel has already ended the trend read; the window's side ends all the same.
+            mctrlMain.StopTrend()
+            mEndMonitor()
         End If
     End Sub
     ''' <summary>
