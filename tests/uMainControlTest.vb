@@ -114,6 +114,24 @@ Public Class uMainControlTest
     End Sub
 
     <Fact>
+    Public Sub GetParamKeepsEveryGroup9ValueThatTheCntLeavesUnread()
+        ' CNT 2 (the program's own, CNT not read) reads no group-9 item: each keeps the program's value.
+        Dim cls As New cLimitParam
+        cls.ValCNT = 2
+        Dim strCmd() As String = mParamData.SendCommand()
+        Dim strData() As String = mParamData.SendData(cls)
+        Dim intExec(strCmd.Length - 1) As Integer
+        For Each strSEt09 As String In gstrCmdSet09
+            intExec(Array.IndexOf(strCmd, strSEt09)) = 1
+        Next
+        Assert.Equal(Success, mctrlMain.GetParam(intExec, strData, mParamData.BlindState(cls)))
+        WaitFor("ParamReceived")
+        For Each strSEt09 As String In gstrCmdSet09
+            Assert.Equal(strData(Array.IndexOf(strCmd, strSEt09)), mstrData(Array.IndexOf(strCmd, strSEt09)))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SetParamWritesSelectedValuesAndBlinds()
         Dim cls As New cLimitParam
         cls.ValSLL = 30D

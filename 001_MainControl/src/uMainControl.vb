@@ -1368,9 +1368,8 @@ Public Class uMainControl
     ''' <remarks></remarks>
     Private Function SetSEt09Param(ByVal strData() As String, _
                                    ByVal intBlindState() As Integer) As Integer
-        ' gstrCmdSet09 must hold at least 44 entries, and each must be in mstrSndCmd, or the whole
-        ' GetParam is refused.
-        For item As Integer = 0 To 43
+        ' Each gstrCmdSet09 entry must be in mstrSndCmd, or the whole GetParam is refused.
+        For item As Integer = 0 To gstrCmdSet09.Length - 1
             Dim idx As Integer = Array.IndexOf(mstrSndCmd, gstrCmdSet09(item))
             If idx >= 0 Then
                 mstrReadData(idx) = strData(idx)
