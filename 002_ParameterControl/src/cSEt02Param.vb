@@ -320,10 +320,9 @@ Public Class cSEt02Param
 
         '   WT1  1
         If intExec(idx(1)) = 1 OrElse intLoadFile = 1 Then
-            ' Character 0 is skipped. strWT1 takes characters 1-2 and strWT2 characters 3-4, so
-            ' "00307" gives 3 and 7. The round trip holds only while the first half stays below
-            ' 100. Data shorter than five characters makes Substring throw.
-            strWT1 = strData(idx(1)).Substring(1, 2)
+            ' strWT1 takes characters 0-2 and strWT2 characters 3-4, as the send format writes them,
+            ' so "00307" gives 3 and 7. Data shorter than five characters makes Substring throw.
+            strWT1 = strData(idx(1)).Substring(0, 3)
             strWT2 = strData(idx(1)).Substring(3, 2)
             mclsLimitParam.IdxWT1(0) = CInt(strWT1)
             mclsLimitParam.IdxWT1(1) = CInt(strWT2)
@@ -331,7 +330,7 @@ Public Class cSEt02Param
 
         '   WT2  3
         If intExec(idx(3)) = 1 OrElse intLoadFile = 1 Then
-            strWT1 = strData(idx(3)).Substring(1, 2)
+            strWT1 = strData(idx(3)).Substring(0, 3)
             strWT2 = strData(idx(3)).Substring(3, 2)
             mclsLimitParam.IdxWT2(0) = CInt(strWT1)
             mclsLimitParam.IdxWT2(1) = CInt(strWT2)
@@ -339,7 +338,7 @@ Public Class cSEt02Param
 
         '   WT3  5
         If intExec(idx(5)) = 1 OrElse intLoadFile = 1 Then
-            strWT1 = strData(idx(5)).Substring(1, 2)
+            strWT1 = strData(idx(5)).Substring(0, 3)
             strWT2 = strData(idx(5)).Substring(3, 2)
             mclsLimitParam.IdxWT3(0) = CInt(strWT1)
             mclsLimitParam.IdxWT3(1) = CInt(strWT2)
@@ -347,7 +346,7 @@ Public Class cSEt02Param
 
         '  WT4  7
         If intExec(idx(7)) = 1 OrElse intLoadFile = 1 Then
-            strWT1 = strData(idx(7)).Substring(1, 2)
+            strWT1 = strData(idx(7)).Substring(0, 3)
             strWT2 = strData(idx(7)).Substring(3, 2)
             mclsLimitParam.IdxWT4(0) = CInt(strWT1)
             mclsLimitParam.IdxWT4(1) = CInt(strWT2)

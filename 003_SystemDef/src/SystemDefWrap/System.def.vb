@@ -1001,6 +1001,7 @@ Namespace SystemDefWrap
                 'ドロップダウンに表示される項目の中で最も長い長さを取得する
                 newWidth = CInt(Math.Max(newWidth, objGraphics.MeasureString(strObj, objFont).Width + 5))
             Next strObj
+            objGraphics.Dispose()
             'ドロップダウンのスクロールバーの幅を追加する
             If cbo.Width < newWidth Then
                 'ドロップダウンに表示されているリストが[MaxDropDownItems]より多い時 ＋ 水平スクロールバーの幅追加
