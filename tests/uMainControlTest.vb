@@ -79,6 +79,12 @@ Public Class uMainControlTest
             Assert.Contains(strEvent, mlstEvent)
         Next
         Assert.Equal("00100", mstrData(0))
+        ' A read that cannot be sent while the line waits for another reply goes out at the next interval.
+        mlstEvent.Clear()
+        Assert.Equal(Success, mctrlMain.ctrlRs232c.SendTestRequest("PV1"))
+        mctrlMain.PoolingEnabled = True
+        WaitFor("OM1")
+        mctrlMain.PoolingEnabled = False
     End Sub
 
     <Fact>
@@ -222,6 +228,12 @@ Public Class uMainControlTest
         WaitFor("Initialize")
         Assert.Contains("Answered", mlstEvent)
         Assert.Equal("17600", ReadBack("WDS"))
+        ' A backup that cannot be sent is sent again, then given up with an error, back to Idle.
+        mlstEvent.Clear()
+        Assert.Equal(Success, mctrlMain.ctrlRs232c.SendTestRequest("BKU"))
+        Assert.Equal(Success, mctrlMain.ExecBackup())
+        Assert.True(PumpUntil(Function() mlstEvent.Contains("Backup") OrElse mlstEvent.Contains("CommunicationError"), 5))
+        Assert.Equal(0, mctrlMain.MainStatus)
     End Sub
 
     <Fact>

@@ -986,6 +986,8 @@ Public Class uMainControl
             Case 1
                 If ctrlRs232c.SendReadRequest(ADDR, " DP") <> Success Then
                     mintRetryCount += 1
+                    mintDoPooling -= 1
+                    tmrPooling.Start()
                 End If
             Case 2
                 mintRetryCount = 0
@@ -993,6 +995,8 @@ Public Class uMainControl
             Case 3
                 If ctrlRs232c.SendReadRequest(ADDR, " CF") <> Success Then
                     mintRetryCount += 1
+                    mintDoPooling -= 1
+                    tmrPooling.Start()
                 End If
             Case 4
                 mintRetryCount = 0
@@ -1000,6 +1004,8 @@ Public Class uMainControl
             Case 5
                 If ctrlRs232c.SendReadRequest(ADDR, "CNT") <> Success Then
                     mintRetryCount += 1
+                    mintDoPooling -= 1
+                    tmrPooling.Start()
                 End If
             Case 6
                 mintRetryCount = 0
@@ -1007,6 +1013,8 @@ Public Class uMainControl
             Case 7
                 If ctrlRs232c.SendReadRequest(ADDR, "PV1") <> Success Then
                     mintRetryCount += 1
+                    mintDoPooling -= 1
+                    tmrPooling.Start()
                 End If
             Case 8
                 mintRetryCount = 0
@@ -1014,6 +1022,8 @@ Public Class uMainControl
             Case 9
                 If ctrlRs232c.SendReadRequest(ADDR, "CSV") <> Success Then
                     mintRetryCount += 1
+                    mintDoPooling -= 1
+                    tmrPooling.Start()
                 End If
             Case 10
                 mintRetryCount = 0
@@ -1021,6 +1031,8 @@ Public Class uMainControl
             Case 11
                 If ctrlRs232c.SendReadRequest(ADDR, "MV1") <> Success Then
                     mintRetryCount += 1
+                    mintDoPooling -= 1
+                    tmrPooling.Start()
                 End If
             Case 12
                 mintRetryCount = 0
@@ -1028,6 +1040,8 @@ Public Class uMainControl
             Case 13
                 If ctrlRs232c.SendReadRequest(ADDR, "MV2") <> Success Then
                     mintRetryCount += 1
+                    mintDoPooling -= 1
+                    tmrPooling.Start()
                 End If
             Case 14
                 mintRetryCount = 0
@@ -1035,6 +1049,8 @@ Public Class uMainControl
             Case 15
                 If ctrlRs232c.SendReadRequest(ADDR, "OM1") <> Success Then
                     mintRetryCount += 1
+                    mintDoPooling -= 1
+                    tmrPooling.Start()
                 End If
             Case 16
                 tmrPooling.Start()
@@ -1046,8 +1062,8 @@ Public Class uMainControl
                 mintDoPooling = 0
         End Select
 
-        ' Sends are not repeated here; a send failure only adds to mintRetryCount, and the error
-        ' event fires once it passes intMaxRetry.
+        ' A read that fails to send adds to mintRetryCount and is sent again at the next interval;
+        ' the error event fires once the count passes intMaxRetry.
         If mintRetryCount > ctrlRs232c.ComSettings.intMaxRetry Then
             'ポーリング中の通信エラーを通知
             RaiseEvent OnCommunicationError()
@@ -2393,11 +2409,23 @@ Public Class uMainControl
                 ' The fixed value "17600" is sent with BKU; the write reply completes the backup.
                 If Me.ctrlRs232c.SendWriteRequest(ADDR, "BKU", "17600") <> Success Then
                     mintRetryCount += 1
+                    RetryWrite()
                 End If
             Case ACCESS.RCV
                 mintMainStatus = MAIN_STATE.Idle
                 RaiseEvent OnBackupComplete()
         End Select
+    End Sub
+
+    ''' <summary>送れなかった書込みをintMaxRetry回まで送り直し、超えたら通信エラーで待機に戻す</summary>
+    ''' <remarks></remarks>
+    Private Sub RetryWrite()
+        If mintRetryCount <= ctrlRs232c.ComSettings.intMaxRetry Then
+            BeginInvoke(mdelRetry, True)
+        Else
+            mintMainStatus = MAIN_STATE.Idle
+            RaiseEvent OnCommunicationError()
+        End If
     End Sub
 
     ''' <summary>全データを工場出荷時の値にする</summary>
@@ -2439,6 +2467,7 @@ Public Class uMainControl
             Case ACCESS.SND
                 If Me.ctrlRs232c.SendWriteRequest(ADDR, "RES", "17600") <> Success Then
                     mintRetryCount += 1
+                    RetryWrite()
                 End If
             Case ACCESS.RCV
 
@@ -2459,6 +2488,7 @@ Public Class uMainControl
 
                 If Me.ctrlRs232c.SendWriteRequest(ADDR, "STR", "") <> Success Then
                     mintRetryCount += 1
+                    RetryWrite()
                 End If
 
             ' The third and fourth steps are sums of ACCESS values. They must stay distinct from
@@ -2476,6 +2506,7 @@ Public Class uMainControl
 
                 If Me.ctrlRs232c.SendWriteRequest(ADDR, "WDS", "17600") <> Success Then
                     mintRetryCount += 1
+                    RetryWrite()
                 End If
 
             Case (ACCESS.SND + ACCESS.RCV + ACCESS.SND)
