@@ -80,15 +80,15 @@ Public Class fWndSEtBaseTest
     End Sub
 
     <Fact>
-    Public Sub BlindOffBlindsEveryItemAndTheGroup()
+    Public Sub BlindOnBlindsEveryItemAndTheGroup()
         Dim clsParam As New cLimitParam
         Using frmSEt As fWndSEtBase = Open(6, clsParam)
-            Click(frmSEt, "btnAllBoff")
+            Click(frmSEt, "btnAllBon")
             For i As Integer = 0 To cSystemDef.gstrCmdSet05.GetLength(1) - 1
                 Assert.Equal(cSystemDef.BLND_ON, clsParam.SEt05ParamRWBL(1, i).intBlind)
             Next
             Assert.Equal(cSystemDef.BLND_ON, clsParam.SEtBlind(cSystemDef.BLIND.IDX_SET06))
-            Click(frmSEt, "btnAllBon")
+            Click(frmSEt, "btnAllBoff")
             Assert.Equal(cSystemDef.BLND_OFF, clsParam.SEt05ParamRWBL(1, 0).intBlind)
             Assert.Equal(cSystemDef.BLND_OFF, clsParam.SEtBlind(cSystemDef.BLIND.IDX_SET06))
         End Using

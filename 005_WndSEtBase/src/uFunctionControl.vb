@@ -192,13 +192,13 @@ Public Class uFunctionControl
 
         ' ビットマップイメージによるボタン押下で発生するイベントパラメータの取得
         Dim blnClickFlg As Boolean = False
-        ' Matching is by the Name string, so renaming a button breaks it; btnAllBoff raises True
-        ' and btnAllBon raises False, which hosts read with the event's True/False meaning.
+        ' Matching is by the Name string, so renaming a button breaks it; btnAllBoff raises False
+        ' (open) and btnAllBon raises True (closed), as the event documents.
         Select Case FuncButton.Name
             Case "btnAllBoff"   ' ブラインド開
-                blnClickFlg = True
-            Case "btnAllBon"    ' ブラインド閉
                 blnClickFlg = False
+            Case "btnAllBon"    ' ブラインド閉
+                blnClickFlg = True
         End Select
 
         ' ブラインドプロパティ更新
