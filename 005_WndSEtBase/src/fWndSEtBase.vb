@@ -638,6 +638,8 @@ Public Class fWndSEtBase
             strMessage.AppendLine(stCheck.blnSelected.ToString)
             strMessage.Append("intBlind : ")
             strMessage.AppendLine(stCheck.intBlind.ToString)
+            'エラー表示
+            MessageBox.Show(strMessage.ToString, "Edit Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
     End Sub
