@@ -95,6 +95,23 @@ Public Class fWndSEtBaseTest
     End Sub
 
     <Fact>
+    Public Sub HiddenButtonPanelsComeBackAtTheirSize()
+        Using frmSEt As fWndSEtBase = Open(1, New cLimitParam)
+            Dim ctrlFunction As uFunctionControl = CType(frmSEt.Controls.Find("ctrlFunction", True)(0), uFunctionControl)
+            Dim pnlSelect As Control = ctrlFunction.Controls("pnl01Select")
+            Dim pnlBlind As Control = ctrlFunction.Controls("pnl03Blind")
+            Dim sizSelect As Drawing.Size = pnlSelect.Size
+            Dim sizBlind As Drawing.Size = pnlBlind.Size
+            ctrlFunction.SelectVisible = False
+            ctrlFunction.BlindVisible = False
+            ctrlFunction.SelectVisible = True
+            ctrlFunction.BlindVisible = True
+            Assert.Equal(sizSelect, pnlSelect.Size)
+            Assert.Equal(sizBlind, pnlBlind.Size)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GroupBlindBoxSetsTheGroupBlind()
         Dim clsParam As New cLimitParam
         Using frmSEt As fWndSEtBase = Open(13, clsParam)

@@ -43,6 +43,10 @@ Public Class uFunctionControl
 
 #Region "公開プロパティ"
 
+    ' 非表示にする前のパネルサイズ(再表示で戻す)
+    Private mpctSelectSize As Size
+    Private mpctBlindSize As Size
+
     ''' <summary>
     ''' 点灯消灯パネルの表示
     ''' </summary>
@@ -57,10 +61,12 @@ Public Class uFunctionControl
         Set(ByVal Value As Boolean)
             Dim pctSize As Size
             If Value = True Then
+                If Me.pnl01Select.Size.IsEmpty Then Me.pnl01Select.Size = mpctSelectSize
                 Me.pnl01Select.Visible = True
             Else
-                ' The panel is shrunk to 0x0 before hiding; the True branch sets only Visible and
-                ' leaves Size as it is.
+                ' The panel's size is kept, then it is shrunk to 0x0 and hidden; the True branch
+                ' gives a shrunk panel its kept size back.
+                If Not Me.pnl01Select.Size.IsEmpty Then mpctSelectSize = Me.pnl01Select.Size
                 pctSize.Width = 0
                 pctSize.Height = 0
                 Me.pnl01Select.Size = pctSize
@@ -81,10 +87,12 @@ Public Class uFunctionControl
         Set(ByVal Value As Boolean)
             Dim pctSize As Size
             If Value = True Then
+                If Me.pnl03Blind.Size.IsEmpty Then Me.pnl03Blind.Size = mpctBlindSize
                 Me.pnl03Blind.Visible = True
             Else
-                ' The panel is shrunk to 0x0 before hiding; the True branch sets only Visible and
-                ' leaves Size as it is.
+                ' The panel's size is kept, then it is shrunk to 0x0 and hidden; the True branch
+                ' gives a shrunk panel its kept size back.
+                If Not Me.pnl03Blind.Size.IsEmpty Then mpctBlindSize = Me.pnl03Blind.Size
                 pctSize.Width = 0
                 pctSize.Height = 0
                 Me.pnl03Blind.Size = pctSize
