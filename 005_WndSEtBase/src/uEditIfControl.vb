@@ -886,14 +886,12 @@ Public Class uEditIfControl
                 strMsg.AppendLine("There is a possibility that the cosistency between the product and the loader software is not being taken.")
             End If
             MessageBox.Show(strMsg.ToString, strTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-        Else
-            ' The new limits are applied only when decValue was inside them. After a warning,
-            ' nudValue keeps the ±99999 range and its previous increment and decimal places.
-            Me.nudValue.Maximum = udtLimit.decMax
-            Me.nudValue.Minimum = udtLimit.decMin
-            Me.nudValue.Increment = udtLimit.decIncriment
-            Me.nudValue.DecimalPlaces = udtLimit.intDecimalPlaces
         End If
+        ' The new limits are applied also after a warning; decValue is already clamped into them.
+        Me.nudValue.Maximum = udtLimit.decMax
+        Me.nudValue.Minimum = udtLimit.decMin
+        Me.nudValue.Increment = udtLimit.decIncriment
+        Me.nudValue.DecimalPlaces = udtLimit.intDecimalPlaces
 
         ' The clamped value is what gets stored and returned.
         Me.nudValue.Value = decValue
