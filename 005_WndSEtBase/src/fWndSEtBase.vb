@@ -604,11 +604,12 @@ Public Class fWndSEtBase
     Private Sub mctrlValue_OnSelectCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim ctrlValue As uEditIfControl
         ctrlValue = sender
-        ' Exceptions from the store call are discarded here.
+        ' Exceptions from the store call are shown, as the other handlers do.
         Try
             SetSelectBlindCheckChanged(ctrlValue)
         Catch ex As Exception
-
+            'エラー表示
+            MessageBox.Show(ex.ToString, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub mctrlValue_OnBlindCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -617,6 +618,8 @@ Public Class fWndSEtBase
         Try
             SetSelectBlindCheckChanged(ctrlValue)
         Catch ex As Exception
+            'エラー表示
+            MessageBox.Show(ex.ToString, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub SetSelectBlindCheckChanged(ByVal ctrl As uEditIfControl)
