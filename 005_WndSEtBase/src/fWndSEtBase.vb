@@ -681,8 +681,8 @@ Public Class fWndSEtBase
                 SetFunctionSettings()
 
                 ' Limit messages are switched off while values are reloaded, because setting the
-                ' combo values fires the editors' events. If an exception is caught below, the
-                ' switch back to 1 is skipped and messages stay off.
+                ' combo values fires the editors' events. The Catch below switches them back on
+                ' too.
                 SetLimitMessageState(0)              '表示の再設定中にコンボボックスのイベントが発生する
 
                 'パラメータ取得用ハッシュテーブル準備
@@ -718,6 +718,7 @@ Public Class fWndSEtBase
             End If
 
         Catch ex As Exception
+            SetLimitMessageState(1)
             'エラー表示
             MessageBox.Show(ex.ToString, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
