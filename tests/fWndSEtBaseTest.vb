@@ -80,17 +80,34 @@ Public Class fWndSEtBaseTest
     End Sub
 
     <Fact>
-    Public Sub BlindOffBlindsEveryItemAndTheGroup()
+    Public Sub BlindOnBlindsEveryItemAndTheGroup()
         Dim clsParam As New cLimitParam
         Using frmSEt As fWndSEtBase = Open(6, clsParam)
-            Click(frmSEt, "btnAllBoff")
+            Click(frmSEt, "btnAllBon")
             For i As Integer = 0 To cSystemDef.gstrCmdSet05.GetLength(1) - 1
                 Assert.Equal(cSystemDef.BLND_ON, clsParam.SEt05ParamRWBL(1, i).intBlind)
             Next
             Assert.Equal(cSystemDef.BLND_ON, clsParam.SEtBlind(cSystemDef.BLIND.IDX_SET06))
-            Click(frmSEt, "btnAllBon")
+            Click(frmSEt, "btnAllBoff")
             Assert.Equal(cSystemDef.BLND_OFF, clsParam.SEt05ParamRWBL(1, 0).intBlind)
             Assert.Equal(cSystemDef.BLND_OFF, clsParam.SEtBlind(cSystemDef.BLIND.IDX_SET06))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HiddenButtonPanelsComeBackAtTheirSize()
+        Using frmSEt As fWndSEtBase = Open(1, New cLimitParam)
+            Dim ctrlFunction As uFunctionControl = CType(frmSEt.Controls.Find("ctrlFunction", True)(0), uFunctionControl)
+            Dim pnlSelect As Control = ctrlFunction.Controls("pnl01Select")
+            Dim pnlBlind As Control = ctrlFunction.Controls("pnl03Blind")
+            Dim sizSelect As Drawing.Size = pnlSelect.Size
+            Dim sizBlind As Drawing.Size = pnlBlind.Size
+            ctrlFunction.SelectVisible = False
+            ctrlFunction.BlindVisible = False
+            ctrlFunction.SelectVisible = True
+            ctrlFunction.BlindVisible = True
+            Assert.Equal(sizSelect, pnlSelect.Size)
+            Assert.Equal(sizBlind, pnlBlind.Size)
         End Using
     End Sub
 

@@ -604,11 +604,12 @@ Public Class fWndSEtBase
     Private Sub mctrlValue_OnSelectCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim ctrlValue As uEditIfControl
         ctrlValue = sender
-        ' Exceptions from the store call are discarded here.
+        ' Exceptions from the store call are shown, as the other handlers do.
         Try
             SetSelectBlindCheckChanged(ctrlValue)
         Catch ex As Exception
-
+            'エラー表示
+            MessageBox.Show(ex.ToString, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub mctrlValue_OnBlindCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -617,6 +618,8 @@ Public Class fWndSEtBase
         Try
             SetSelectBlindCheckChanged(ctrlValue)
         Catch ex As Exception
+            'エラー表示
+            MessageBox.Show(ex.ToString, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub SetSelectBlindCheckChanged(ByVal ctrl As uEditIfControl)
@@ -638,6 +641,8 @@ Public Class fWndSEtBase
             strMessage.AppendLine(stCheck.blnSelected.ToString)
             strMessage.Append("intBlind : ")
             strMessage.AppendLine(stCheck.intBlind.ToString)
+            'エラー表示
+            MessageBox.Show(strMessage.ToString, "Edit Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
     End Sub
@@ -676,8 +681,8 @@ Public Class fWndSEtBase
                 SetFunctionSettings()
 
                 ' Limit messages are switched off while values are reloaded, because setting the
-                ' combo values fires the editors' events. If an exception is caught below, the
-                ' switch back to 1 is skipped and messages stay off.
+                ' combo values fires the editors' events. The Catch below switches them back on
+                ' too.
                 SetLimitMessageState(0)              '表示の再設定中にコンボボックスのイベントが発生する
 
                 'パラメータ取得用ハッシュテーブル準備
@@ -713,6 +718,7 @@ Public Class fWndSEtBase
             End If
 
         Catch ex As Exception
+            SetLimitMessageState(1)
             'エラー表示
             MessageBox.Show(ex.ToString, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
