@@ -151,6 +151,31 @@ Public Class fWndTrendTest
     End Sub
 
     <Fact>
+    Public Sub AMissingSampleInALiveBatchBreaksTheLineOnce()
+        Using frmTrend As fWndTrend = Open()
+            InitilizeData()
+            Dim clsMeasure As New mThreadMeasure
+            ' Each string is one sample of PV1 (slot 0) and of OM1 (slot 16: Event1 is its bit 0), drawn
+            ' batch by batch: a no-answer code after a value of the same batch, then two codes in a row.
+            For Each strBatch As String() In New String()() {New String() {"0200", "1000000"}, _
+                                                             New String() {"0210", "1000001", "1000001", "0215"}}
+                For Each strValue As String In strBatch
+                    Dim udtData(22) As cSystemDef.TREND_DATA_INFO
+                    udtData(0) = New cSystemDef.TREND_DATA_INFO With {.strData = strValue, .intValDP = 1}
+                    udtData(16) = New cSystemDef.TREND_DATA_INFO With {.strData = strValue}
+                    clsMeasure.OnTrendComplete(udtData)
+                Next
+                frmTrend.mRealTimeDrawGraph()
+            Next
+
+            Dim chtAI As C1Chart = Find(Of C1Chart)(frmTrend, "ChartAI")
+            Dim chtDO As C1Chart = Find(Of C1Chart)(frmTrend, "ChartDO")
+            Assert.Equal(New Double() {20, -100000, 21, -100000, 21.5}, CType(chtAI.ChartGroups(0).ChartData.SeriesList(0).Y.CopyDataOut(), Double()))
+            Assert.Equal(New Double() {13, -100000, 13, -100000, 14}, CType(chtDO.ChartGroups(0).ChartData.SeriesList(0).Y.CopyDataOut(), Double()))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OkInTheSettingsDialogChangesTheSettingsAndTheWindow()
         Using frmTrend As fWndTrend = Open()
             AnswerNextModal(Sub(dlg)

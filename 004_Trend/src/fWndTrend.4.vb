@@ -414,15 +414,16 @@ Partial Public Class fWndTrend
                     intDataCount = 0
                     For intTimeArrayIndex = intSIdx To intEIdx
                         ' The codes 1000000, 1000001 and 1000002 are not plotted as values. A
-                        ' leading code is skipped. A code right after an existing -100000 point is
-                        ' also skipped, so a run of codes becomes at most one -100000 point.
+                        ' code is skipped while the series has no point yet or its last point, kept
+                        ' or written in this batch, is -100000, so a run of codes becomes at most one
+                        ' -100000 point.
                         If (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
                           Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
                           Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
-                            If intOldDataArrayCount = 0 Then
+                            If intOldDataArrayCount + intDataCount = 0 Then
                                 Continue For
                             Else
-                                If dblYArray(intOldDataArrayCount - 1) = -100000 Then
+                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = -100000 Then
                                     Continue For
                                 Else
                                     dblVal = -100000
@@ -504,10 +505,10 @@ Partial Public Class fWndTrend
                         If (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
                           Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
                           Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
-                            If intOldDataArrayCount = 0 Then
+                            If intOldDataArrayCount + intDataCount = 0 Then
                                 Continue For
                             Else
-                                If dblYArray(intOldDataArrayCount - 1) = -100000 Then
+                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = -100000 Then
                                     Continue For
                                 Else
                                     dblVal = -100000
