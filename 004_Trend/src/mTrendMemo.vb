@@ -918,6 +918,7 @@ Public Module mTrendMemo
     End Function
     '---------------------------------------------------------------------------------------------------------------------
     Public Function TrendPara_LoadFile() As Integer
+        Dim sr As StreamReader = Nothing
         Dim i As Integer
         Dim Idx As Integer = 1
         Dim ptn As String()
@@ -937,7 +938,7 @@ Public Module mTrendMemo
                 TrendPara_LoadFile = 0
                 Exit Function
             End If
-            Dim sr As StreamReader = New StreamReader(strFileName, Encoding.GetEncoding(932))
+            sr = New StreamReader(strFileName, Encoding.GetEncoding(932))
             'CSVの区切り
             If sr.Peek() <> -1 Then
                 strLine = sr.ReadLine()
@@ -1125,6 +1126,9 @@ Public Module mTrendMemo
                 msgCap = "Read Error"
             End If
             MessageBox.Show(msgText, msgCap, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If sr IsNot Nothing Then
+                sr.Close()
+            End If
 
             TrendPara_LoadFile = 0
         End Try
