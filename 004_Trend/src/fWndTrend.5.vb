@@ -52,6 +52,7 @@ Partial Public Class fWndTrend
         gTrendInfo.blnClearGraph = False
         fSetting = New fDlgSet
         dlgResult = fSetting.ShowDialog
+        fSetting.Dispose()
 
         If dlgResult = DialogResult.Cancel Then
             Return
