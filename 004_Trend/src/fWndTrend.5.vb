@@ -266,7 +266,7 @@ Partial Public Class fWndTrend
             End If
             ' A False result means no trend channel is selected, and nothing is started.
             If mGetTrendSendParameter(intAryMoniter, strAryCmd) = False Then
-                MessageBox.Show(strMsg, strMsgTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
+                MessageBox.Show(strMsg, strMsgTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
