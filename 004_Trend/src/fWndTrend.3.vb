@@ -492,14 +492,16 @@ Partial Public Class fWndTrend
     Private Sub mGetPrintImage()
         ' Lets pending paint messages run first so the capture shows the current chart contents.
         Application.DoEvents()
+        Dim g1 As Graphics = Nothing
+        Dim g2 As Graphics = Nothing
         Try
 
             ' Get the Graphics context of the Form you wish to print  
-            Dim g1 As Graphics = Me.CreateGraphics()
+            g1 = Me.CreateGraphics()
             ' Create a new Bitmap and Graphics device  
 
             Me.bitmapImage = New Bitmap(Me.Width, Me.Height, g1)
-            Dim g2 As Graphics = Graphics.FromImage(Me.bitmapImage)
+            g2 = Graphics.FromImage(Me.bitmapImage)
 
             ' Get the DeviceContext Handles  
             Dim dc1 As IntPtr = g1.GetHdc()
@@ -521,10 +523,12 @@ Partial Public Class fWndTrend
             ' Clean up  
             g1.ReleaseHdc(dc1)
             g2.ReleaseHdc(dc2)
-            g1.Dispose()
-            g2.Dispose()
         Catch ex As Exception
             Me.bitmapImage = Nothing
+        Finally
+            ' Also after an error: disposing a Graphics releases a device context still taken from it.
+            If g1 IsNot Nothing Then g1.Dispose()
+            If g2 IsNot Nothing Then g2.Dispose()
         End Try
     End Sub
     Private Sub SetFormControlEnableParam(ByRef blnEnable As Object)
