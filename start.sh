@@ -13,4 +13,4 @@ stubs/cable.sh start run 1
 trap '"$root/stubs/cable.sh" stop "$root/run"; "$root/stubs/pdfprinter.sh" stop "$root/run"' EXIT
 if command -v cupsd >/dev/null; then stubs/pdfprinter.sh start run; fi
 cd run
-LD_PRELOAD="$PWD/ptyshim.so" MONO_IOMAP=all mono ../000_Main/src/bin/Debug/net48/TempController.exe
+LD_PRELOAD="$PWD/ptyshim.so" MONO_IOMAP=all mono ../TempController/bin/Debug/net48/TempController.exe

@@ -1,4 +1,4 @@
-' A stand-in for the chart control library that 004_Trend draws with (namespace C1.Win.C1Chart),
+' A stand-in for the chart control library that Trend draws with (namespace C1.Win.C1Chart),
 ' not that library: only the members the trend window uses. It keeps the series data and the axis
 ' ranges the window reads back, and draws each series as lines between its points, broken where
 ' Y = ChartData.Hole, with time labels on X (X values are OLE dates) and the value labels on Y.
