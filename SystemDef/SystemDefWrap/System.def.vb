@@ -982,7 +982,7 @@ Namespace SystemDefWrap
             Dim objDropDown As Object
             Dim intCount As Integer
             For intCount = 0 To objValue.Length - 1
-                objDropDown = CType(objValue(intCount), Object)
+                objDropDown = objValue(intCount)
                 objDropDown.LimitMessage = intSw
             Next
         End Sub
