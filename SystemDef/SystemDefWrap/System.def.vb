@@ -859,10 +859,10 @@ Namespace SystemDefWrap
 
             If blnCheck Then
                 '「ＯＮ」に設定
-                intKeyStatus = 0
+                intKeyStatus = BLND_ON
             Else
                 '「ＯＦＦ」に設定
-                intKeyStatus = 1
+                intKeyStatus = BLND_OFF
             End If
 
             Return intKeyStatus
@@ -922,10 +922,10 @@ Namespace SystemDefWrap
                 objCom.Open()
                 objCom.Close()
 
-                intType = 1 'FLG_OK
+                intType = [Success]
 
             Catch ex As Exception
-                intType = 0 'FLG_NG
+                intType = [Error_]
             End Try
 
             Return intType
