@@ -1679,14 +1679,14 @@ Public Class uMainControl
                         ' 4 is the stop bits. Example: characters 1 to 4 of "N8E1" give BCC off, 8
                         ' data bits, parity E and 1 stop bit. The value must be at least 5
                         ' characters long or Substring throws.
-                        If CType(mstrSetData(Array.IndexOf(mstrSndCmd, "COM")), String).Substring(1, 1).ToUpper().Equals("N") Then
+                        If mstrSetData(Array.IndexOf(mstrSndCmd, "COM")).Substring(1, 1).ToUpper().Equals("N") Then
                             udtCom.intBcc = 0
                         Else
                             udtCom.intBcc = 1
                         End If
-                        udtCom.intDataLen = CType(mstrSetData(Array.IndexOf(mstrSndCmd, "COM")), String).Substring(2, 1)
-                        udtCom.strParity = CType(mstrSetData(Array.IndexOf(mstrSndCmd, "COM")), String).Substring(3, 1).ToUpper()
-                        udtCom.intStopBit = CType(mstrSetData(Array.IndexOf(mstrSndCmd, "COM")), String).Substring(4, 1)
+                        udtCom.intDataLen = mstrSetData(Array.IndexOf(mstrSndCmd, "COM")).Substring(2, 1)
+                        udtCom.strParity = mstrSetData(Array.IndexOf(mstrSndCmd, "COM")).Substring(3, 1).ToUpper()
+                        udtCom.intStopBit = mstrSetData(Array.IndexOf(mstrSndCmd, "COM")).Substring(4, 1)
 
                     ElseIf mstrSndCmd(mintCmdIdx).Equals("BPS") Then
                         ' BPS is in hundreds, for example "96" gives 9600.
