@@ -3113,10 +3113,10 @@ Public Class uMainControl
                 RaiseEvent OnReadTypeComplete("-99999", "")
                 RaiseEvent OnCommunicationError()
             Case MAIN_STATE.GetTrend
-                ' 5 equals GET_TREND.DATA_REQ. From the data phase on, a NAK marks the reading and
+                ' From GET_TREND.DATA_REQ on (the data phase), a NAK marks the reading and
                 ' the trend keeps going. Before it, the trend is abandoned with a Nothing info
                 ' array.
-                If mintLoopCount >= 5 Then
+                If mintLoopCount >= GET_TREND.DATA_REQ Then
                     '測定状態変数にNAKコードを設定
                     If strErrCmd.Equals(" PA") Or strErrCmd.Equals("STP") Then
                     Else
@@ -3235,7 +3235,7 @@ Public Class uMainControl
         End If
 
         If mintMainStatus = MAIN_STATE.GetTrend Then
-            If mintLoopCount >= 5 Then
+            If mintLoopCount >= GET_TREND.DATA_REQ Then
                 ' Same split as for NAK. In the data phase the reading is marked CL_UNCONNECT and
                 ' the trend goes on.
                 mstrReadData(mintCmdIdx) = CL_UNCONNECT
@@ -3278,7 +3278,7 @@ Public Class uMainControl
             mintDoPooling = 0
             DoPooling()
         ElseIf mintMainStatus = MAIN_STATE.GetTrend Then
-            If mintLoopCount >= 5 Then
+            If mintLoopCount >= GET_TREND.DATA_REQ Then
                 strMsg.AppendLine(" CMD = " & strSndCmd & " : ADR = " & mintTrendAdr(mintCmdIdx))
                 RaiseEvent OnTrendError(strMsg.ToString)
                 ' A timeout in the data phase is passed on as a reply carrying CL_UNCONNECT, so
