@@ -1818,7 +1818,7 @@ Public Class uMainControl
            strCmd.Equals("SML") OrElse _
            strCmd.Equals("STI") OrElse _
            strCmd.Equals(" AT") OrElse _
-             (strCmd.Equals("CM1") AndAlso intSet = 1) OrElse _
+             (strCmd.Equals("CM1") AndAlso intSet = PARAM_SET) OrElse _
            strCmd.Equals("BKU") OrElse _
            strCmd.Equals("RES") OrElse _
      (strCmd.Equals("MV1") AndAlso intSet = PARAM_SET) OrElse _
