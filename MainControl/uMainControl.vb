@@ -1452,8 +1452,8 @@ Public Class uMainControl
                         'プログレスバー状態通知
                         RaiseEvent OnProgresStatusChanged(idx, mstrSndCmd.Length - 1)
                         ' Commands not selected for reading are reported as progress and marked
-                        ' blind 1 without any traffic.
-                        mintBlindState(idx) = 1
+                        ' BLND_OFF without any traffic.
+                        mintBlindState(idx) = BLND_OFF
                     End If
                 Next
                 ' Nothing left to read: the last step ends the read.
