@@ -26,7 +26,7 @@ Partial Class uMainControl
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(uMainControl))
         Me.tmrPooling = New System.Windows.Forms.Timer(Me.components)
         Me.ctrlRs232c = New Rs232cControl.uRs232cControl()
-        Me.tmrRetry = New System.Windows.Forms.Timer(Me.components)
+        Me.tmrTrend = New System.Windows.Forms.Timer(Me.components)
         Me.lblVersion = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
@@ -72,7 +72,7 @@ Partial Class uMainControl
 
     End Sub
     Friend WithEvents tmrPooling As System.Windows.Forms.Timer
-    Friend WithEvents tmrRetry As System.Windows.Forms.Timer
+    Friend WithEvents tmrTrend As System.Windows.Forms.Timer
     Public WithEvents ctrlRs232c As Rs232cControl.uRs232cControl
     Friend WithEvents lblVersion As System.Windows.Forms.Label
 

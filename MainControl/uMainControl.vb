@@ -2661,7 +2661,7 @@ Public Class uMainControl
                 '対象アドレスと命令の数が一致していれば処理が可能
                 mintMainStatus = MAIN_STATE.GetTrend
                 mintTrendInterval = intInterval
-                tmrRetry.Stop()
+                tmrTrend.Stop()
                 mintTrendAdr = intAddr
                 mstrTrendCmd = strCommand
                 mintCmdIdx = 0
@@ -2874,8 +2874,8 @@ Public Class uMainControl
                 '次の周期はインターバル経過後に開始する
                 mintCmdIdx = 0
                 mintLoopCount = GET_TREND.DP_1ST_RCV
-                tmrRetry.Interval = CInt(Math.Max(1, mintTrendInterval - mswTrend.ElapsedMilliseconds))
-                tmrRetry.Start()
+                tmrTrend.Interval = CInt(Math.Max(1, mintTrendInterval - mswTrend.ElapsedMilliseconds))
+                tmrTrend.Start()
 
             Case Else
                 mintMainStatus = MAIN_STATE.Idle
@@ -2909,8 +2909,8 @@ Public Class uMainControl
 
     ''' <summary>温度取得インターバル経過</summary>
     ''' <remarks>次の周期のデータ読込みを開始する</remarks>
-    Private Sub tmrRetry_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrRetry.Tick
-        tmrRetry.Stop()
+    Private Sub tmrTrend_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrTrend.Tick
+        tmrTrend.Stop()
         mswTrend.Restart()
         DoGetTrend("", "", False)
     End Sub
