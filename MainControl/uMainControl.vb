@@ -1452,8 +1452,8 @@ Public Class uMainControl
                         'プログレスバー状態通知
                         RaiseEvent OnProgresStatusChanged(idx, mstrSndCmd.Length - 1)
                         ' Commands not selected for reading are reported as progress and marked
-                        ' blind 1 without any traffic.
-                        mintBlindState(idx) = 1
+                        ' BLND_OFF without any traffic.
+                        mintBlindState(idx) = BLND_OFF
                     End If
                 Next
                 ' Nothing left to read: the last step ends the read.
@@ -1679,14 +1679,14 @@ Public Class uMainControl
                         ' 4 is the stop bits. Example: characters 1 to 4 of "N8E1" give BCC off, 8
                         ' data bits, parity E and 1 stop bit. The value must be at least 5
                         ' characters long or Substring throws.
-                        If CType(mstrSetData(Array.IndexOf(mstrSndCmd, "COM")), String).Substring(1, 1).ToUpper().Equals("N") Then
+                        If mstrSetData(Array.IndexOf(mstrSndCmd, "COM")).Substring(1, 1).ToUpper().Equals("N") Then
                             udtCom.intBcc = 0
                         Else
                             udtCom.intBcc = 1
                         End If
-                        udtCom.intDataLen = CType(mstrSetData(Array.IndexOf(mstrSndCmd, "COM")), String).Substring(2, 1)
-                        udtCom.strParity = CType(mstrSetData(Array.IndexOf(mstrSndCmd, "COM")), String).Substring(3, 1).ToUpper()
-                        udtCom.intStopBit = CType(mstrSetData(Array.IndexOf(mstrSndCmd, "COM")), String).Substring(4, 1)
+                        udtCom.intDataLen = mstrSetData(Array.IndexOf(mstrSndCmd, "COM")).Substring(2, 1)
+                        udtCom.strParity = mstrSetData(Array.IndexOf(mstrSndCmd, "COM")).Substring(3, 1).ToUpper()
+                        udtCom.intStopBit = mstrSetData(Array.IndexOf(mstrSndCmd, "COM")).Substring(4, 1)
 
                     ElseIf mstrSndCmd(mintCmdIdx).Equals("BPS") Then
                         ' BPS is in hundreds, for example "96" gives 9600.
@@ -1818,7 +1818,7 @@ Public Class uMainControl
            strCmd.Equals("SML") OrElse _
            strCmd.Equals("STI") OrElse _
            strCmd.Equals(" AT") OrElse _
-             (strCmd.Equals("CM1") AndAlso intSet = 1) OrElse _
+             (strCmd.Equals("CM1") AndAlso intSet = PARAM_SET) OrElse _
            strCmd.Equals("BKU") OrElse _
            strCmd.Equals("RES") OrElse _
      (strCmd.Equals("MV1") AndAlso intSet = PARAM_SET) OrElse _
@@ -2661,7 +2661,7 @@ Public Class uMainControl
                 '対象アドレスと命令の数が一致していれば処理が可能
                 mintMainStatus = MAIN_STATE.GetTrend
                 mintTrendInterval = intInterval
-                tmrRetry.Stop()
+                tmrTrend.Stop()
                 mintTrendAdr = intAddr
                 mstrTrendCmd = strCommand
                 mintCmdIdx = 0
@@ -2874,8 +2874,8 @@ Public Class uMainControl
                 '次の周期はインターバル経過後に開始する
                 mintCmdIdx = 0
                 mintLoopCount = GET_TREND.DP_1ST_RCV
-                tmrRetry.Interval = CInt(Math.Max(1, mintTrendInterval - mswTrend.ElapsedMilliseconds))
-                tmrRetry.Start()
+                tmrTrend.Interval = CInt(Math.Max(1, mintTrendInterval - mswTrend.ElapsedMilliseconds))
+                tmrTrend.Start()
 
             Case Else
                 mintMainStatus = MAIN_STATE.Idle
@@ -2909,8 +2909,8 @@ Public Class uMainControl
 
     ''' <summary>温度取得インターバル経過</summary>
     ''' <remarks>次の周期のデータ読込みを開始する</remarks>
-    Private Sub tmrRetry_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrRetry.Tick
-        tmrRetry.Stop()
+    Private Sub tmrTrend_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrTrend.Tick
+        tmrTrend.Stop()
         mswTrend.Restart()
         DoGetTrend("", "", False)
     End Sub
@@ -3113,10 +3113,10 @@ Public Class uMainControl
                 RaiseEvent OnReadTypeComplete("-99999", "")
                 RaiseEvent OnCommunicationError()
             Case MAIN_STATE.GetTrend
-                ' 5 equals GET_TREND.DATA_REQ. From the data phase on, a NAK marks the reading and
+                ' From GET_TREND.DATA_REQ on (the data phase), a NAK marks the reading and
                 ' the trend keeps going. Before it, the trend is abandoned with a Nothing info
                 ' array.
-                If mintLoopCount >= 5 Then
+                If mintLoopCount >= GET_TREND.DATA_REQ Then
                     '測定状態変数にNAKコードを設定
                     If strErrCmd.Equals(" PA") Or strErrCmd.Equals("STP") Then
                     Else
@@ -3235,7 +3235,7 @@ Public Class uMainControl
         End If
 
         If mintMainStatus = MAIN_STATE.GetTrend Then
-            If mintLoopCount >= 5 Then
+            If mintLoopCount >= GET_TREND.DATA_REQ Then
                 ' Same split as for NAK. In the data phase the reading is marked CL_UNCONNECT and
                 ' the trend goes on.
                 mstrReadData(mintCmdIdx) = CL_UNCONNECT
@@ -3278,7 +3278,7 @@ Public Class uMainControl
             mintDoPooling = 0
             DoPooling()
         ElseIf mintMainStatus = MAIN_STATE.GetTrend Then
-            If mintLoopCount >= 5 Then
+            If mintLoopCount >= GET_TREND.DATA_REQ Then
                 strMsg.AppendLine(" CMD = " & strSndCmd & " : ADR = " & mintTrendAdr(mintCmdIdx))
                 RaiseEvent OnTrendError(strMsg.ToString)
                 ' A timeout in the data phase is passed on as a reply carrying CL_UNCONNECT, so
