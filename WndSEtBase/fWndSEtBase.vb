@@ -79,7 +79,7 @@ Public Class fWndSEtBase
 
         ' Only language value 0 uses the Japanese layout heights. Every other value uses the
         ' English ones.
-        If mintOsLanguage = 0 Then
+        If mintOsLanguage = cSystemDef.OS_LANGUAGE.LANG_JAPANESE Then
             EditIfControl_Height = EditIfControl_JP.Height
             EditIfControl_Height1 = EditIfControl_JP.Height1
             EditIfControl_Interval = EditIfControl_JP.Interval

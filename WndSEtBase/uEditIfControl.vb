@@ -99,7 +99,7 @@ Public Class uEditIfControl
         InitializeComponent()
         ' Every message branch tests only for LANG_JAPANESE; any other value gives the English
         ' texts.
-        mintOsLanguage = 0
+        mintOsLanguage = OS_LANGUAGE.LANG_JAPANESE
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         Call InitControl()
     End Sub
@@ -317,7 +317,7 @@ Public Class uEditIfControl
             Me.lblValue.TabStop = False
             Me.txtValue.TabStop = False
             Select Case mintItemType
-                Case 0
+                Case INP_IF.NUMERIC
                     ' Y is reset to the top before layout recentres it.
                     Dim tmpPoint As Point = Me.nudValue.Location
                     tmpPoint.Y = 0
@@ -327,7 +327,7 @@ Public Class uEditIfControl
                     Me.lblValue.Visible = False
                     Me.txtValue.Visible = False
                     Me.nudValue.TabStop = True
-                Case 1
+                Case INP_IF.COMBO
                     ' A combo type needs at least one combo, and a count of 0 would make
                     ' SetComboLocation divide by zero.
                     If mintComboCount = 0 Then mintComboCount = 1
@@ -341,7 +341,7 @@ Public Class uEditIfControl
                     Me.lblValue.Visible = False
                     Me.txtValue.Visible = False
                     Me.cboValue1.TabStop = True
-                Case 2
+                Case INP_IF.LABEL
                     Dim tmpPoint As Point = Me.lblValue.Location
                     tmpPoint.Y = 0
                     Me.lblValue.Location = tmpPoint
@@ -350,7 +350,7 @@ Public Class uEditIfControl
                     Me.lblValue.Visible = True
                     Me.txtValue.Visible = False
                     Me.lblValue.TabStop = True
-                Case 3
+                Case INP_IF.TEXT
                     Dim tmpPoint As Point = Me.txtValue.Location
                     tmpPoint.Y = 0
                     Me.txtValue.Location = tmpPoint
@@ -1488,7 +1488,7 @@ Public Class uEditIfControl
         ' buttons on the first row only (the chkSelect height) and top-aligns the title above the
         ' stacked combos.
         Dim intTempHeight As Integer = Me.Height
-        If mintComboPosition = 0 Then
+        If mintComboPosition = ComboPositionCST.COMBO_OPEN_DOWN Then
             Me.lblTitle.TextAlign = ContentAlignment.MiddleLeft
         Else
             intTempHeight = chkSelect.Height
@@ -1516,7 +1516,7 @@ Public Class uEditIfControl
         udtLoca.Y = intTempHeight \ 2 - Me.chkBlind.Height \ 2
         Me.chkBlind.Location = udtLoca
         Select Case mintItemType
-            Case 0
+            Case INP_IF.NUMERIC
                 'Numeric 
                 udtLoca.X = Me.chkSelect.Location.X + Me.chkSelect.Width + OFFSET_X
                 udtLoca.Y = intTempHeight \ 2 - Me.nudValue.Height \ 2
@@ -1529,13 +1529,13 @@ Public Class uEditIfControl
                 udtLoca.Y = intTempHeight \ 2 - Me.lblUnit.Height \ 2
                 Me.lblUnit.Location = udtLoca
                 Me.lblUnit.Visible = True
-            Case 1
+            Case INP_IF.COMBO
                 'Combo
                 Call SetComboLocation()
                 ' In combo mode the single unit label is hidden; position 1 uses the per-combo
                 ' unit labels instead.
                 Me.lblUnit.Visible = False
-            Case 2
+            Case INP_IF.LABEL
                 'Label
                 udtLoca.X = Me.chkSelect.Location.X + Me.chkSelect.Width + OFFSET_X
                 udtLoca.Y = intTempHeight \ 2 - Me.lblValue.Height \ 2
@@ -1545,7 +1545,7 @@ Public Class uEditIfControl
                 udtLoca.Y = intTempHeight \ 2 - Me.lblUnit.Height \ 2
                 Me.lblUnit.Location = udtLoca
                 Me.lblUnit.Visible = True
-            Case 3
+            Case INP_IF.TEXT
                 'Textbox
                 udtLoca.X = Me.chkSelect.Location.X + Me.chkSelect.Width + OFFSET_X
                 udtLoca.Y = intTempHeight \ 2 - Me.lblValue.Height \ 2
@@ -1616,7 +1616,7 @@ Public Class uEditIfControl
         intSize = (chkBlind.Location.X - udtLoca.X - OFFSET_X) \ mintComboCount
         udtLoca.X = udtLoca.X - intSize
 
-        If mintComboPosition = 0 Then
+        If mintComboPosition = ComboPositionCST.COMBO_OPEN_DOWN Then
             udtLoca.X = chkSelect.Location.X + chkSelect.Width + OFFSET_X
             intSize = (chkBlind.Location.X - udtLoca.X - OFFSET_X) \ mintComboCount
             udtLoca.X = udtLoca.X - intSize
