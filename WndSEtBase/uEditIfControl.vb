@@ -580,10 +580,8 @@ Public Class uEditIfControl
     ''' <remarks></remarks>
     Public Property IsComboValueAllString(ByVal intIdx As Integer) As String
         Get
-            Dim strRetString As String
             If mcboValue(intIdx).Text.Equals(String.Empty) = False Then
-                strRetString = mcboValue(intIdx).Text
-                Return strRetString
+                Return mcboValue(intIdx).Text
             Else
                 Return String.Empty
             End If
@@ -619,11 +617,8 @@ Public Class uEditIfControl
     ''' <remarks></remarks>
     Public Property IsComboValueString(ByVal intIdx As Integer) As String
         Get
-            Dim strRetString, strVal As String
             If mcboValue(intIdx).Text.Equals(String.Empty) = False Then
-                strVal = mcboValue(intIdx).Text.Substring(0, mcboValue(intIdx).Text.IndexOf(":"))
-                strRetString = strVal
-                Return strRetString
+                Return mcboValue(intIdx).Text.Substring(0, mcboValue(intIdx).Text.IndexOf(":"))
             Else
                 ' The indexed overload returns String.Empty when nothing is selected.
                 Return String.Empty
@@ -675,11 +670,8 @@ Public Class uEditIfControl
     ''' <remarks></remarks>
     Public Property IsComboValueString() As String
         Get
-            Dim strRetString, strVal As String
             If Me.cboValue1.Text.Equals(String.Empty) = False Then
-                strVal = Me.cboValue1.Text.Substring(0, Me.cboValue1.Text.IndexOf(":"))
-                strRetString = strVal
-                Return strRetString
+                Return Me.cboValue1.Text.Substring(0, Me.cboValue1.Text.IndexOf(":"))
             Else
                 ' The parameterless overload returns "-1" here (the Integer is converted to
                 ' String), so callers must check for "-1", not for an empty string.
@@ -730,10 +722,8 @@ Public Class uEditIfControl
     ''' <remarks></remarks>
     Public Property IsComboText() As String
         Get
-            Dim strRetString As String
             If Me.cboValue1.Text.Equals(String.Empty) = False Then
-                strRetString = Me.cboValue1.Text
-                Return strRetString
+                Return Me.cboValue1.Text
             Else
                 ' Like IsComboValueString, an empty selection comes back as the text "-1".
                 Return -1
@@ -1368,15 +1358,13 @@ Public Class uEditIfControl
         Dim intSelIdx As Integer
         Dim strIdx As String
         Dim strVal As String
-        Dim objIdxType As String
 
         intSelIdx = -1
         strIdx = String.Empty
         TryIsComboValueString = False
         ' Accepts only Int32 and String. Any other type, including Long and Decimal, returns
         ' False, and Nothing throws on GetType.
-        objIdxType = objIdx.GetType.Name
-        Select Case objIdxType
+        Select Case objIdx.GetType.Name
             Case "Int32"
                 ' An Int32 is compared as its plain text, so 7 matches "7:..." but not "07:...".
                 strIdx = CStr(CInt(objIdx))
