@@ -99,7 +99,7 @@ Public Class uEditIfControl
         InitializeComponent()
         ' Every message branch tests only for LANG_JAPANESE; any other value gives the English
         ' texts.
-        mintOsLanguage = 0
+        mintOsLanguage = OS_LANGUAGE.LANG_JAPANESE
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         Call InitControl()
     End Sub
@@ -317,7 +317,7 @@ Public Class uEditIfControl
             Me.lblValue.TabStop = False
             Me.txtValue.TabStop = False
             Select Case mintItemType
-                Case 0
+                Case INP_IF.NUMERIC
                     ' Y is reset to the top before layout recentres it.
                     Dim tmpPoint As Point = Me.nudValue.Location
                     tmpPoint.Y = 0
@@ -327,7 +327,7 @@ Public Class uEditIfControl
                     Me.lblValue.Visible = False
                     Me.txtValue.Visible = False
                     Me.nudValue.TabStop = True
-                Case 1
+                Case INP_IF.COMBO
                     ' A combo type needs at least one combo, and a count of 0 would make
                     ' SetComboLocation divide by zero.
                     If mintComboCount = 0 Then mintComboCount = 1
@@ -341,7 +341,7 @@ Public Class uEditIfControl
                     Me.lblValue.Visible = False
                     Me.txtValue.Visible = False
                     Me.cboValue1.TabStop = True
-                Case 2
+                Case INP_IF.LABEL
                     Dim tmpPoint As Point = Me.lblValue.Location
                     tmpPoint.Y = 0
                     Me.lblValue.Location = tmpPoint
@@ -350,7 +350,7 @@ Public Class uEditIfControl
                     Me.lblValue.Visible = True
                     Me.txtValue.Visible = False
                     Me.lblValue.TabStop = True
-                Case 3
+                Case INP_IF.TEXT
                     Dim tmpPoint As Point = Me.txtValue.Location
                     tmpPoint.Y = 0
                     Me.txtValue.Location = tmpPoint
@@ -580,10 +580,8 @@ Public Class uEditIfControl
     ''' <remarks></remarks>
     Public Property IsComboValueAllString(ByVal intIdx As Integer) As String
         Get
-            Dim strRetString As String
             If mcboValue(intIdx).Text.Equals(String.Empty) = False Then
-                strRetString = mcboValue(intIdx).Text
-                Return strRetString
+                Return mcboValue(intIdx).Text
             Else
                 Return String.Empty
             End If
@@ -619,11 +617,8 @@ Public Class uEditIfControl
     ''' <remarks></remarks>
     Public Property IsComboValueString(ByVal intIdx As Integer) As String
         Get
-            Dim strRetString, strVal As String
             If mcboValue(intIdx).Text.Equals(String.Empty) = False Then
-                strVal = mcboValue(intIdx).Text.Substring(0, mcboValue(intIdx).Text.IndexOf(":"))
-                strRetString = strVal
-                Return strRetString
+                Return mcboValue(intIdx).Text.Substring(0, mcboValue(intIdx).Text.IndexOf(":"))
             Else
                 ' The indexed overload returns String.Empty when nothing is selected.
                 Return String.Empty
@@ -675,11 +670,8 @@ Public Class uEditIfControl
     ''' <remarks></remarks>
     Public Property IsComboValueString() As String
         Get
-            Dim strRetString, strVal As String
             If Me.cboValue1.Text.Equals(String.Empty) = False Then
-                strVal = Me.cboValue1.Text.Substring(0, Me.cboValue1.Text.IndexOf(":"))
-                strRetString = strVal
-                Return strRetString
+                Return Me.cboValue1.Text.Substring(0, Me.cboValue1.Text.IndexOf(":"))
             Else
                 ' The parameterless overload returns "-1" here (the Integer is converted to
                 ' String), so callers must check for "-1", not for an empty string.
@@ -730,10 +722,8 @@ Public Class uEditIfControl
     ''' <remarks></remarks>
     Public Property IsComboText() As String
         Get
-            Dim strRetString As String
             If Me.cboValue1.Text.Equals(String.Empty) = False Then
-                strRetString = Me.cboValue1.Text
-                Return strRetString
+                Return Me.cboValue1.Text
             Else
                 ' Like IsComboValueString, an empty selection comes back as the text "-1".
                 Return -1
@@ -1368,15 +1358,13 @@ Public Class uEditIfControl
         Dim intSelIdx As Integer
         Dim strIdx As String
         Dim strVal As String
-        Dim objIdxType As String
 
         intSelIdx = -1
         strIdx = String.Empty
         TryIsComboValueString = False
         ' Accepts only Int32 and String. Any other type, including Long and Decimal, returns
         ' False, and Nothing throws on GetType.
-        objIdxType = objIdx.GetType.Name
-        Select Case objIdxType
+        Select Case objIdx.GetType.Name
             Case "Int32"
                 ' An Int32 is compared as its plain text, so 7 matches "7:..." but not "07:...".
                 strIdx = CStr(CInt(objIdx))
@@ -1488,7 +1476,7 @@ Public Class uEditIfControl
         ' buttons on the first row only (the chkSelect height) and top-aligns the title above the
         ' stacked combos.
         Dim intTempHeight As Integer = Me.Height
-        If mintComboPosition = 0 Then
+        If mintComboPosition = ComboPositionCST.COMBO_OPEN_DOWN Then
             Me.lblTitle.TextAlign = ContentAlignment.MiddleLeft
         Else
             intTempHeight = chkSelect.Height
@@ -1516,7 +1504,7 @@ Public Class uEditIfControl
         udtLoca.Y = intTempHeight \ 2 - Me.chkBlind.Height \ 2
         Me.chkBlind.Location = udtLoca
         Select Case mintItemType
-            Case 0
+            Case INP_IF.NUMERIC
                 'Numeric 
                 udtLoca.X = Me.chkSelect.Location.X + Me.chkSelect.Width + OFFSET_X
                 udtLoca.Y = intTempHeight \ 2 - Me.nudValue.Height \ 2
@@ -1529,13 +1517,13 @@ Public Class uEditIfControl
                 udtLoca.Y = intTempHeight \ 2 - Me.lblUnit.Height \ 2
                 Me.lblUnit.Location = udtLoca
                 Me.lblUnit.Visible = True
-            Case 1
+            Case INP_IF.COMBO
                 'Combo
                 Call SetComboLocation()
                 ' In combo mode the single unit label is hidden; position 1 uses the per-combo
                 ' unit labels instead.
                 Me.lblUnit.Visible = False
-            Case 2
+            Case INP_IF.LABEL
                 'Label
                 udtLoca.X = Me.chkSelect.Location.X + Me.chkSelect.Width + OFFSET_X
                 udtLoca.Y = intTempHeight \ 2 - Me.lblValue.Height \ 2
@@ -1545,7 +1533,7 @@ Public Class uEditIfControl
                 udtLoca.Y = intTempHeight \ 2 - Me.lblUnit.Height \ 2
                 Me.lblUnit.Location = udtLoca
                 Me.lblUnit.Visible = True
-            Case 3
+            Case INP_IF.TEXT
                 'Textbox
                 udtLoca.X = Me.chkSelect.Location.X + Me.chkSelect.Width + OFFSET_X
                 udtLoca.Y = intTempHeight \ 2 - Me.lblValue.Height \ 2
@@ -1616,7 +1604,7 @@ Public Class uEditIfControl
         intSize = (chkBlind.Location.X - udtLoca.X - OFFSET_X) \ mintComboCount
         udtLoca.X = udtLoca.X - intSize
 
-        If mintComboPosition = 0 Then
+        If mintComboPosition = ComboPositionCST.COMBO_OPEN_DOWN Then
             udtLoca.X = chkSelect.Location.X + chkSelect.Width + OFFSET_X
             intSize = (chkBlind.Location.X - udtLoca.X - OFFSET_X) \ mintComboCount
             udtLoca.X = udtLoca.X - intSize
