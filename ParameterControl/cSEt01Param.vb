@@ -316,7 +316,7 @@ Public Class cSEt01Param
         ' The group command "001" must also be in strCommand. Its blind goes to slot 0 of
         ' SEtBlind.
         i = Array.IndexOf(strCommand, "001")
-        mclsLimitParam.SEtBlind(0) = intBlind(i)
+        mclsLimitParam.SEtBlind(cSystemDef.BLIND.IDX_SET01) = intBlind(i)
 
         ' This always reports success. Bad input shows up only as an exception.
         Return 1

@@ -354,7 +354,7 @@ Public Class cSEt02Param
 
         ' The group command "002" must be present. Its blind goes to slot 1 of SEtBlind.
         i = Array.IndexOf(strCommand, "002")
-        mclsLimitParam.SEtBlind(1) = intBlind(i)
+        mclsLimitParam.SEtBlind(cSystemDef.BLIND.IDX_SET02) = intBlind(i)
 
         Return 1
 

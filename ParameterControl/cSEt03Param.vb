@@ -204,7 +204,7 @@ Public Class cSEt03Param
         ' the index is -1 and the access throws.
         intID = Array.IndexOf(Of String)(strCommand, "003")
 
-        mclsLimitParam.SEtBlind(2) = intBlind(intID)
+        mclsLimitParam.SEtBlind(cSystemDef.BLIND.IDX_SET03) = intBlind(intID)
 
         ' This overload always reports 1. Failures show up only as exceptions.
         Return 1

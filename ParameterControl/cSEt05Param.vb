@@ -271,7 +271,7 @@ Public Class cSEt05Param
 
         ' Row 0 reads the blind flag of command "005" into SEtBlind(4).
         intP = Array.IndexOf(strCommand, Format(mintSEtIdx + 5, "000"))
-        mclsLimitParam.SEtBlind(4 + mintSEtIdx) = intBlind(intP)
+        mclsLimitParam.SEtBlind(cSystemDef.BLIND.IDX_SET05 + mintSEtIdx) = intBlind(intP)
         ' Always returns 1; a bad input throws instead.
         Return 1
 

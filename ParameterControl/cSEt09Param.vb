@@ -792,7 +792,7 @@ Public Class cSEt09Param
         ' it overwrites that slot. The blind flag found there goes into SEtBlind(8). That command
         ' must also be present in strCommand, or intBlind(-1) throws.
         intIndex(8) = Array.IndexOf(strCommand, gstrCmdBlind(8))
-        mclsLimitParam.SEtBlind(8) = intBlind(intIndex(8))
+        mclsLimitParam.SEtBlind(BLIND.IDX_SET09) = intBlind(intIndex(8))
 
 
         Return 1

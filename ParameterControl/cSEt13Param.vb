@@ -363,7 +363,7 @@ Public Class cSEt13Param
         ' The blind flag of the "013" entry is stored in slot 12 of SEtBlind, apart from the
         ' per-item flags set above.
         intCnt = Array.IndexOf(strCommand, "013") 'Limit Blind
-        mclsLimitParam.SEtBlind(12) = intBlind(intCnt)
+        mclsLimitParam.SEtBlind(BLIND.IDX_SET13) = intBlind(intCnt)
 
         ' Always returns 1. Failures show up as exceptions, not as a return code.
         Return 1

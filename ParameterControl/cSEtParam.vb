@@ -307,7 +307,7 @@ Public Class cSEt10Param
         ' The blind flag of the "010" entry is kept in SEtBlind(9), and "010" must also be in
         ' strCommand.
         intIdx = Array.IndexOf(strCommand, "010")
-        mclsLimitParam.SEtBlind(9) = intBlind(intIdx)
+        mclsLimitParam.SEtBlind(BLIND.IDX_SET10) = intBlind(intIdx)
 
         ' This always returns 1; bad input throws instead of returning 0.
         Return 1
@@ -408,7 +408,7 @@ Public Class cSEt11Param
         Next
 
         intIdx = Array.IndexOf(strCommand, "011")
-        mclsLimitParam.SEtBlind(10) = intBlind(intIdx)
+        mclsLimitParam.SEtBlind(BLIND.IDX_SET11) = intBlind(intIdx)
 
         Return 1
 
@@ -722,7 +722,7 @@ Public Class cSEt12Param
 
         ' The blind flag of the "012" entry is kept in SEtBlind(11).
         intIdx = Array.IndexOf(strCommand, "012")
-        mclsLimitParam.SEtBlind(11) = intBlind(intIdx)
+        mclsLimitParam.SEtBlind(BLIND.IDX_SET12) = intBlind(intIdx)
 
         Return 1
 
