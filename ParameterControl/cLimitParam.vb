@@ -2348,10 +2348,10 @@ Public Class cLimitParam
                     ' under a temperature type. With no decimal place, decCoeff stays 1 in
                     ' every direction.
                     Case 1
-                        If IsInpType(mintValINP) = 0 And IsInpType(Value) = 1 Then
+                        If IsInpType(mintValINP) = InpTyp.TEMP And IsInpType(Value) = InpTyp.VA Then
                             '温度入力⇒工業値入力 
                             decCoeff = 1
-                        ElseIf IsInpType(mintValINP) = 1 And IsInpType(Value) = 0 Then
+                        ElseIf IsInpType(mintValINP) = InpTyp.VA And IsInpType(Value) = InpTyp.TEMP Then
                             '工業値入力⇒温度入力 
                             decCoeff = CDec(0.1)
                         End If
@@ -2366,7 +2366,7 @@ Public Class cLimitParam
                         ' is then applied on top to the fields listed below. Example with two
                         ' places: WZ1 250 becomes 2500 inside ValDP, then 250 here. The clamp
                         ' against the new type's limits comes after both steps.
-                        If IsInpType(mintValINP) = 1 And IsInpType(Value) = 0 Then
+                        If IsInpType(mintValINP) = InpTyp.VA And IsInpType(Value) = InpTyp.TEMP Then
                             '工業値入力⇒温度入力 小数点位置を強制的に１桁に設定する 
                             ValDP = 1
                             decCoeff = CDec(0.1)
@@ -2588,7 +2588,7 @@ Public Class cLimitParam
     ''' </summary>
     Private Function CalcDP(ByVal decSource As Decimal, ByVal intNewDp As Integer) As Decimal
         '工業値入力の場合は小数点位置に合わせて値を換算する
-        If IsInpType() <> 0 Then
+        If IsInpType() <> InpTyp.TEMP Then
             ' The scaling is computed in Double, not Decimal, and converted back with CDec.
             Return CDec(Convert.ToDouble(decSource) * Math.Pow(10, mintValDP) * Math.Pow(10, -intNewDp))
         Else

@@ -65,7 +65,7 @@ Public Class cSEt01Param
         udtItemInfo = cSystemDef.ITEM_INFO.Init()
         ' With input type 0, only ValDP 0 or 1 has limits. Any other ValDP leaves max, min and
         ' step at 0.
-        If mclsLimitParam.IsInpType(-1) = 0 Then
+        If mclsLimitParam.IsInpType(-1) = cSystemDef.InpTyp.TEMP Then
             Select Case mclsLimitParam.ValDP
                     Case 0
                         udtItemInfo.LimitParam.decMax = 2999D

@@ -27,7 +27,7 @@ Public Class cSEt02Param
         ' them.
         Dim udtLimitParam As cSystemDef.LIMIT_PARAM
 
-        If mclsLimitParam.IsInpType(-1) = 0 Then
+        If mclsLimitParam.IsInpType(-1) = cSystemDef.InpTyp.TEMP Then
             ' Any nonzero ValDP gets 999.9 here, but the step below still follows ValDP. ValDP 2
             ' therefore gives 999.9 as the maximum with a 0.01 step.
             If mclsLimitParam.ValDP = 0 Then

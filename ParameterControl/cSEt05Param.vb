@@ -78,7 +78,7 @@ Public Class cSEt05Param
         htParam("E" & strParamNo & "L") = udtItemInfo
 
         ' C
-        If mclsLimitParam.IsInpType() = 0 Then
+        If mclsLimitParam.IsInpType() = cSystemDef.InpTyp.TEMP Then
             If mclsLimitParam.ValDP = 0 Then
                 udtLimitParam.decMax = 999
                 udtLimitParam.decMin = 0

@@ -83,7 +83,7 @@ Public Class cSEt10Param
         udtCSEt10("PVG") = udtItemInfo
 
         'プロセス値↑(PVS)
-        If mclsLimitParam.IsInpType = 0 Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             ' For input type 0 the range is ±999 at DP 0 and ±999.9 for any other DP, while
             ' the step still follows DP. Other input types allow ±9999 counts, which is ±99.99
             ' at DP 2.
