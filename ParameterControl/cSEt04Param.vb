@@ -81,7 +81,7 @@ Public Class cSEt04Param
         udtLimitParam.decMax = CDec(100)
         udtLimitParam.decMin = CDec(0)
         udtLimitParam.decIncriment = CDec(0.1)
-        udtLimitParam.intDecimalPlaces = CInt(1)
+        udtLimitParam.intDecimalPlaces = 1
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMV1
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.MV1)
@@ -96,7 +96,7 @@ Public Class cSEt04Param
         udtLimitParam.decMax = CDec(10)
         udtLimitParam.decMin = CDec(0.1)
         udtLimitParam.decIncriment = CDec(0.1)
-        udtLimitParam.intDecimalPlaces = CInt(1)
+        udtLimitParam.intDecimalPlaces = 1
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValATG
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.ATG)
@@ -165,7 +165,7 @@ Public Class cSEt04Param
         udtLimitParam.decMax = CDec(200)
         udtLimitParam.decMin = CDec(0.1)
         udtLimitParam.decIncriment = CDec(0.1)
-        udtLimitParam.intDecimalPlaces = CInt(1)
+        udtLimitParam.intDecimalPlaces = 1
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValP1
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.P1)
@@ -184,7 +184,7 @@ Public Class cSEt04Param
         udtLimitParam.decMax = CDec(3600)
         udtLimitParam.decMin = CDec(0)
         udtLimitParam.decIncriment = CDec(1)
-        udtLimitParam.intDecimalPlaces = CInt(0)
+        udtLimitParam.intDecimalPlaces = 0
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = CDec(mclsLimitParam.ValI1)
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.I1)
@@ -248,7 +248,7 @@ Public Class cSEt04Param
         udtLimitParam.decMax = CDec(120)
         udtLimitParam.decMin = CDec(0.1)
         udtLimitParam.decIncriment = CDec(0.1)
-        udtLimitParam.intDecimalPlaces = CInt(1)
+        udtLimitParam.intDecimalPlaces = 1
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValT1
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.T1)
@@ -261,7 +261,7 @@ Public Class cSEt04Param
         udtLimitParam.decMax = CDec(110)
         udtLimitParam.decMin = CDec(0)
         udtLimitParam.decIncriment = CDec(0.1)
-        udtLimitParam.intDecimalPlaces = CInt(1)
+        udtLimitParam.intDecimalPlaces = 1
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValARW
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.ARW)
@@ -338,7 +338,7 @@ Public Class cSEt04Param
         udtLimitParam.decMax = CDec(100)
         udtLimitParam.decMin = CDec(0)
         udtLimitParam.decIncriment = CDec(0.1)
-        udtLimitParam.intDecimalPlaces = CInt(1)
+        udtLimitParam.intDecimalPlaces = 1
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValMV2
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.MV2)
@@ -347,7 +347,7 @@ Public Class cSEt04Param
         udtLimitParam.decMax = CDec(10)
         udtLimitParam.decMin = CDec(0.1)
         udtLimitParam.decIncriment = CDec(0.01)
-        udtLimitParam.intDecimalPlaces = CInt(2)
+        udtLimitParam.intDecimalPlaces = 2
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPC1
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.PC1)
@@ -372,7 +372,7 @@ Public Class cSEt04Param
             udtLimitParam.decMin = CDec(-100)
         End If
         udtLimitParam.decIncriment = CDec(0.1)
-        udtLimitParam.intDecimalPlaces = CInt(1)
+        udtLimitParam.intDecimalPlaces = 1
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPBB
         udtItemInfo.CheckValue = mclsLimitParam.SEt04ParamRWBL(SEt04.PBB)
