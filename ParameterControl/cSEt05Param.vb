@@ -238,36 +238,36 @@ Public Class cSEt05Param
     Optional ByVal intLoadFile As Integer = 0) As Integer
 
         Dim intMax As Integer = System.Enum.GetNames(GetType(cSystemDef.SEtxx)).Length - 1
-        Dim shtCmdP(intMax) As Integer            ' Command Postion
+        Dim intCmdP(intMax) As Integer            ' Command Postion
         Dim intP As Integer
         Dim udtRWBL As cSystemDef.CHECK_VALUE
 
         For intP = 0 To intMax
             udtRWBL = cSystemDef.CHECK_VALUE.Init
             ' A command that is missing gives -1, and the array reads below then throw.
-            shtCmdP(intP) = Array.IndexOf(strCommand, cSystemDef.gstrCmdSet05(mintSEtIdx, intP))
+            intCmdP(intP) = Array.IndexOf(strCommand, cSystemDef.gstrCmdSet05(mintSEtIdx, intP))
             udtRWBL = mclsLimitParam.SEt05ParamRWBL(mintSEtIdx, intP)
-            udtRWBL.intBlind = intBlind(shtCmdP(intP))
-            udtRWBL.blnSelected = IIf(intExec(shtCmdP(intP)) = 1, True, False)
+            udtRWBL.intBlind = intBlind(intCmdP(intP))
+            udtRWBL.blnSelected = IIf(intExec(intCmdP(intP)) = 1, True, False)
             mclsLimitParam.SEt05ParamRWBL(mintSEtIdx, intP) = udtRWBL
         Next
 
         ' With intLoadFile 1 every value is taken from strData, whatever its exec flag says.
-        If intExec(shtCmdP(0)) = 1 OrElse intLoadFile = 1 Then
+        If intExec(intCmdP(0)) = 1 OrElse intLoadFile = 1 Then
             ' strData must be at least five characters, laid out as in GetParamSendFormat.
-            mclsLimitParam.ValEx1(mintSEtIdx, 0) = strData(shtCmdP(0)).Substring(3, 1)
-            mclsLimitParam.ValEx1(mintSEtIdx, 1) = strData(shtCmdP(0)).Substring(4, 1)
+            mclsLimitParam.ValEx1(mintSEtIdx, 0) = strData(intCmdP(0)).Substring(3, 1)
+            mclsLimitParam.ValEx1(mintSEtIdx, 1) = strData(intCmdP(0)).Substring(4, 1)
         End If
         ' Undoes the send scaling, e.g. "00125" with ValDP 1 becomes 12.5.
-        If intExec(shtCmdP(1)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExH(mintSEtIdx) = CInt(strData(shtCmdP(1))) * 10 ^ -mclsLimitParam.ValDP
-        If intExec(shtCmdP(2)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExL(mintSEtIdx) = CInt(strData(shtCmdP(2))) * 10 ^ -mclsLimitParam.ValDP
-        If intExec(shtCmdP(3)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExC(mintSEtIdx) = CInt(strData(shtCmdP(3))) * 10 ^ -mclsLimitParam.ValDP
-        If intExec(shtCmdP(4)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExT(mintSEtIdx) = CInt(strData(shtCmdP(4)))
-        If intExec(shtCmdP(5)) = 1 OrElse intLoadFile = 1 Then
-            mclsLimitParam.ValEx2(mintSEtIdx, 0) = strData(shtCmdP(5)).Substring(3, 1)
-            mclsLimitParam.ValEx2(mintSEtIdx, 1) = strData(shtCmdP(5)).Substring(4, 1)
+        If intExec(intCmdP(1)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExH(mintSEtIdx) = CInt(strData(intCmdP(1))) * 10 ^ -mclsLimitParam.ValDP
+        If intExec(intCmdP(2)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExL(mintSEtIdx) = CInt(strData(intCmdP(2))) * 10 ^ -mclsLimitParam.ValDP
+        If intExec(intCmdP(3)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExC(mintSEtIdx) = CInt(strData(intCmdP(3))) * 10 ^ -mclsLimitParam.ValDP
+        If intExec(intCmdP(4)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExT(mintSEtIdx) = CInt(strData(intCmdP(4)))
+        If intExec(intCmdP(5)) = 1 OrElse intLoadFile = 1 Then
+            mclsLimitParam.ValEx2(mintSEtIdx, 0) = strData(intCmdP(5)).Substring(3, 1)
+            mclsLimitParam.ValEx2(mintSEtIdx, 1) = strData(intCmdP(5)).Substring(4, 1)
         End If
-        If intExec(shtCmdP(6)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExP(mintSEtIdx) = strData(shtCmdP(6))
+        If intExec(intCmdP(6)) = 1 OrElse intLoadFile = 1 Then mclsLimitParam.ValExP(mintSEtIdx) = strData(intCmdP(6))
 
         ' Row 0 reads the blind flag of command "005" into SEtBlind(4).
         intP = Array.IndexOf(strCommand, Format(mintSEtIdx + 5, "000"))
