@@ -34,7 +34,7 @@ Public Class cSEt10Param
 
         ' 構造体宣言
         Dim udtItemInfo As ITEM_INFO = ITEM_INFO.Init
-        Dim udtCSEt10 As Hashtable = New Hashtable
+        Dim htParam As Hashtable = New Hashtable
 
         ' SEt10情報初期化
         udtItemInfo = ITEM_INFO.Init
@@ -42,7 +42,7 @@ Public Class cSEt10Param
         '入力チャネル(INP)
         udtItemInfo.EditValue.strIdx(0) = Format(mclsLimitParam.ValINP, "00")
         udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(0)
-        udtCSEt10("INP") = udtItemInfo
+        htParam("INP") = udtItemInfo
 
         ' Full Scale High
         udtItemInfo = ITEM_INFO.Init
@@ -56,7 +56,7 @@ Public Class cSEt10Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValFSH
         udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(1)
-        udtCSEt10("FSH") = udtItemInfo
+        htParam("FSH") = udtItemInfo
 
         ' Full Scale Low
         udtLimitParam.decMax = mclsLimitParam.ValFSH
@@ -69,7 +69,7 @@ Public Class cSEt10Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValFSL
         udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(2)
-        udtCSEt10("FSL") = udtItemInfo
+        htParam("FSL") = udtItemInfo
 
         '低通フィルタガード(PVG)
         udtLimitParam.decMax = 2
@@ -80,7 +80,7 @@ Public Class cSEt10Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPVG
         udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(3)
-        udtCSEt10("PVG") = udtItemInfo
+        htParam("PVG") = udtItemInfo
 
         'プロセス値↑(PVS)
         If mclsLimitParam.IsInpType = InpTyp.TEMP Then
@@ -103,7 +103,7 @@ Public Class cSEt10Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPVS
         udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(4)
-        udtCSEt10("PVS") = udtItemInfo
+        htParam("PVS") = udtItemInfo
 
         'プロセス値↓(PDF)
         udtLimitParam.decMax = 99.9
@@ -113,14 +113,14 @@ Public Class cSEt10Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPDF
         udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(5)
-        udtCSEt10("PDF") = udtItemInfo
+        htParam("PDF") = udtItemInfo
 
         'プロセス値→(PDS)
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPDS
         ' PDS has no limits of its own; it keeps those left in udtItemInfo by PDF, 0 to 99.9
         ' in steps of 0.1.
         udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(6)
-        udtCSEt10("PDS") = udtItemInfo
+        htParam("PDS") = udtItemInfo
 
         ' DP
         udtItemInfo = ITEM_INFO.Init
@@ -130,9 +130,9 @@ Public Class cSEt10Param
         udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(7)
         ' This key carries a leading space, " DP", unlike the other keys, so lookups must use
         ' the same string.
-        udtCSEt10(" DP") = udtItemInfo
+        htParam(" DP") = udtItemInfo
 
-        Return udtCSEt10
+        Return htParam
 
     End Function
 
@@ -368,19 +368,19 @@ Public Class cSEt11Param
 
         ' 構造体宣言
         Dim udtItemInfo As ITEM_INFO = ITEM_INFO.Init
-        Dim udtCSEt11 As Hashtable = New Hashtable
+        Dim htParam As Hashtable = New Hashtable
 
         ' SEt11情報初期化
         udtItemInfo = ITEM_INFO.Init
 
         udtItemInfo.CheckValue = mclsLimitParam.SEt11ParamRWBL(SEt11.BKU)
-        udtCSEt11("BKU") = udtItemInfo
+        htParam("BKU") = udtItemInfo
 
         udtItemInfo = ITEM_INFO.Init
         udtItemInfo.CheckValue = mclsLimitParam.SEt11ParamRWBL(SEt11.RES)
-        udtCSEt11("RES") = udtItemInfo
+        htParam("RES") = udtItemInfo
 
-        Return udtCSEt11
+        Return htParam
 
     End Function
 
@@ -463,7 +463,7 @@ Public Class cSEt12Param
 
         ' 構造体宣言
         Dim udtItemInfo As ITEM_INFO = ITEM_INFO.Init
-        Dim udtCSEt12 As Hashtable = New Hashtable
+        Dim htParam As Hashtable = New Hashtable
 
         ' SEt12情報初期化
         udtItemInfo = ITEM_INFO.Init
@@ -471,7 +471,7 @@ Public Class cSEt12Param
         'プロトコルタイプ(PRT)
         udtItemInfo.EditValue.strIdx(0) = CType(mclsLimitParam.ValPRT, String)
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.PRT)
-        udtCSEt12("PRT") = udtItemInfo
+        htParam("PRT") = udtItemInfo
 
         '通信パラメータ(COM)
         udtItemInfo = ITEM_INFO.Init
@@ -480,13 +480,13 @@ Public Class cSEt12Param
         udtItemInfo.EditValue.strIdx(2) = mclsLimitParam.ValCOM(2)
         udtItemInfo.EditValue.strIdx(3) = mclsLimitParam.ValCOM(3)
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.COM)
-        udtCSEt12("COM") = udtItemInfo
+        htParam("COM") = udtItemInfo
 
         '通信速度(BPS)
         udtItemInfo = ITEM_INFO.Init
         udtItemInfo.EditValue.strIdx(0) = mclsLimitParam.ValBPS
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.BPS)
-        udtCSEt12("BPS") = udtItemInfo
+        htParam("BPS") = udtItemInfo
 
         'アドレス(ADR)
         udtItemInfo = ITEM_INFO.Init
@@ -506,7 +506,7 @@ Public Class cSEt12Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValADR
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.ADR)
-        udtCSEt12("ADR") = udtItemInfo
+        htParam("ADR") = udtItemInfo
 
         '	無反応タイムアウト時間(AWT)
         udtLimitParam.decMax = 250
@@ -517,13 +517,13 @@ Public Class cSEt12Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAWT
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.AWT)
-        udtCSEt12("AWT") = udtItemInfo
+        htParam("AWT") = udtItemInfo
 
         'HART通信モード(MOD)
         udtItemInfo = ITEM_INFO.Init
         udtItemInfo.EditValue.strIdx(0) = CType(mclsLimitParam.ValMOD, String)
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.MOD)
-        udtCSEt12("MOD") = udtItemInfo
+        htParam("MOD") = udtItemInfo
 
 
         'センサレベル(SLV)
@@ -534,9 +534,9 @@ Public Class cSEt12Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValSLV
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.SLV)
-        udtCSEt12("SLV") = udtItemInfo
+        htParam("SLV") = udtItemInfo
 
-        Return udtCSEt12
+        Return htParam
 
     End Function
 
