@@ -24,10 +24,10 @@ Public Class cLimitParam
     ''' Groups 5 to 8 use one handler type. The second argument 0 to 3 follows the same row
     ''' numbering that SEtParamRW and SEtParamBL use for those groups.
     ''' </summary>
-    Dim mclsSEt05 As New cSEt05Param(Me, 0)
-    Dim mclsSEt06 As New cSEt05Param(Me, 1)
-    Dim mclsSEt07 As New cSEt05Param(Me, 2)
-    Dim mclsSEt08 As New cSEt05Param(Me, 3)
+    Dim mclsSEt05 As New cSEt05Param(Me, SEtxx_IDX.SEt05)
+    Dim mclsSEt06 As New cSEt05Param(Me, SEtxx_IDX.SEt06)
+    Dim mclsSEt07 As New cSEt05Param(Me, SEtxx_IDX.SEt07)
+    Dim mclsSEt08 As New cSEt05Param(Me, SEtxx_IDX.SEt08)
     Dim mclsSEt09 As New cSEt09Param(Me)
     Dim mclsSEt10 As New cSEt10Param(Me)
     Dim mclsSEt11 As New cSEt11Param(Me)
@@ -819,28 +819,28 @@ Public Class cLimitParam
                     intUB = mudtSEtxx.GetLength(1) - 1
                     ReDim intCheck(intUB)
                     For intIdx = 0 To intUB
-                        intCheck(intIdx) = CInt(IIf(mudtSEtxx(0, intIdx).blnSelected = True, 1, 0))
+                        intCheck(intIdx) = CInt(IIf(mudtSEtxx(SEtxx_IDX.SEt05, intIdx).blnSelected = True, 1, 0))
                     Next
 
                 Case 6
                     intUB = mudtSEtxx.GetLength(1) - 1
                     ReDim intCheck(intUB)
                     For intIdx = 0 To intUB
-                        intCheck(intIdx) = CInt(IIf(mudtSEtxx(1, intIdx).blnSelected = True, 1, 0))
+                        intCheck(intIdx) = CInt(IIf(mudtSEtxx(SEtxx_IDX.SEt06, intIdx).blnSelected = True, 1, 0))
                     Next
 
                 Case 7
                     intUB = mudtSEtxx.GetLength(1) - 1
                     ReDim intCheck(intUB)
                     For intIdx = 0 To intUB
-                        intCheck(intIdx) = CInt(IIf(mudtSEtxx(2, intIdx).blnSelected = True, 1, 0))
+                        intCheck(intIdx) = CInt(IIf(mudtSEtxx(SEtxx_IDX.SEt07, intIdx).blnSelected = True, 1, 0))
                     Next
 
                 Case 8
                     intUB = mudtSEtxx.GetLength(1) - 1
                     ReDim intCheck(intUB)
                     For intIdx = 0 To intUB
-                        intCheck(intIdx) = CInt(IIf(mudtSEtxx(3, intIdx).blnSelected = True, 1, 0))
+                        intCheck(intIdx) = CInt(IIf(mudtSEtxx(SEtxx_IDX.SEt08, intIdx).blnSelected = True, 1, 0))
                     Next
 
                 Case 9
@@ -950,28 +950,28 @@ Public Class cLimitParam
                     intUB = mudtSEtxx.GetLength(1) - 1
                     ReDim intCheck(intUB)
                     For intIdx = 0 To intUB
-                        intCheck(intIdx) = mudtSEtxx(0, intIdx).intBlind
+                        intCheck(intIdx) = mudtSEtxx(SEtxx_IDX.SEt05, intIdx).intBlind
                     Next
 
                 Case 6
                     intUB = mudtSEtxx.GetLength(1) - 1
                     ReDim intCheck(intUB)
                     For intIdx = 0 To intUB
-                        intCheck(intIdx) = mudtSEtxx(1, intIdx).intBlind
+                        intCheck(intIdx) = mudtSEtxx(SEtxx_IDX.SEt06, intIdx).intBlind
                     Next
 
                 Case 7
                     intUB = mudtSEtxx.GetLength(1) - 1
                     ReDim intCheck(intUB)
                     For intIdx = 0 To intUB
-                        intCheck(intIdx) = mudtSEtxx(2, intIdx).intBlind
+                        intCheck(intIdx) = mudtSEtxx(SEtxx_IDX.SEt07, intIdx).intBlind
                     Next
 
                 Case 8
                     intUB = mudtSEtxx.GetLength(1) - 1
                     ReDim intCheck(intUB)
                     For intIdx = 0 To intUB
-                        intCheck(intIdx) = mudtSEtxx(3, intIdx).intBlind
+                        intCheck(intIdx) = mudtSEtxx(SEtxx_IDX.SEt08, intIdx).intBlind
                     Next
 
                 Case 9
