@@ -41,7 +41,7 @@ Public Class cSEt10Param
 
         '入力チャネル(INP)
         udtItemInfo.EditValue.strIdx(0) = Format(mclsLimitParam.ValINP, "00")
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(0)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.INP)
         htParam("INP") = udtItemInfo
 
         ' Full Scale High
@@ -55,7 +55,7 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = mclsLimitParam.ValDP
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValFSH
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(1)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.FSH)
         htParam("FSH") = udtItemInfo
 
         ' Full Scale Low
@@ -68,7 +68,7 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = mclsLimitParam.ValDP
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValFSL
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(2)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.FSL)
         htParam("FSL") = udtItemInfo
 
         '低通フィルタガード(PVG)
@@ -79,7 +79,7 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = 3
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPVG
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(3)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.PVG)
         htParam("PVG") = udtItemInfo
 
         'プロセス値↑(PVS)
@@ -102,7 +102,7 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = mclsLimitParam.ValDP
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPVS
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(4)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.PVS)
         htParam("PVS") = udtItemInfo
 
         'プロセス値↓(PDF)
@@ -112,14 +112,14 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = 1
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPDF
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(5)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.PDF)
         htParam("PDF") = udtItemInfo
 
         'プロセス値→(PDS)
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPDS
         ' PDS has no limits of its own; it keeps those left in udtItemInfo by PDF, 0 to 99.9
         ' in steps of 0.1.
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(6)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.PDS)
         htParam("PDS") = udtItemInfo
 
         ' DP
@@ -127,7 +127,7 @@ Public Class cSEt10Param
         ' INP and DP are list choices held in strIdx(0), not numeric limits, and are set
         ' through the combo overload of SetParam.
         udtItemInfo.EditValue.strIdx(0) = CType(mclsLimitParam.ValDP, String)
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(7)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.DP)
         ' This key carries a leading space, " DP", unlike the other keys, so lookups must use
         ' the same string.
         htParam(" DP") = udtItemInfo
