@@ -34,15 +34,15 @@ Public Class cSEt10Param
 
         ' 構造体宣言
         Dim udtItemInfo As ITEM_INFO = ITEM_INFO.Init
-        Dim udtCSEt10 As Hashtable = New Hashtable
+        Dim htParam As Hashtable = New Hashtable
 
         ' SEt10情報初期化
         udtItemInfo = ITEM_INFO.Init
 
         '入力チャネル(INP)
         udtItemInfo.EditValue.strIdx(0) = Format(mclsLimitParam.ValINP, "00")
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(0)
-        udtCSEt10("INP") = udtItemInfo
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.INP)
+        htParam("INP") = udtItemInfo
 
         ' Full Scale High
         udtItemInfo = ITEM_INFO.Init
@@ -55,8 +55,8 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = mclsLimitParam.ValDP
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValFSH
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(1)
-        udtCSEt10("FSH") = udtItemInfo
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.FSH)
+        htParam("FSH") = udtItemInfo
 
         ' Full Scale Low
         udtLimitParam.decMax = mclsLimitParam.ValFSH
@@ -68,8 +68,8 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = mclsLimitParam.ValDP
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValFSL
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(2)
-        udtCSEt10("FSL") = udtItemInfo
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.FSL)
+        htParam("FSL") = udtItemInfo
 
         '低通フィルタガード(PVG)
         udtLimitParam.decMax = 2
@@ -79,11 +79,11 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = 3
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPVG
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(3)
-        udtCSEt10("PVG") = udtItemInfo
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.PVG)
+        htParam("PVG") = udtItemInfo
 
         'プロセス値↑(PVS)
-        If mclsLimitParam.IsInpType = 0 Then
+        If mclsLimitParam.IsInpType = InpTyp.TEMP Then
             ' For input type 0 the range is ±999 at DP 0 and ±999.9 for any other DP, while
             ' the step still follows DP. Other input types allow ±9999 counts, which is ±99.99
             ' at DP 2.
@@ -102,8 +102,8 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = mclsLimitParam.ValDP
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPVS
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(4)
-        udtCSEt10("PVS") = udtItemInfo
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.PVS)
+        htParam("PVS") = udtItemInfo
 
         'プロセス値↓(PDF)
         udtLimitParam.decMax = 99.9
@@ -112,27 +112,27 @@ Public Class cSEt10Param
         udtLimitParam.intDecimalPlaces = 1
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPDF
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(5)
-        udtCSEt10("PDF") = udtItemInfo
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.PDF)
+        htParam("PDF") = udtItemInfo
 
         'プロセス値→(PDS)
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValPDS
         ' PDS has no limits of its own; it keeps those left in udtItemInfo by PDF, 0 to 99.9
         ' in steps of 0.1.
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(6)
-        udtCSEt10("PDS") = udtItemInfo
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.PDS)
+        htParam("PDS") = udtItemInfo
 
         ' DP
         udtItemInfo = ITEM_INFO.Init
         ' INP and DP are list choices held in strIdx(0), not numeric limits, and are set
         ' through the combo overload of SetParam.
         udtItemInfo.EditValue.strIdx(0) = CType(mclsLimitParam.ValDP, String)
-        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(7)
+        udtItemInfo.CheckValue = mclsLimitParam.SEt10ParamRWBL(SEt10.DP)
         ' This key carries a leading space, " DP", unlike the other keys, so lookups must use
         ' the same string.
-        udtCSEt10(" DP") = udtItemInfo
+        htParam(" DP") = udtItemInfo
 
-        Return udtCSEt10
+        Return htParam
 
     End Function
 
@@ -307,7 +307,7 @@ Public Class cSEt10Param
         ' The blind flag of the "010" entry is kept in SEtBlind(9), and "010" must also be in
         ' strCommand.
         intIdx = Array.IndexOf(strCommand, "010")
-        mclsLimitParam.SEtBlind(9) = intBlind(intIdx)
+        mclsLimitParam.SEtBlind(BLIND.IDX_SET10) = intBlind(intIdx)
 
         ' This always returns 1; bad input throws instead of returning 0.
         Return 1
@@ -368,19 +368,19 @@ Public Class cSEt11Param
 
         ' 構造体宣言
         Dim udtItemInfo As ITEM_INFO = ITEM_INFO.Init
-        Dim udtCSEt11 As Hashtable = New Hashtable
+        Dim htParam As Hashtable = New Hashtable
 
         ' SEt11情報初期化
         udtItemInfo = ITEM_INFO.Init
 
         udtItemInfo.CheckValue = mclsLimitParam.SEt11ParamRWBL(SEt11.BKU)
-        udtCSEt11("BKU") = udtItemInfo
+        htParam("BKU") = udtItemInfo
 
         udtItemInfo = ITEM_INFO.Init
         udtItemInfo.CheckValue = mclsLimitParam.SEt11ParamRWBL(SEt11.RES)
-        udtCSEt11("RES") = udtItemInfo
+        htParam("RES") = udtItemInfo
 
-        Return udtCSEt11
+        Return htParam
 
     End Function
 
@@ -408,7 +408,7 @@ Public Class cSEt11Param
         Next
 
         intIdx = Array.IndexOf(strCommand, "011")
-        mclsLimitParam.SEtBlind(10) = intBlind(intIdx)
+        mclsLimitParam.SEtBlind(BLIND.IDX_SET11) = intBlind(intIdx)
 
         Return 1
 
@@ -463,7 +463,7 @@ Public Class cSEt12Param
 
         ' 構造体宣言
         Dim udtItemInfo As ITEM_INFO = ITEM_INFO.Init
-        Dim udtCSEt12 As Hashtable = New Hashtable
+        Dim htParam As Hashtable = New Hashtable
 
         ' SEt12情報初期化
         udtItemInfo = ITEM_INFO.Init
@@ -471,7 +471,7 @@ Public Class cSEt12Param
         'プロトコルタイプ(PRT)
         udtItemInfo.EditValue.strIdx(0) = CType(mclsLimitParam.ValPRT, String)
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.PRT)
-        udtCSEt12("PRT") = udtItemInfo
+        htParam("PRT") = udtItemInfo
 
         '通信パラメータ(COM)
         udtItemInfo = ITEM_INFO.Init
@@ -480,13 +480,13 @@ Public Class cSEt12Param
         udtItemInfo.EditValue.strIdx(2) = mclsLimitParam.ValCOM(2)
         udtItemInfo.EditValue.strIdx(3) = mclsLimitParam.ValCOM(3)
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.COM)
-        udtCSEt12("COM") = udtItemInfo
+        htParam("COM") = udtItemInfo
 
         '通信速度(BPS)
         udtItemInfo = ITEM_INFO.Init
         udtItemInfo.EditValue.strIdx(0) = mclsLimitParam.ValBPS
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.BPS)
-        udtCSEt12("BPS") = udtItemInfo
+        htParam("BPS") = udtItemInfo
 
         'アドレス(ADR)
         udtItemInfo = ITEM_INFO.Init
@@ -506,7 +506,7 @@ Public Class cSEt12Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValADR
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.ADR)
-        udtCSEt12("ADR") = udtItemInfo
+        htParam("ADR") = udtItemInfo
 
         '	無反応タイムアウト時間(AWT)
         udtLimitParam.decMax = 250
@@ -517,13 +517,13 @@ Public Class cSEt12Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValAWT
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.AWT)
-        udtCSEt12("AWT") = udtItemInfo
+        htParam("AWT") = udtItemInfo
 
         'HART通信モード(MOD)
         udtItemInfo = ITEM_INFO.Init
         udtItemInfo.EditValue.strIdx(0) = CType(mclsLimitParam.ValMOD, String)
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.MOD)
-        udtCSEt12("MOD") = udtItemInfo
+        htParam("MOD") = udtItemInfo
 
 
         'センサレベル(SLV)
@@ -534,9 +534,9 @@ Public Class cSEt12Param
         udtItemInfo.LimitParam = udtLimitParam
         udtItemInfo.EditValue.decParam = mclsLimitParam.ValSLV
         udtItemInfo.CheckValue = mclsLimitParam.SEt12ParamRWBL(SEt12.SLV)
-        udtCSEt12("SLV") = udtItemInfo
+        htParam("SLV") = udtItemInfo
 
-        Return udtCSEt12
+        Return htParam
 
     End Function
 
@@ -722,7 +722,7 @@ Public Class cSEt12Param
 
         ' The blind flag of the "012" entry is kept in SEtBlind(11).
         intIdx = Array.IndexOf(strCommand, "012")
-        mclsLimitParam.SEtBlind(11) = intBlind(intIdx)
+        mclsLimitParam.SEtBlind(BLIND.IDX_SET12) = intBlind(intIdx)
 
         Return 1
 
