@@ -22,10 +22,10 @@ Partial Public Class fWndTrend
             ' Total time assumes a full buffer of 59999 periods. For example, a period of 1 s and
             ' index 100 with the newest sample 100 s after start give 59899 + 100 = 59999 s, shown
             ' as 16h : 39m : 59s.
-            lngTemp = mTrendMemo.gTrendSetting.intCircle * (59999 - mTrendMemo.gTrendInfo.intDataIndex)
+            lngTemp = mTrendMemo.gTrendSetting.intCircle * (mTrendMemo.TREND_MAX_DATA - mTrendMemo.gTrendInfo.intDataIndex)
             lngTemp = lngTemp + mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).Subtract(mTrendMemo.gTrendInfo.dteTrendStart).TotalSeconds
         Else
-            lngTemp = mTrendMemo.gTrendSetting.intCircle * 59999
+            lngTemp = mTrendMemo.gTrendSetting.intCircle * mTrendMemo.TREND_MAX_DATA
         End If
         With objAxis
             ' Hours are not limited to two digits. Format "00" only pads them.
@@ -176,10 +176,10 @@ Partial Public Class fWndTrend
                 dblMinDate = (ChartAI.ChartArea.AxisY.Min * mGraphRate(intGraphType))
                 dblMaxDate = (ChartAI.ChartArea.AxisY.Max * mGraphRate(intGraphType))
                 ' These are the same limits used when clamping plotted data.
-                If dblMinDate < -19999 Then dblMinDate = -19999
-                If dblMinDate > 29999 Then dblMinDate = 29999
-                If dblMaxDate < -19999 Then dblMaxDate = -19999
-                If dblMaxDate > 29999 Then dblMaxDate = 29999
+                If dblMinDate < mTrendMemo.TREND_AXISMIN Then dblMinDate = mTrendMemo.TREND_AXISMIN
+                If dblMinDate > mTrendMemo.TREND_AXISMAX Then dblMinDate = mTrendMemo.TREND_AXISMAX
+                If dblMaxDate < mTrendMemo.TREND_AXISMIN Then dblMaxDate = mTrendMemo.TREND_AXISMIN
+                If dblMaxDate > mTrendMemo.TREND_AXISMAX Then dblMaxDate = mTrendMemo.TREND_AXISMAX
 
                 ' The range is applied only if Max > Min and the span is at least 0.001. Otherwise
                 ' the axis keeps its old range.
@@ -190,10 +190,10 @@ Partial Public Class fWndTrend
 
                 dblMinDate = (ChartAI.ChartArea.AxisY2.Min * mGraphRate(intGraphType))
                 dblMaxDate = (ChartAI.ChartArea.AxisY2.Max * mGraphRate(intGraphType))
-                If dblMinDate < -19999 Then dblMinDate = -19999
-                If dblMinDate > 29999 Then dblMinDate = 29999
-                If dblMaxDate < -19999 Then dblMaxDate = -19999
-                If dblMaxDate > 29999 Then dblMaxDate = 29999
+                If dblMinDate < mTrendMemo.TREND_AXISMIN Then dblMinDate = mTrendMemo.TREND_AXISMIN
+                If dblMinDate > mTrendMemo.TREND_AXISMAX Then dblMinDate = mTrendMemo.TREND_AXISMAX
+                If dblMaxDate < mTrendMemo.TREND_AXISMIN Then dblMaxDate = mTrendMemo.TREND_AXISMIN
+                If dblMaxDate > mTrendMemo.TREND_AXISMAX Then dblMaxDate = mTrendMemo.TREND_AXISMAX
 
                 If ((dblMaxDate > dblMinDate) And ((dblMaxDate - dblMinDate) / 10) >= 0.0001) Then
                     ChartAI.ChartArea.AxisY2.SetMinMax(dblMinDate, dblMaxDate)
@@ -294,7 +294,7 @@ Partial Public Class fWndTrend
         ' index and the buffer has wrapped, the tail up to 59999 is drawn first and drawing
         ' restarts from 0.
         If (mTrendMemo.gTrendInfo.intRealTimeDrawIndex > (lngIndex + 1)) AndAlso (mTrendMemo.gTrendInfo.blnDataOverMax = True) Then
-            mDrawMultiData(mTrendMemo.gTrendInfo.intRealTimeDrawIndex, 59999)
+            mDrawMultiData(mTrendMemo.gTrendInfo.intRealTimeDrawIndex, mTrendMemo.TREND_MAX_DATA)
             mTrendMemo.gTrendInfo.intRealTimeDrawIndex = 0
         End If
 
@@ -339,9 +339,9 @@ Partial Public Class fWndTrend
             ' dropped so the final length (intDataCount + 1) stays at most 60000. For example,
             ' 59999 old points plus indices 5 to 6 give intDataCount 60000, so 1 point is dropped
             ' and 60000 remain.
-            If (intDataCount > 59999) Then
+            If (intDataCount > mTrendMemo.TREND_MAX_DATA) Then
                 'データ数が59,999を超える場合はオーバーフローした分だけのデータをTIMEから削除する
-                intTempCnt = intDataCount - 59999
+                intTempCnt = intDataCount - mTrendMemo.TREND_MAX_DATA
 
                 ' The dropped times are kept so that each channel series can drop the same points.
                 ' A channel keeps only some of the times, so its drop count can be smaller than
@@ -417,16 +417,16 @@ Partial Public Class fWndTrend
                         ' code is skipped while the series has no point yet or its last point, kept
                         ' or written in this batch, is -100000, so a run of codes becomes at most one
                         ' -100000 point.
-                        If (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
-                          Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
-                          Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
+                        If (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NODATA) _
+                          Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NAK) _
+                          Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_ERROR) Then
                             If intOldDataArrayCount + intDataCount = 0 Then
                                 Continue For
                             Else
-                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = -100000 Then
+                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = mTrendMemo.CHART_HOLE Then
                                     Continue For
                                 Else
-                                    dblVal = -100000
+                                    dblVal = mTrendMemo.CHART_HOLE
                                 End If
                             End If
                         Else
@@ -437,8 +437,8 @@ Partial Public Class fWndTrend
                             End If
 
                             'グラフ表示範囲を超える集録データをマシン限界値に収まる範囲まで変換する
-                            If dblVal < -19999 Then dblVal = -19999
-                            If dblVal > 29999 Then dblVal = 29999
+                            If dblVal < mTrendMemo.TREND_AXISMIN Then dblVal = mTrendMemo.TREND_AXISMIN
+                            If dblVal > mTrendMemo.TREND_AXISMAX Then dblVal = mTrendMemo.TREND_AXISMAX
                         End If
 
                         dblXArray(intOldDataArrayCount + intDataCount) = dblTimeArray(intTimeArrayIndex - intSIdx)
@@ -502,16 +502,16 @@ Partial Public Class fWndTrend
 
                     intDataCount = 0
                     For intTimeArrayIndex = intSIdx To intEIdx
-                        If (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
-                          Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
-                          Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
+                        If (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NODATA) _
+                          Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NAK) _
+                          Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_ERROR) Then
                             If intOldDataArrayCount + intDataCount = 0 Then
                                 Continue For
                             Else
-                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = -100000 Then
+                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = mTrendMemo.CHART_HOLE Then
                                     Continue For
                                 Else
-                                    dblVal = -100000
+                                    dblVal = mTrendMemo.CHART_HOLE
                                 End If
                             End If
                         Else
@@ -611,16 +611,16 @@ Partial Public Class fWndTrend
 
                 intDrawDataArrayIndex = 0
                 For intTimeArrayIndex = 0 To mTrendMemo.gTrendInfo.intDataIndex
-                    If (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
-                        Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
-                        Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
+                    If (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NODATA) _
+                        Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NAK) _
+                        Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_ERROR) Then
                         If intDrawDataArrayIndex = 0 Then
                             Continue For
                         Else
-                            If dblYArray(intDrawDataArrayIndex - 1) = -100000 Then
+                            If dblYArray(intDrawDataArrayIndex - 1) = mTrendMemo.CHART_HOLE Then
                                 Continue For
                             Else
-                                dblVal = -100000
+                                dblVal = mTrendMemo.CHART_HOLE
                             End If
                         End If
                     Else
@@ -630,8 +630,8 @@ Partial Public Class fWndTrend
                         End If
 
                         'グラフ表示範囲を超える集録データをマシン限界値に収まる範囲まで変換する
-                        If dblVal < -19999 Then dblVal = -19999
-                        If dblVal > 29999 Then dblVal = 29999
+                        If dblVal < mTrendMemo.TREND_AXISMIN Then dblVal = mTrendMemo.TREND_AXISMIN
+                        If dblVal > mTrendMemo.TREND_AXISMAX Then dblVal = mTrendMemo.TREND_AXISMAX
                     End If
 
                     dblXArray(intDrawDataArrayIndex) = dblTimeArray(intTimeArrayIndex)
@@ -660,16 +660,16 @@ Partial Public Class fWndTrend
 
                 intDrawDataArrayIndex = 0
                 For intTimeArrayIndex = 0 To mTrendMemo.gTrendInfo.intDataIndex
-                    If (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
-                        Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
-                        Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
+                    If (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NODATA) _
+                        Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NAK) _
+                        Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_ERROR) Then
                         If intDrawDataArrayIndex = 0 Then
                             Continue For
                         Else
-                            If dblYArray(intDrawDataArrayIndex - 1) = -100000 Then
+                            If dblYArray(intDrawDataArrayIndex - 1) = mTrendMemo.CHART_HOLE Then
                                 Continue For
                             Else
-                                dblVal = -100000
+                                dblVal = mTrendMemo.CHART_HOLE
                             End If
                         End If
                     Else

@@ -22,9 +22,9 @@ Partial Public Class fWndTrend
         ChartDO.ChartGroups(0).ChartData.SeriesList.Clear()
 
         ' Points whose value equals Hole are left out of the plot, leaving a gap in the line.
-        ChartAI.ChartGroups(0).ChartData.Hole = -100000
-        ChartAI.ChartGroups(1).ChartData.Hole = -100000
-        ChartDO.ChartGroups(0).ChartData.Hole = -100000
+        ChartAI.ChartGroups(0).ChartData.Hole = mTrendMemo.CHART_HOLE
+        ChartAI.ChartGroups(1).ChartData.Hole = mTrendMemo.CHART_HOLE
+        ChartDO.ChartGroups(0).ChartData.Hole = mTrendMemo.CHART_HOLE
 
 
         ' One series per AI channel in each group: group 0 plots against the left Y axis, group 1
@@ -551,10 +551,10 @@ Partial Public Class fWndTrend
         mMax = aAxis.Max
         ' Limits the axis to -19999 through 29999 before labels are built; the Hole value -100000
         ' set in InitilizeChart always lies below this range.
-        If mMin < -19999 Then mMin = -19999
-        If mMin > 29999 Then mMin = 29999
-        If mMax < -19999 Then mMax = -19999
-        If mMax > 29999 Then mMax = 29999
+        If mMin < mTrendMemo.TREND_AXISMIN Then mMin = mTrendMemo.TREND_AXISMIN
+        If mMin > mTrendMemo.TREND_AXISMAX Then mMin = mTrendMemo.TREND_AXISMAX
+        If mMax < mTrendMemo.TREND_AXISMIN Then mMax = mTrendMemo.TREND_AXISMIN
+        If mMax > mTrendMemo.TREND_AXISMAX Then mMax = mTrendMemo.TREND_AXISMAX
 
         aAxis.SetMinMax(mMin, mMax)
 
