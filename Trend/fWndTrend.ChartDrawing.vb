@@ -52,14 +52,14 @@ Partial Public Class fWndTrend
         Dim dblMin As Double
 
         Select Case mTrendMemo.gTrendSetting.intXRangeIdx
-            Case 0 : dblMin = 1
-            Case 1 : dblMin = 2
-            Case 2 : dblMin = 10
-            Case 3 : dblMin = 60
-            Case 4 : dblMin = 120
-            Case 5 : dblMin = 720
-            Case 6 : dblMin = 1440
-            Case 7 'リモートモード（xtime使用）
+            Case mTrendMemo.TREND_IDX_1Min : dblMin = 1
+            Case mTrendMemo.TREND_IDX_2Min : dblMin = 2
+            Case mTrendMemo.TREND_IDX_10Min : dblMin = 10
+            Case mTrendMemo.TREND_IDX_1Hour : dblMin = 60
+            Case mTrendMemo.TREND_IDX_2Hour : dblMin = 120
+            Case mTrendMemo.TREND_IDX_12Hour : dblMin = 720
+            Case mTrendMemo.TREND_IDX_24Hour : dblMin = 1440
+            Case mTrendMemo.TREND_IDX_Auto 'リモートモード（xtime使用）
                 Dim xValue As Decimal
                 ' The first plotted time is taken from the shared time list. Without plotted
                 ' points the trend start is used.
@@ -116,7 +116,7 @@ Partial Public Class fWndTrend
             Else
                 dblMinDate = mdteGraphStartTime.ToOADate
 
-                If (mTrendMemo.gTrendSetting.intXRangeIdx = 7) Then
+                If (mTrendMemo.gTrendSetting.intXRangeIdx = mTrendMemo.TREND_IDX_Auto) Then
                     dblMaxDate = mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).ToOADate
                     ' If the fixed start is at or after the newest sample, the fixed interval is
                     ' used so that Max stays above Min.
@@ -144,13 +144,13 @@ Partial Public Class fWndTrend
         Dim dblMaxDate As Double
 
         ' The flag is set before any branch so that the SetTimeAxis calls below leave the axis
-        ' alone. Only cases 0, 5, 9, 10 and 8 change it again.
+        ' alone. Only UNDO, RIGHT3, STARTTIME, INTERVAL and LEFT3 change it again.
         mblnGraphRateFlag = True
 
-        ' Type codes 1 and 2 are handled in both Select blocks, so one call scales both value axes
+        ' ZOOMOUT and ZOOMIN are handled in both Select blocks, so one call scales both value axes
         ' and then narrows the time axis.
         Select Case intGraphType
-            Case 0  '最大
+            Case GRAPH_TYPE_IDX.UNDO  '最大
                 cboHour.SelectedIndex = 0
                 cboMin.SelectedIndex = 0
 
@@ -172,7 +172,7 @@ Partial Public Class fWndTrend
                 SetAIYAxisUnitMajor(mTrendMemo.YAXIS.AXISRIGHT)
 
                 mAdjustChart()
-            Case 1, 2   'AI on Ctrl + Up, Down
+            Case GRAPH_TYPE_IDX.ZOOMOUT, GRAPH_TYPE_IDX.ZOOMIN   'AI on Ctrl + Up, Down
                 dblMinDate = (ChartAI.ChartArea.AxisY.Min * mGraphRate(intGraphType))
                 dblMaxDate = (ChartAI.ChartArea.AxisY.Max * mGraphRate(intGraphType))
                 ' These are the same limits used when clamping plotted data.
@@ -207,7 +207,7 @@ Partial Public Class fWndTrend
         If mTrendMemo.gTrendInfo.intDataIndex < 0 Then Exit Sub
 
         Select Case intGraphType
-            Case 5  'x軸を最大
+            Case GRAPH_TYPE_IDX.RIGHT3  'x軸を最大
                 cboHour.SelectedIndex = 0
                 cboMin.SelectedIndex = 0
 
@@ -217,10 +217,10 @@ Partial Public Class fWndTrend
                 mdteGraphStartTime = Nothing
 
                 SetTimeAxis()
-            Case 9, 10 'x軸を以前、現在へ
+            Case GRAPH_TYPE_IDX.STARTTIME, GRAPH_TYPE_IDX.INTERVAL 'x軸を以前、現在へ
                 mblnGraphRateFlag = False
                 SetTimeAxis()
-            Case 1, 2   'x軸を縮小
+            Case GRAPH_TYPE_IDX.ZOOMOUT, GRAPH_TYPE_IDX.ZOOMIN   'x軸を縮小
                 ' Only Min moves and the right edge stays fixed. The new span is the old span
                 ' times the rate, so Min 100, Max 101 and rate 0.5 give Min 100.5.
                 dblMaxDate = (ChartAI.ChartArea.AxisX.Max - ((ChartAI.ChartArea.AxisX.Max - ChartAI.ChartArea.AxisX.Min) * mGraphRate(intGraphType)))
@@ -230,7 +230,7 @@ Partial Public Class fWndTrend
                         ChartDO.ChartArea.AxisX.Min = dblMaxDate
                     End If
                 End If
-            Case 3, 4, 6, 7  'x軸移動
+            Case GRAPH_TYPE_IDX.RIGHT1, GRAPH_TYPE_IDX.RIGHT2, GRAPH_TYPE_IDX.LEFT1, GRAPH_TYPE_IDX.LEFT2  'x軸移動
                 ' Both ends shift by span times rate, so the span is kept. A negative rate shifts
                 ' toward earlier times.
                 dblMinDate = (ChartAI.ChartArea.AxisX.Min + ((ChartAI.ChartArea.AxisX.Max - ChartAI.ChartArea.AxisX.Min) * mGraphRate(intGraphType)))
@@ -240,7 +240,7 @@ Partial Public Class fWndTrend
                     ChartAI.ChartArea.AxisX.SetMinMax(dblMinDate, dblMaxDate)
                     ChartDO.ChartArea.AxisX.SetMinMax(dblMinDate, dblMaxDate)
                 End If
-            Case 8  'x軸を表示範囲
+            Case GRAPH_TYPE_IDX.LEFT3  'x軸を表示範囲
                 dblXInterval = GetTimeAxisInterval()
 
                 mblnGraphRateFlag = False
@@ -756,7 +756,7 @@ Partial Public Class fWndTrend
                 ' then draw.
                 mClearChartGraph()
                 SetDisplayParameter()
-                Call mChangeGraph(0)
+                Call mChangeGraph(GRAPH_TYPE_IDX.UNDO)
                 ' The draw index is moved past the loaded data so that later real-time drawing
                 ' does not append these points again.
                 mTrendMemo.gTrendInfo.intRealTimeDrawIndex = mTrendMemo.gTrendInfo.intDataIndex + 1
