@@ -262,7 +262,7 @@ Partial Public Class fWndTrend
         Dim intLoopCount As Integer
 
         ' Each analog group has 16 channel series. Group 1 series 16 holds the shared time list.
-        For intLoopCount = 0 To 15
+        For intLoopCount = 0 To mTrendMemo.TREND_MAX_AIIDX
             ChartAI.ChartGroups(0).ChartData.SeriesList(intLoopCount).X.Clear()
             ChartAI.ChartGroups(0).ChartData.SeriesList(intLoopCount).Y.Clear()
             ChartAI.ChartGroups(1).ChartData.SeriesList(intLoopCount).X.Clear()
@@ -271,7 +271,7 @@ Partial Public Class fWndTrend
         ChartAI.ChartGroups(1).ChartData.SeriesList(16).X.Clear()
         ChartAI.ChartGroups(1).ChartData.SeriesList(16).Y.Clear()
 
-        For intLoopCount = 0 To 6
+        For intLoopCount = 0 To mTrendMemo.TREND_MAX_DOIDX
             ChartDO.ChartGroups(0).ChartData.SeriesList(intLoopCount).X.Clear()
             ChartDO.ChartGroups(0).ChartData.SeriesList(intLoopCount).Y.Clear()
         Next
@@ -372,7 +372,7 @@ Partial Public Class fWndTrend
             ChartAI.ChartGroups(1).ChartData.SeriesList(16).X.CopyDataIn(dblXArray)
             ChartDO.ChartGroups(1).ChartData.SeriesList(0).X.CopyDataIn(dblXArray)
 
-            For intDataArrayIndex = 0 To 15
+            For intDataArrayIndex = 0 To mTrendMemo.TREND_MAX_AIIDX
                 If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intSelIdx > 0 Then
                     'AI
                     intYAxis = mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intYAxis
@@ -464,7 +464,7 @@ Partial Public Class fWndTrend
             ' On/off series always go into group 0 of ChartDO. Group 1 series 0 holds only the
             ' shared time list.
             intYAxis = 0
-            For intDataArrayIndex = 0 To 6
+            For intDataArrayIndex = 0 To mTrendMemo.TREND_MAX_DOIDX
                 If mTrendMemo.gTrendSetting.DOSet(intDataArrayIndex).intSelIdx > 0 Then
                     'DO
                     ChartDO.ChartGroups(intYAxis).ChartData.SeriesList(intDataArrayIndex).X.DataType = m_dblTypeDouble
@@ -603,7 +603,7 @@ Partial Public Class fWndTrend
         Next intTimeArrayIndex
         ChartAI.ChartGroups(1).ChartData.SeriesList(16).X.CopyDataIn(dblTimeArray)
 
-        For intDataArrayIndex = 0 To 15
+        For intDataArrayIndex = 0 To mTrendMemo.TREND_MAX_AIIDX
             If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intSelIdx > 0 Then
                 'AI
                 ReDim dblXArray(mTrendMemo.gTrendInfo.intDataIndex)
@@ -652,7 +652,7 @@ Partial Public Class fWndTrend
 
         ChartDO.ChartGroups(1).ChartData.SeriesList(0).X.CopyDataIn(dblTimeArray)
 
-        For intDataArrayIndex = 0 To 6
+        For intDataArrayIndex = 0 To mTrendMemo.TREND_MAX_DOIDX
             'DO
             If mTrendMemo.gTrendSetting.DOSet(intDataArrayIndex).intSelIdx > 0 Then
                 ReDim dblXArray(mTrendMemo.gTrendInfo.intDataIndex)

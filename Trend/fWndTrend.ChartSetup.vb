@@ -29,7 +29,7 @@ Partial Public Class fWndTrend
 
         ' One series per AI channel in each group: group 0 plots against the left Y axis, group 1
         ' against the right. Index i in both groups belongs to AISet(i).
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             Dim SeriesAI As New C1.Win.C1Chart.ChartDataSeries
             With SeriesAI
                 .LineStyle.Pattern = 0 'C1.Win.C1Chart.LinePatternEnum.Solid
@@ -59,7 +59,7 @@ Partial Public Class fWndTrend
 
 
         ' DO series index i belongs to DOSet(i); SetDisplayParameter relies on this.
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             Dim SeriesDO As New C1.Win.C1Chart.ChartDataSeries
             With SeriesDO
                 .LineStyle.Pattern = 0 'C1.Win.C1Chart.LinePatternEnum.Solid
@@ -262,7 +262,7 @@ Partial Public Class fWndTrend
         txtPeriod.Text = mTrendMemo.gTrendSetting.intCircle * 1000
 
         ''Set an AI AND DO Status
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             mpicBoxAI(intIdx).BackColor = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
             mchkAI(intIdx).Text = mTrendMemo.gTrendSetting.AISet(intIdx).strTitle
             ' intSelIdx 0 marks an unassigned slot: its box is cleared, disabled and shows only
@@ -284,7 +284,7 @@ Partial Public Class fWndTrend
         Next intIdx
         ''For Diagnosis // DO
 
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             mpicBoxDO(intIdx).BackColor = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
             mchkDO(intIdx).Text = mTrendMemo.gTrendSetting.DOSet(intIdx).strTitle
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx = 0 Then
@@ -301,7 +301,7 @@ Partial Public Class fWndTrend
         ChartDO.ChartArea.PlotArea.BackColor = mTrendMemo.gTrendSetting.objDOBackColor
 
         ''Check Y Axis Swapped Index
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             If mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx > 0 Then
                 ''Left Axis // From Right Axis Data Swap
                 If ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).Y.Length > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = 1 Then
@@ -332,7 +332,7 @@ Partial Public Class fWndTrend
             End If
         Next intIdx
 
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx > 0 Then
                 If ChartDO.ChartGroups(0).ChartData.SeriesList.Item(intIdx).LineStyle.Color <> mTrendMemo.gTrendSetting.DOSet(intIdx).objColor Then
                     ChartDO.ChartGroups(0).ChartData.SeriesList.Item(intIdx).LineStyle.Color = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
@@ -387,7 +387,7 @@ Partial Public Class fWndTrend
         atmpAxisY.ValueLabels.Clear()
         atmpAxisY2.ValueLabels.Clear()
 
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx <> 0 Then
                 ' DO rows are stacked top down on odd values: slot 0 at 13, slot 3 at 7, slot 6 at
                 ' 1.
@@ -413,10 +413,10 @@ Partial Public Class fWndTrend
 
         ' 23 slots: 0 to 15 for AI channels, 16 to 22 for DO slots (DO 0 at 16, DO 6 at 22). An
         ' empty string marks a slot that is not assigned or not checked.
-        ReDim strCmd(0 To 15 + 6 + 1)
+        ReDim strCmd(0 To mTrendMemo.TREND_MAX_AIIDX + mTrendMemo.TREND_MAX_DOIDX + 1)
 
         intICnt = 0
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             If mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).blnCheck = True Then
                 strCmd(intIdx) = mTrendMemo.gstrAICmd(mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx)
                 intICnt = intICnt + 1
@@ -426,12 +426,12 @@ Partial Public Class fWndTrend
         Next intIdx
 
         intDCnt = 0
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx > 0 And mTrendMemo.gTrendSetting.DOSet(intIdx).blnCheck = True Then
-                strCmd(15 + intIdx + 1) = mTrendMemo.gstrDOCmd(mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx)
+                strCmd(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = mTrendMemo.gstrDOCmd(mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx)
                 intDCnt = intDCnt + 1
             Else
-                strCmd(15 + intIdx + 1) = ""
+                strCmd(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = ""
             End If
         Next intIdx
 
@@ -452,12 +452,12 @@ Partial Public Class fWndTrend
         Dim intICnt, intDCnt As Integer
         Dim intIdx As Integer
 
-        ReDim intAdr(0 To 15 + 6 + 1)
-        ReDim strCmd(0 To 15 + 6 + 1)
+        ReDim intAdr(0 To mTrendMemo.TREND_MAX_AIIDX + mTrendMemo.TREND_MAX_DOIDX + 1)
+        ReDim strCmd(0 To mTrendMemo.TREND_MAX_AIIDX + mTrendMemo.TREND_MAX_DOIDX + 1)
 
 
         intICnt = 0
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             If mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx > 0 Then
                 strCmd(intIdx) = mTrendMemo.gstrAICmd(mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx)
                 intAdr(intIdx) = mTrendMemo.gTrendSetting.AISet(intIdx).intAdr
@@ -469,14 +469,14 @@ Partial Public Class fWndTrend
         Next intIdx
 
         intDCnt = 0
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx > 0 Then
-                strCmd(15 + intIdx + 1) = mTrendMemo.gstrDOCmd(mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx)
-                intAdr(15 + intIdx + 1) = mTrendMemo.gTrendSetting.DOSet(intIdx).intAdr
+                strCmd(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = mTrendMemo.gstrDOCmd(mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx)
+                intAdr(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = mTrendMemo.gTrendSetting.DOSet(intIdx).intAdr
                 intDCnt = intDCnt + 1
             Else
-                strCmd(15 + intIdx + 1) = ""
-                intAdr(15 + intIdx + 1) = 0
+                strCmd(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = ""
+                intAdr(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = 0
             End If
         Next intIdx
 

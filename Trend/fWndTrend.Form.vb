@@ -33,10 +33,10 @@ Partial Public Class fWndTrend
 		mblnGraphRateFlag = False
 		mdteGraphStartTime = Nothing
 		mGraphRate = New Double() {1, 1.25, 0.8, 0.25, 0.5, 1, -0.25, -0.5, -1, 1, 1}
-		mchkAI = New CheckBox(15) {}
-		mpicBoxAI = New PictureBox(15) {}
-		mchkDO = New CheckBox(6) {}
-		mpicBoxDO = New PictureBox(6) {}
+		mchkAI = New CheckBox(mTrendMemo.TREND_MAX_AIIDX) {}
+		mpicBoxAI = New PictureBox(mTrendMemo.TREND_MAX_AIIDX) {}
+		mchkDO = New CheckBox(mTrendMemo.TREND_MAX_DOIDX) {}
+		mpicBoxDO = New PictureBox(mTrendMemo.TREND_MAX_DOIDX) {}
 		blnSaveFile = False
 		blnInitialize = True
 
@@ -99,7 +99,7 @@ Partial Public Class fWndTrend
 		mpicBoxAI(15) = PictureBox16
 
 		' All 16 AI check boxes share one handler, which has to tell channels apart by sender.
-		For intIndex = 0 To 15
+		For intIndex = 0 To mTrendMemo.TREND_MAX_AIIDX
 			AddHandler mchkAI(intIndex).CheckedChanged, AddressOf mchkAI_CheckedChanged
 		Next intIndex
 
@@ -120,7 +120,7 @@ Partial Public Class fWndTrend
 		mpicBoxDO(5) = PictureBox19
 		mpicBoxDO(6) = PictureBox18
 
-		For intIndex = 0 To 6
+		For intIndex = 0 To mTrendMemo.TREND_MAX_DOIDX
 			AddHandler mchkDO(intIndex).CheckedChanged, AddressOf mchkDO_CheckedChanged
 		Next intIndex
 

@@ -87,7 +87,7 @@ Partial Public Class fWndTrend
         chkBox = CType(sender, CheckBox)
         Dim i As Integer
         Dim intAryIdx As Integer
-        For i = 0 To 15
+        For i = 0 To TREND_MAX_AIIDX
             If chkBox.Name = mchkAI(i).Name Then
                 intAryIdx = i
                 Exit For
@@ -121,7 +121,7 @@ Partial Public Class fWndTrend
         chkBox = CType(sender, CheckBox)
         Dim i As Integer
         Dim intAryIdx As Integer
-        For i = 0 To 6
+        For i = 0 To TREND_MAX_DOIDX
             If chkBox.Name = mchkDO(i).Name Then
                 intAryIdx = i
                 Exit For
@@ -457,7 +457,7 @@ Partial Public Class fWndTrend
         End If
         For intIdx As Integer = 0 To Math.Min(udtTrendInfo.Length, 23) - 1
             Dim objData As TREND_DATA
-            If intIdx > 15 Then objData = gTrendInfo.DOData(intIdx - 16) Else objData = gTrendInfo.AIData(intIdx)
+            If intIdx > TREND_MAX_AIIDX Then objData = gTrendInfo.DOData(intIdx - TREND_MAX_AIIDX - 1) Else objData = gTrendInfo.AIData(intIdx)
             objData.strType = udtTrendInfo(intIdx).strType
             objData.intchValDP = udtTrendInfo(intIdx).intValDP
         Next
@@ -510,7 +510,7 @@ Partial Public Class fWndTrend
     Private Sub ChartAI_DrawDataSeries(ByVal sender As Object, ByVal e As C1.Win.C1Chart.DrawDataSeriesEventArgs) Handles ChartAI.DrawDataSeries
         ' Only the 16 channel series (0 to 15) get the configured colour; other series keep the
         ' chart's pen.
-        If e.SeriesIndex > 15 Then Exit Sub
+        If e.SeriesIndex > TREND_MAX_AIIDX Then Exit Sub
 
         Dim strColor As System.Drawing.Color
         strColor = gTrendSetting.AISet(e.SeriesIndex).objColor
@@ -521,7 +521,7 @@ Partial Public Class fWndTrend
 
     Private Sub ChartDO_DrawDataSeries(ByVal sender As Object, ByVal e As C1.Win.C1Chart.DrawDataSeriesEventArgs) Handles ChartDO.DrawDataSeries
         ' Only the 7 DO channels (0 to 6) are recoloured.
-        If e.SeriesIndex > 6 Then Exit Sub
+        If e.SeriesIndex > TREND_MAX_DOIDX Then Exit Sub
 
         Dim strColor As System.Drawing.Color
         strColor = gTrendSetting.DOSet(e.SeriesIndex).objColor
