@@ -543,7 +543,7 @@ Public Module mTrendMemo
             myTrendSetting.AISet(intIdx).intAdr = TREND_ADRMIN
             myTrendSetting.AISet(intIdx).strTitle = ""
             myTrendSetting.AISet(intIdx).intSelIdx = 0
-            myTrendSetting.AISet(intIdx).intYAxis = 0
+            myTrendSetting.AISet(intIdx).intYAxis = YAXIS.AXISLEFT
             myTrendSetting.AISet(intIdx).objColor = Color.Blue
             myTrendSetting.AISet(intIdx).blnCheck = False
             myTrendSetting.AISet(intIdx).intType = TREND_TYPE_FU
@@ -553,10 +553,10 @@ Public Module mTrendMemo
         Next
         ' The default channels are AI0 = PV1, AI1 = SV and AI2 = MV1 on the right axis, all three
         ' enabled.
-        myTrendSetting.AISet(0).intSelIdx = 1
-        myTrendSetting.AISet(1).intSelIdx = 2
-        myTrendSetting.AISet(2).intSelIdx = 4
-        myTrendSetting.AISet(2).intYAxis = 1
+        myTrendSetting.AISet(0).intSelIdx = TREND_IDX_PV1
+        myTrendSetting.AISet(1).intSelIdx = TREND_IDX_SV
+        myTrendSetting.AISet(2).intSelIdx = TREND_IDX_MV1
+        myTrendSetting.AISet(2).intYAxis = YAXIS.AXISRIGHT
         myTrendSetting.AISet(0).blnCheck = True
         myTrendSetting.AISet(1).blnCheck = True
         myTrendSetting.AISet(2).blnCheck = True
@@ -565,14 +565,14 @@ Public Module mTrendMemo
             myTrendSetting.DOSet(intIdx).intAdr = TREND_ADRMIN
             myTrendSetting.DOSet(intIdx).strTitle = ""
             myTrendSetting.DOSet(intIdx).intSelIdx = 0
-            myTrendSetting.DOSet(intIdx).intYAxis = 0
+            myTrendSetting.DOSet(intIdx).intYAxis = YAXIS.AXISLEFT
             myTrendSetting.DOSet(intIdx).objColor = Color.Blue
             myTrendSetting.DOSet(intIdx).blnCheck = False
             myTrendSetting.DOSet(intIdx).intType = TREND_TYPE_FU
             myTrendSetting.DOSet(intIdx).strTitle = gstrDOName(gTransToTrend.intOsLanguage, myTrendSetting.DOSet(intIdx).intSelIdx)
         Next
         ' DO0 defaults to list index 1 and is enabled.
-        myTrendSetting.DOSet(0).intSelIdx = 1
+        myTrendSetting.DOSet(0).intSelIdx = TREND_IDX_OUT1_EVENT1
         myTrendSetting.DOSet(0).blnCheck = True
         '
         myTrendSetting.intXRangeIdx = TREND_IDX_1Min
@@ -1138,12 +1138,12 @@ Public Module mTrendMemo
         ' The argument is an Object, so Select Case compares late-bound. 0 maps to 0, TIM (3) to
         ' 2, and every other index to 1; for example, PV1 (1) and SV (2) both give 1.
         Select Case intIdxSelect
-            Case TREND_TYPE_FU   '"UF"
-                gGetAIDataType = 0
+            Case TREND_IDX_FU    '"UF"
+                gGetAIDataType = TREND_TYPE_FU
             Case TREND_IDX_TIM 'TIM
-                gGetAIDataType = 2
+                gGetAIDataType = TREND_TYPE_TIME
             Case Else
-                gGetAIDataType = 1
+                gGetAIDataType = TREND_TYPE_AI
         End Select
     End Function
     '---------------------------------------------------------------------------------------------------------------
@@ -1215,7 +1215,7 @@ Public Module mTrendMemo
         ' The results are appended to the ByRef strings, so callers must pass them in empty.
         Dim loopIdx As Integer
         ' The table has 16 + 7 = 23 slots: AI in 0..15, DO in 16..22.
-        Dim intAdrTable(TREND_MAX_AIIDX + TREND_MAX_DOIDX + 1) As Integer, truct As Integer
+        Dim intAdrTable(TREND_MAX_AIIDX + TREND_MAX_DOIDX + 1) As Integer, intSlot As Integer
         Dim strCsvSeparator As String = gTransToTrend.strOSCsvSeparator
 
         For loopIdx = 0 To TREND_MAX_AIIDX
@@ -1228,23 +1228,23 @@ Public Module mTrendMemo
         For loopIdx = 1 To TREND_ADRMAX
             ' IndexOf returns the first slot with the address, so later slots sharing that address
             ' are left out, and an address no channel uses gives -1 and is skipped.
-            truct = System.Array.IndexOf(intAdrTable, loopIdx)
+            intSlot = System.Array.IndexOf(intAdrTable, loopIdx)
 
             ' A slot above 15 is a DO channel, at DO index slot - 16. For example, slot 18 is DO
             ' 2.
-            If truct > TREND_MAX_AIIDX Then
+            If intSlot > TREND_MAX_AIIDX Then
                 ' Entries are appended in ascending address order. For example, address 5 adds ","
                 ' + "ch05:" + strType.
-                strType &= strCsvSeparator & "ch" & Format(intAdrTable(truct), "00") & STR_SEPARATOR & _
-                    gTrendInfo.DOData(truct - TREND_MAX_AIIDX - 1).strType
-                strDP &= strCsvSeparator & "ch" & Format(intAdrTable(truct), "00") & STR_SEPARATOR & _
-                    gTrendInfo.DOData(truct - TREND_MAX_AIIDX - 1).intchValDP.ToString
+                strType &= strCsvSeparator & "ch" & Format(intAdrTable(intSlot), "00") & STR_SEPARATOR & _
+                    gTrendInfo.DOData(intSlot - TREND_MAX_AIIDX - 1).strType
+                strDP &= strCsvSeparator & "ch" & Format(intAdrTable(intSlot), "00") & STR_SEPARATOR & _
+                    gTrendInfo.DOData(intSlot - TREND_MAX_AIIDX - 1).intchValDP.ToString
 
-            ElseIf truct >= 0 Then
-                strType &= strCsvSeparator & "ch" & Format(intAdrTable(truct), "00") & STR_SEPARATOR & _
-                    gTrendInfo.AIData(truct).strType
-                strDP &= strCsvSeparator & "ch" & Format(intAdrTable(truct), "00") & STR_SEPARATOR & _
-                    gTrendInfo.AIData(truct).intchValDP.ToString
+            ElseIf intSlot >= 0 Then
+                strType &= strCsvSeparator & "ch" & Format(intAdrTable(intSlot), "00") & STR_SEPARATOR & _
+                    gTrendInfo.AIData(intSlot).strType
+                strDP &= strCsvSeparator & "ch" & Format(intAdrTable(intSlot), "00") & STR_SEPARATOR & _
+                    gTrendInfo.AIData(intSlot).intchValDP.ToString
             End If
 
         Next
