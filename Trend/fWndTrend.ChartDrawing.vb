@@ -565,7 +565,7 @@ Partial Public Class fWndTrend
         Dim intmaxvalue As Integer
         Dim intminvalue As Integer
 
-        If (intYAxisIdx = 0) Then
+        If (intYAxisIdx = mTrendMemo.YAXIS.AXISLEFT) Then
             intGminvalue = CInt(mTrendMemo.gTrendSetting.dblYLeftMin)
             intGmaxvalue = CInt(mTrendMemo.gTrendSetting.dblYLeftMax)
         Else

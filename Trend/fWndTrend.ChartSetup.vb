@@ -33,10 +33,10 @@ Partial Public Class fWndTrend
             Dim SeriesAI As New C1.Win.C1Chart.ChartDataSeries
             With SeriesAI
                 .LineStyle.Pattern = 0 'C1.Win.C1Chart.LinePatternEnum.Solid
-                .LineStyle.Thickness = 2
+                .LineStyle.Thickness = CHART_LINE.LineSize
                 .LineStyle.Color = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .SymbolStyle.Shape = 0 'C1.Win.C1Chart.SymbolShapeEnum.None
-                .SymbolStyle.Size = 3
+                .SymbolStyle.Size = CHART_LINE.SymbolSize
                 .SymbolStyle.Color = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .SymbolStyle.OutlineColor = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .PlotFilterMethod = 0
@@ -46,10 +46,10 @@ Partial Public Class fWndTrend
             Dim SeriesAI1 As New C1.Win.C1Chart.ChartDataSeries
             With SeriesAI1
                 .LineStyle.Pattern = 0 'C1.Win.C1Chart.LinePatternEnum.Solid
-                .LineStyle.Thickness = 2
+                .LineStyle.Thickness = CHART_LINE.LineSize
                 .LineStyle.Color = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .SymbolStyle.Shape = 0 'C1.Win.C1Chart.SymbolShapeEnum.None
-                .SymbolStyle.Size = 3
+                .SymbolStyle.Size = CHART_LINE.SymbolSize
                 .SymbolStyle.Color = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .SymbolStyle.OutlineColor = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .PlotFilterMethod = 0
@@ -63,10 +63,10 @@ Partial Public Class fWndTrend
             Dim SeriesDO As New C1.Win.C1Chart.ChartDataSeries
             With SeriesDO
                 .LineStyle.Pattern = 0 'C1.Win.C1Chart.LinePatternEnum.Solid
-                .LineStyle.Thickness = 2
+                .LineStyle.Thickness = CHART_LINE.LineSize
                 .LineStyle.Color = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
                 .SymbolStyle.Shape = 0 'C1.Win.C1Chart.SymbolShapeEnum.None
-                .SymbolStyle.Size = 3
+                .SymbolStyle.Size = CHART_LINE.SymbolSize
                 .SymbolStyle.Color = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
                 .SymbolStyle.OutlineColor = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
                 .PlotFilterMethod = 0
@@ -275,7 +275,7 @@ Partial Public Class fWndTrend
                 mchkAI(intIdx).Enabled = True
                 mchkAI(intIdx).Checked = mTrendMemo.gTrendSetting.AISet(intIdx).blnCheck
                 mchkAI(intIdx).Text = mchkAI(intIdx).Text & " : " & mTrendMemo.gTrendSetting.AISet(intIdx).intAdr
-                If mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = 0 Then
+                If mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = mTrendMemo.YAXIS.AXISLEFT Then
                     mchkAI(intIdx).Text = mchkAI(intIdx).Text & " ( L )"
                 Else
                     mchkAI(intIdx).Text = mchkAI(intIdx).Text & " ( R )"
@@ -304,7 +304,7 @@ Partial Public Class fWndTrend
         For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             If mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx > 0 Then
                 ''Left Axis // From Right Axis Data Swap
-                If ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).Y.Length > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = 1 Then
+                If ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).Y.Length > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = mTrendMemo.YAXIS.AXISRIGHT Then
                     ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).X.CopyDataIn(ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).X.CopyDataOut)
                     ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).Y.CopyDataIn(ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).Y.CopyDataOut)
                     ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).X.Clear()
@@ -312,7 +312,7 @@ Partial Public Class fWndTrend
 
                 End If
                 ''Right Axis  // From Left Axis Data Swap
-                If ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).Y.Length > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = 0 Then
+                If ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).Y.Length > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = mTrendMemo.YAXIS.AXISLEFT Then
                     ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).X.CopyDataIn(ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).X.CopyDataOut)
                     ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).Y.CopyDataIn(ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).Y.CopyDataOut)
                     ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).X.Clear()

@@ -5,8 +5,8 @@ Partial Public Class fWndTrend
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Constants for drawing chart lines; only LineSize is read here, as the pen width for both
-    ''' charts.
+    ''' Constants for drawing chart lines: LineSize is the series line width and the pen width for
+    ''' both charts, SymbolSize the series symbol size.
     ''' </summary>
     Private Enum CHART_LINE As Integer
         LineType = Drawing.Drawing2D.DashStyle.Solid
@@ -512,9 +512,9 @@ Partial Public Class fWndTrend
         ' chart's pen.
         If e.SeriesIndex > TREND_MAX_AIIDX Then Exit Sub
 
-        Dim strColor As System.Drawing.Color
-        strColor = gTrendSetting.AISet(e.SeriesIndex).objColor
-        Dim myPen As System.Drawing.Pen = New System.Drawing.Pen(strColor, CHART_LINE.LineSize)
+        Dim objColor As System.Drawing.Color
+        objColor = gTrendSetting.AISet(e.SeriesIndex).objColor
+        Dim myPen As System.Drawing.Pen = New System.Drawing.Pen(objColor, CHART_LINE.LineSize)
         myPen.LineJoin = Drawing.Drawing2D.LineJoin.Bevel
         e.Pen = myPen
     End Sub
@@ -523,9 +523,9 @@ Partial Public Class fWndTrend
         ' Only the 7 DO channels (0 to 6) are recoloured.
         If e.SeriesIndex > TREND_MAX_DOIDX Then Exit Sub
 
-        Dim strColor As System.Drawing.Color
-        strColor = gTrendSetting.DOSet(e.SeriesIndex).objColor
-        Dim myPen As System.Drawing.Pen = New System.Drawing.Pen(strColor, CHART_LINE.LineSize)
+        Dim objColor As System.Drawing.Color
+        objColor = gTrendSetting.DOSet(e.SeriesIndex).objColor
+        Dim myPen As System.Drawing.Pen = New System.Drawing.Pen(objColor, CHART_LINE.LineSize)
         myPen.LineJoin = Drawing.Drawing2D.LineJoin.Bevel
         e.Pen = myPen
     End Sub
