@@ -63,9 +63,7 @@ Partial Public Class mThreadMeasure
         While True
             ' The flag is False during fetch and notify and True only during the sleep.
             mblnCanThreadEnd = False
-            Dim sudtTrendDataInfo() As cSystemDef.TREND_DATA_INFO
-            sudtTrendDataInfo = mctrlMain.GetTrendData
-            OnTrendComplete(sudtTrendDataInfo)
+            OnTrendComplete(mctrlMain.GetTrendData)
             mblnCanThreadEnd = True
             ' intCircle is read on every pass, so a changed cycle takes effect from the next
             ' sleep.

@@ -550,7 +550,7 @@ Partial Public Class fWndTrend
     Private Function convTimeData(ByVal intData As Integer) As Integer
         ' The hundreds are read as units of 60, so 1230 gives 12 * 60 + 30 = 750. Fix and Mod both
         ' keep the sign for negative input.
-        convTimeData = CDbl(Fix(intData / 100)) * 60 + intData Mod 100
+        convTimeData = Fix(intData / 100) * 60 + intData Mod 100
     End Function
 
     ''' <summary>
@@ -558,7 +558,6 @@ Partial Public Class fWndTrend
     ''' With an axis of 0 to 200, the converted range is 0 to 120, so input 130 (90) gives 150.
     ''' </summary>
     Private Function convGdata(ByVal dblTIA As Double, ByVal intYAxisIdx As Integer) As Double
-        Dim dblOutput As Double
         Dim dblRate As Double
         Dim intGmaxvalue As Integer
         Dim intGminvalue As Integer
@@ -577,8 +576,7 @@ Partial Public Class fWndTrend
         ' If the axis min and max convert to the same number, this is 0/0, which gives NaN.
         dblRate = ((intGmaxvalue - intGminvalue) / (intmaxvalue - intminvalue))
         dblTIA = convTimeData((CInt(dblTIA)))
-        dblOutput = intGminvalue + ((dblTIA - intminvalue) * dblRate)
-        convGdata = dblOutput
+        convGdata = intGminvalue + ((dblTIA - intminvalue) * dblRate)
     End Function
 
     Private Sub mDrawGraphUseFileData()
@@ -732,16 +730,13 @@ Partial Public Class fWndTrend
 #Region "モニタ用の処理"
     'モニタオープンの処理
     Private Sub mnuMonitorOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnRead.Click, mnuMonitorOpen.Click
-        Dim fResult As DialogResult
-
         dlgOpen.InitialDirectory = System.Environment.CurrentDirectory
         dlgOpen.Filter = "All files (*.*)|*.*|Text Documents (*.CSV)|*.CSV"
         dlgOpen.FilterIndex = 2
         dlgOpen.FileName = ""
         dlgOpen.RestoreDirectory = True
 
-        fResult = dlgOpen.ShowDialog()
-        If fResult = Windows.Forms.DialogResult.OK Then
+        If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The toolbar and menu stay disabled during loading because DoEvents inside the redraw
             ' would otherwise let clicks run in between.
             pnlToolBar.Enabled = False
@@ -774,15 +769,12 @@ Partial Public Class fWndTrend
     End Sub
 
     Private Function mDataFileSaveProcess() As Boolean
-        Dim fResult As DialogResult
-
         dlgSave.InitialDirectory = System.Environment.CurrentDirectory
         dlgSave.Filter = "All files (*.*)|*.*|Text Documents (*.CSV)|*.CSV"
         dlgSave.FilterIndex = 2
         dlgSave.RestoreDirectory = True
 
-        fResult = dlgSave.ShowDialog()
-        If fResult = Windows.Forms.DialogResult.OK Then
+        If dlgSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
             '2重登録の抑制要求のため、ここでTREND終了時刻を設定
             If mTrendMemo.gTrendInfo.blnTrend = True Then mTrendMemo.gTrendInfo.dteTrendEnd = Format(Now, "yyyy/MM/dd HH:mm:ss")
 

@@ -237,15 +237,11 @@ Partial Public Class fWndTrend
             .Origin = .Min
         End With
 
-        Dim mNewSz As Size
         ' The DO plot area takes the AI plot width and a fixed height of 168; its X comes from the
         ' AI chart area's offset in its control so both time axes start at the same horizontal
         ' position.
-        mNewSz = New Size(ChartAI.ChartArea.Size.Width, 168)
-        ChartDO.ChartArea.Size = mNewSz
-        Dim myPt As New Point
-        myPt = New Point(ChartAI.ChartArea.Location.X - ChartAI.Location.X, ChartDO.ChartArea.Location.Y)
-        ChartDO.ChartArea.Location = myPt
+        ChartDO.ChartArea.Size = New Size(ChartAI.ChartArea.Size.Width, 168)
+        ChartDO.ChartArea.Location = New Point(ChartAI.ChartArea.Location.X - ChartAI.Location.X, ChartDO.ChartArea.Location.Y)
 
     End Sub
     ''' <summary>

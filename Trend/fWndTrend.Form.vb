@@ -53,15 +53,13 @@ Partial Public Class fWndTrend
 
 	Private Sub InitControl()
 		Dim intIndex As Integer
-		Dim strTemp As String
 
 		'HW
 		cboXInterval.Items.Clear()
 		' gstrInterval is indexed by language first and item second; the combo gets every item for
 		' the current OS language.
 		For intIndex = 0 To mTrendMemo.gstrInterval.GetUpperBound(1)
-			strTemp = mTrendMemo.gstrInterval(CInt(mTrendMemo.gTransToTrend.intOsLanguage), intIndex)
-			cboXInterval.Items.Add(strTemp)
+			cboXInterval.Items.Add(mTrendMemo.gstrInterval(CInt(mTrendMemo.gTransToTrend.intOsLanguage), intIndex))
 		Next intIndex
 		'AI
 		mchkAI(0) = CheckBox1

@@ -512,9 +512,7 @@ Partial Public Class fWndTrend
         ' chart's pen.
         If e.SeriesIndex > TREND_MAX_AIIDX Then Exit Sub
 
-        Dim objColor As System.Drawing.Color
-        objColor = gTrendSetting.AISet(e.SeriesIndex).objColor
-        Dim myPen As System.Drawing.Pen = New System.Drawing.Pen(objColor, CHART_LINE.LineSize)
+        Dim myPen As System.Drawing.Pen = New System.Drawing.Pen(gTrendSetting.AISet(e.SeriesIndex).objColor, CHART_LINE.LineSize)
         myPen.LineJoin = Drawing.Drawing2D.LineJoin.Bevel
         e.Pen = myPen
     End Sub
@@ -523,9 +521,7 @@ Partial Public Class fWndTrend
         ' Only the 7 DO channels (0 to 6) are recoloured.
         If e.SeriesIndex > TREND_MAX_DOIDX Then Exit Sub
 
-        Dim objColor As System.Drawing.Color
-        objColor = gTrendSetting.DOSet(e.SeriesIndex).objColor
-        Dim myPen As System.Drawing.Pen = New System.Drawing.Pen(objColor, CHART_LINE.LineSize)
+        Dim myPen As System.Drawing.Pen = New System.Drawing.Pen(gTrendSetting.DOSet(e.SeriesIndex).objColor, CHART_LINE.LineSize)
         myPen.LineJoin = Drawing.Drawing2D.LineJoin.Bevel
         e.Pen = myPen
     End Sub
