@@ -431,7 +431,7 @@ Partial Public Class fWndTrend
                             End If
                         Else
                             dblVal = mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex)
-                            ' G_SUB values are rescaled before clamping.
+                            ' TIM values (TREND_TYPE_TIME) are rescaled before clamping.
                             If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intType = mTrendMemo.TREND_TYPE_TIME Then
                                 dblVal = convGdata(dblVal, intYAxis)
                             End If
