@@ -22,21 +22,21 @@ Partial Public Class fWndTrend
         ChartDO.ChartGroups(0).ChartData.SeriesList.Clear()
 
         ' Points whose value equals Hole are left out of the plot, leaving a gap in the line.
-        ChartAI.ChartGroups(0).ChartData.Hole = -100000
-        ChartAI.ChartGroups(1).ChartData.Hole = -100000
-        ChartDO.ChartGroups(0).ChartData.Hole = -100000
+        ChartAI.ChartGroups(0).ChartData.Hole = mTrendMemo.CHART_HOLE
+        ChartAI.ChartGroups(1).ChartData.Hole = mTrendMemo.CHART_HOLE
+        ChartDO.ChartGroups(0).ChartData.Hole = mTrendMemo.CHART_HOLE
 
 
         ' One series per AI channel in each group: group 0 plots against the left Y axis, group 1
         ' against the right. Index i in both groups belongs to AISet(i).
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             Dim SeriesAI As New C1.Win.C1Chart.ChartDataSeries
             With SeriesAI
                 .LineStyle.Pattern = 0 'C1.Win.C1Chart.LinePatternEnum.Solid
-                .LineStyle.Thickness = 2
+                .LineStyle.Thickness = CHART_LINE.LineSize
                 .LineStyle.Color = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .SymbolStyle.Shape = 0 'C1.Win.C1Chart.SymbolShapeEnum.None
-                .SymbolStyle.Size = 3
+                .SymbolStyle.Size = CHART_LINE.SymbolSize
                 .SymbolStyle.Color = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .SymbolStyle.OutlineColor = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .PlotFilterMethod = 0
@@ -46,10 +46,10 @@ Partial Public Class fWndTrend
             Dim SeriesAI1 As New C1.Win.C1Chart.ChartDataSeries
             With SeriesAI1
                 .LineStyle.Pattern = 0 'C1.Win.C1Chart.LinePatternEnum.Solid
-                .LineStyle.Thickness = 2
+                .LineStyle.Thickness = CHART_LINE.LineSize
                 .LineStyle.Color = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .SymbolStyle.Shape = 0 'C1.Win.C1Chart.SymbolShapeEnum.None
-                .SymbolStyle.Size = 3
+                .SymbolStyle.Size = CHART_LINE.SymbolSize
                 .SymbolStyle.Color = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .SymbolStyle.OutlineColor = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
                 .PlotFilterMethod = 0
@@ -59,14 +59,14 @@ Partial Public Class fWndTrend
 
 
         ' DO series index i belongs to DOSet(i); SetDisplayParameter relies on this.
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             Dim SeriesDO As New C1.Win.C1Chart.ChartDataSeries
             With SeriesDO
                 .LineStyle.Pattern = 0 'C1.Win.C1Chart.LinePatternEnum.Solid
-                .LineStyle.Thickness = 2
+                .LineStyle.Thickness = CHART_LINE.LineSize
                 .LineStyle.Color = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
                 .SymbolStyle.Shape = 0 'C1.Win.C1Chart.SymbolShapeEnum.None
-                .SymbolStyle.Size = 3
+                .SymbolStyle.Size = CHART_LINE.SymbolSize
                 .SymbolStyle.Color = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
                 .SymbolStyle.OutlineColor = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
                 .PlotFilterMethod = 0
@@ -237,15 +237,11 @@ Partial Public Class fWndTrend
             .Origin = .Min
         End With
 
-        Dim mNewSz As Size
         ' The DO plot area takes the AI plot width and a fixed height of 168; its X comes from the
         ' AI chart area's offset in its control so both time axes start at the same horizontal
         ' position.
-        mNewSz = New Size(ChartAI.ChartArea.Size.Width, 168)
-        ChartDO.ChartArea.Size = mNewSz
-        Dim myPt As New Point
-        myPt = New Point(ChartAI.ChartArea.Location.X - ChartAI.Location.X, ChartDO.ChartArea.Location.Y)
-        ChartDO.ChartArea.Location = myPt
+        ChartDO.ChartArea.Size = New Size(ChartAI.ChartArea.Size.Width, 168)
+        ChartDO.ChartArea.Location = New Point(ChartAI.ChartArea.Location.X - ChartAI.Location.X, ChartDO.ChartArea.Location.Y)
 
     End Sub
     ''' <summary>
@@ -262,7 +258,7 @@ Partial Public Class fWndTrend
         txtPeriod.Text = mTrendMemo.gTrendSetting.intCircle * 1000
 
         ''Set an AI AND DO Status
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             mpicBoxAI(intIdx).BackColor = mTrendMemo.gTrendSetting.AISet(intIdx).objColor
             mchkAI(intIdx).Text = mTrendMemo.gTrendSetting.AISet(intIdx).strTitle
             ' intSelIdx 0 marks an unassigned slot: its box is cleared, disabled and shows only
@@ -275,7 +271,7 @@ Partial Public Class fWndTrend
                 mchkAI(intIdx).Enabled = True
                 mchkAI(intIdx).Checked = mTrendMemo.gTrendSetting.AISet(intIdx).blnCheck
                 mchkAI(intIdx).Text = mchkAI(intIdx).Text & " : " & mTrendMemo.gTrendSetting.AISet(intIdx).intAdr
-                If mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = 0 Then
+                If mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = mTrendMemo.YAXIS.AXISLEFT Then
                     mchkAI(intIdx).Text = mchkAI(intIdx).Text & " ( L )"
                 Else
                     mchkAI(intIdx).Text = mchkAI(intIdx).Text & " ( R )"
@@ -284,7 +280,7 @@ Partial Public Class fWndTrend
         Next intIdx
         ''For Diagnosis // DO
 
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             mpicBoxDO(intIdx).BackColor = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
             mchkDO(intIdx).Text = mTrendMemo.gTrendSetting.DOSet(intIdx).strTitle
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx = 0 Then
@@ -301,10 +297,10 @@ Partial Public Class fWndTrend
         ChartDO.ChartArea.PlotArea.BackColor = mTrendMemo.gTrendSetting.objDOBackColor
 
         ''Check Y Axis Swapped Index
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             If mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx > 0 Then
                 ''Left Axis // From Right Axis Data Swap
-                If ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).Y.Length > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = 1 Then
+                If ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).Y.Length > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = mTrendMemo.YAXIS.AXISRIGHT Then
                     ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).X.CopyDataIn(ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).X.CopyDataOut)
                     ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).Y.CopyDataIn(ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).Y.CopyDataOut)
                     ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).X.Clear()
@@ -312,7 +308,7 @@ Partial Public Class fWndTrend
 
                 End If
                 ''Right Axis  // From Left Axis Data Swap
-                If ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).Y.Length > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = 0 Then
+                If ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).Y.Length > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).intYAxis = mTrendMemo.YAXIS.AXISLEFT Then
                     ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).X.CopyDataIn(ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).X.CopyDataOut)
                     ChartAI.ChartGroups(0).ChartData.SeriesList.Item(intIdx).Y.CopyDataIn(ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).Y.CopyDataOut)
                     ChartAI.ChartGroups(1).ChartData.SeriesList.Item(intIdx).X.Clear()
@@ -332,7 +328,7 @@ Partial Public Class fWndTrend
             End If
         Next intIdx
 
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx > 0 Then
                 If ChartDO.ChartGroups(0).ChartData.SeriesList.Item(intIdx).LineStyle.Color <> mTrendMemo.gTrendSetting.DOSet(intIdx).objColor Then
                     ChartDO.ChartGroups(0).ChartData.SeriesList.Item(intIdx).LineStyle.Color = mTrendMemo.gTrendSetting.DOSet(intIdx).objColor
@@ -387,7 +383,7 @@ Partial Public Class fWndTrend
         atmpAxisY.ValueLabels.Clear()
         atmpAxisY2.ValueLabels.Clear()
 
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx <> 0 Then
                 ' DO rows are stacked top down on odd values: slot 0 at 13, slot 3 at 7, slot 6 at
                 ' 1.
@@ -413,10 +409,10 @@ Partial Public Class fWndTrend
 
         ' 23 slots: 0 to 15 for AI channels, 16 to 22 for DO slots (DO 0 at 16, DO 6 at 22). An
         ' empty string marks a slot that is not assigned or not checked.
-        ReDim strCmd(0 To 15 + 6 + 1)
+        ReDim strCmd(0 To mTrendMemo.TREND_MAX_AIIDX + mTrendMemo.TREND_MAX_DOIDX + 1)
 
         intICnt = 0
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             If mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx > 0 And mTrendMemo.gTrendSetting.AISet(intIdx).blnCheck = True Then
                 strCmd(intIdx) = mTrendMemo.gstrAICmd(mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx)
                 intICnt = intICnt + 1
@@ -426,12 +422,12 @@ Partial Public Class fWndTrend
         Next intIdx
 
         intDCnt = 0
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx > 0 And mTrendMemo.gTrendSetting.DOSet(intIdx).blnCheck = True Then
-                strCmd(15 + intIdx + 1) = mTrendMemo.gstrDOCmd(mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx)
+                strCmd(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = mTrendMemo.gstrDOCmd(mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx)
                 intDCnt = intDCnt + 1
             Else
-                strCmd(15 + intIdx + 1) = ""
+                strCmd(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = ""
             End If
         Next intIdx
 
@@ -452,12 +448,12 @@ Partial Public Class fWndTrend
         Dim intICnt, intDCnt As Integer
         Dim intIdx As Integer
 
-        ReDim intAdr(0 To 15 + 6 + 1)
-        ReDim strCmd(0 To 15 + 6 + 1)
+        ReDim intAdr(0 To mTrendMemo.TREND_MAX_AIIDX + mTrendMemo.TREND_MAX_DOIDX + 1)
+        ReDim strCmd(0 To mTrendMemo.TREND_MAX_AIIDX + mTrendMemo.TREND_MAX_DOIDX + 1)
 
 
         intICnt = 0
-        For intIdx = 0 To 15
+        For intIdx = 0 To mTrendMemo.TREND_MAX_AIIDX
             If mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx > 0 Then
                 strCmd(intIdx) = mTrendMemo.gstrAICmd(mTrendMemo.gTrendSetting.AISet(intIdx).intSelIdx)
                 intAdr(intIdx) = mTrendMemo.gTrendSetting.AISet(intIdx).intAdr
@@ -469,14 +465,14 @@ Partial Public Class fWndTrend
         Next intIdx
 
         intDCnt = 0
-        For intIdx = 0 To 6
+        For intIdx = 0 To mTrendMemo.TREND_MAX_DOIDX
             If mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx > 0 Then
-                strCmd(15 + intIdx + 1) = mTrendMemo.gstrDOCmd(mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx)
-                intAdr(15 + intIdx + 1) = mTrendMemo.gTrendSetting.DOSet(intIdx).intAdr
+                strCmd(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = mTrendMemo.gstrDOCmd(mTrendMemo.gTrendSetting.DOSet(intIdx).intSelIdx)
+                intAdr(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = mTrendMemo.gTrendSetting.DOSet(intIdx).intAdr
                 intDCnt = intDCnt + 1
             Else
-                strCmd(15 + intIdx + 1) = ""
-                intAdr(15 + intIdx + 1) = 0
+                strCmd(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = ""
+                intAdr(mTrendMemo.TREND_MAX_AIIDX + intIdx + 1) = 0
             End If
         Next intIdx
 
@@ -551,10 +547,10 @@ Partial Public Class fWndTrend
         mMax = aAxis.Max
         ' Limits the axis to -19999 through 29999 before labels are built; the Hole value -100000
         ' set in InitilizeChart always lies below this range.
-        If mMin < -19999 Then mMin = -19999
-        If mMin > 29999 Then mMin = 29999
-        If mMax < -19999 Then mMax = -19999
-        If mMax > 29999 Then mMax = 29999
+        If mMin < mTrendMemo.TREND_AXISMIN Then mMin = mTrendMemo.TREND_AXISMIN
+        If mMin > mTrendMemo.TREND_AXISMAX Then mMin = mTrendMemo.TREND_AXISMAX
+        If mMax < mTrendMemo.TREND_AXISMIN Then mMax = mTrendMemo.TREND_AXISMIN
+        If mMax > mTrendMemo.TREND_AXISMAX Then mMax = mTrendMemo.TREND_AXISMAX
 
         aAxis.SetMinMax(mMin, mMax)
 

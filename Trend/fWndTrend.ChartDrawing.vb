@@ -22,10 +22,10 @@ Partial Public Class fWndTrend
             ' Total time assumes a full buffer of 59999 periods. For example, a period of 1 s and
             ' index 100 with the newest sample 100 s after start give 59899 + 100 = 59999 s, shown
             ' as 16h : 39m : 59s.
-            lngTemp = mTrendMemo.gTrendSetting.intCircle * (59999 - mTrendMemo.gTrendInfo.intDataIndex)
+            lngTemp = mTrendMemo.gTrendSetting.intCircle * (mTrendMemo.TREND_MAX_DATA - mTrendMemo.gTrendInfo.intDataIndex)
             lngTemp = lngTemp + mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).Subtract(mTrendMemo.gTrendInfo.dteTrendStart).TotalSeconds
         Else
-            lngTemp = mTrendMemo.gTrendSetting.intCircle * 59999
+            lngTemp = mTrendMemo.gTrendSetting.intCircle * mTrendMemo.TREND_MAX_DATA
         End If
         With objAxis
             ' Hours are not limited to two digits. Format "00" only pads them.
@@ -52,14 +52,14 @@ Partial Public Class fWndTrend
         Dim dblMin As Double
 
         Select Case mTrendMemo.gTrendSetting.intXRangeIdx
-            Case 0 : dblMin = 1
-            Case 1 : dblMin = 2
-            Case 2 : dblMin = 10
-            Case 3 : dblMin = 60
-            Case 4 : dblMin = 120
-            Case 5 : dblMin = 720
-            Case 6 : dblMin = 1440
-            Case 7 'リモートモード（xtime使用）
+            Case mTrendMemo.TREND_IDX_1Min : dblMin = 1
+            Case mTrendMemo.TREND_IDX_2Min : dblMin = 2
+            Case mTrendMemo.TREND_IDX_10Min : dblMin = 10
+            Case mTrendMemo.TREND_IDX_1Hour : dblMin = 60
+            Case mTrendMemo.TREND_IDX_2Hour : dblMin = 120
+            Case mTrendMemo.TREND_IDX_12Hour : dblMin = 720
+            Case mTrendMemo.TREND_IDX_24Hour : dblMin = 1440
+            Case mTrendMemo.TREND_IDX_Auto 'リモートモード（xtime使用）
                 Dim xValue As Decimal
                 ' The first plotted time is taken from the shared time list. Without plotted
                 ' points the trend start is used.
@@ -116,7 +116,7 @@ Partial Public Class fWndTrend
             Else
                 dblMinDate = mdteGraphStartTime.ToOADate
 
-                If (mTrendMemo.gTrendSetting.intXRangeIdx = 7) Then
+                If (mTrendMemo.gTrendSetting.intXRangeIdx = mTrendMemo.TREND_IDX_Auto) Then
                     dblMaxDate = mTrendMemo.gTrendInfo.dteXData(mTrendMemo.gTrendInfo.intDataIndex).ToOADate
                     ' If the fixed start is at or after the newest sample, the fixed interval is
                     ' used so that Max stays above Min.
@@ -144,13 +144,13 @@ Partial Public Class fWndTrend
         Dim dblMaxDate As Double
 
         ' The flag is set before any branch so that the SetTimeAxis calls below leave the axis
-        ' alone. Only cases 0, 5, 9, 10 and 8 change it again.
+        ' alone. Only UNDO, RIGHT3, STARTTIME, INTERVAL and LEFT3 change it again.
         mblnGraphRateFlag = True
 
-        ' Type codes 1 and 2 are handled in both Select blocks, so one call scales both value axes
+        ' ZOOMOUT and ZOOMIN are handled in both Select blocks, so one call scales both value axes
         ' and then narrows the time axis.
         Select Case intGraphType
-            Case 0  '最大
+            Case GRAPH_TYPE_IDX.UNDO  '最大
                 cboHour.SelectedIndex = 0
                 cboMin.SelectedIndex = 0
 
@@ -172,14 +172,14 @@ Partial Public Class fWndTrend
                 SetAIYAxisUnitMajor(mTrendMemo.YAXIS.AXISRIGHT)
 
                 mAdjustChart()
-            Case 1, 2   'AI on Ctrl + Up, Down
+            Case GRAPH_TYPE_IDX.ZOOMOUT, GRAPH_TYPE_IDX.ZOOMIN   'AI on Ctrl + Up, Down
                 dblMinDate = (ChartAI.ChartArea.AxisY.Min * mGraphRate(intGraphType))
                 dblMaxDate = (ChartAI.ChartArea.AxisY.Max * mGraphRate(intGraphType))
                 ' These are the same limits used when clamping plotted data.
-                If dblMinDate < -19999 Then dblMinDate = -19999
-                If dblMinDate > 29999 Then dblMinDate = 29999
-                If dblMaxDate < -19999 Then dblMaxDate = -19999
-                If dblMaxDate > 29999 Then dblMaxDate = 29999
+                If dblMinDate < mTrendMemo.TREND_AXISMIN Then dblMinDate = mTrendMemo.TREND_AXISMIN
+                If dblMinDate > mTrendMemo.TREND_AXISMAX Then dblMinDate = mTrendMemo.TREND_AXISMAX
+                If dblMaxDate < mTrendMemo.TREND_AXISMIN Then dblMaxDate = mTrendMemo.TREND_AXISMIN
+                If dblMaxDate > mTrendMemo.TREND_AXISMAX Then dblMaxDate = mTrendMemo.TREND_AXISMAX
 
                 ' The range is applied only if Max > Min and the span is at least 0.001. Otherwise
                 ' the axis keeps its old range.
@@ -190,10 +190,10 @@ Partial Public Class fWndTrend
 
                 dblMinDate = (ChartAI.ChartArea.AxisY2.Min * mGraphRate(intGraphType))
                 dblMaxDate = (ChartAI.ChartArea.AxisY2.Max * mGraphRate(intGraphType))
-                If dblMinDate < -19999 Then dblMinDate = -19999
-                If dblMinDate > 29999 Then dblMinDate = 29999
-                If dblMaxDate < -19999 Then dblMaxDate = -19999
-                If dblMaxDate > 29999 Then dblMaxDate = 29999
+                If dblMinDate < mTrendMemo.TREND_AXISMIN Then dblMinDate = mTrendMemo.TREND_AXISMIN
+                If dblMinDate > mTrendMemo.TREND_AXISMAX Then dblMinDate = mTrendMemo.TREND_AXISMAX
+                If dblMaxDate < mTrendMemo.TREND_AXISMIN Then dblMaxDate = mTrendMemo.TREND_AXISMIN
+                If dblMaxDate > mTrendMemo.TREND_AXISMAX Then dblMaxDate = mTrendMemo.TREND_AXISMAX
 
                 If ((dblMaxDate > dblMinDate) And ((dblMaxDate - dblMinDate) / 10) >= 0.0001) Then
                     ChartAI.ChartArea.AxisY2.SetMinMax(dblMinDate, dblMaxDate)
@@ -207,7 +207,7 @@ Partial Public Class fWndTrend
         If mTrendMemo.gTrendInfo.intDataIndex < 0 Then Exit Sub
 
         Select Case intGraphType
-            Case 5  'x軸を最大
+            Case GRAPH_TYPE_IDX.RIGHT3  'x軸を最大
                 cboHour.SelectedIndex = 0
                 cboMin.SelectedIndex = 0
 
@@ -217,10 +217,10 @@ Partial Public Class fWndTrend
                 mdteGraphStartTime = Nothing
 
                 SetTimeAxis()
-            Case 9, 10 'x軸を以前、現在へ
+            Case GRAPH_TYPE_IDX.STARTTIME, GRAPH_TYPE_IDX.INTERVAL 'x軸を以前、現在へ
                 mblnGraphRateFlag = False
                 SetTimeAxis()
-            Case 1, 2   'x軸を縮小
+            Case GRAPH_TYPE_IDX.ZOOMOUT, GRAPH_TYPE_IDX.ZOOMIN   'x軸を縮小
                 ' Only Min moves and the right edge stays fixed. The new span is the old span
                 ' times the rate, so Min 100, Max 101 and rate 0.5 give Min 100.5.
                 dblMaxDate = (ChartAI.ChartArea.AxisX.Max - ((ChartAI.ChartArea.AxisX.Max - ChartAI.ChartArea.AxisX.Min) * mGraphRate(intGraphType)))
@@ -230,7 +230,7 @@ Partial Public Class fWndTrend
                         ChartDO.ChartArea.AxisX.Min = dblMaxDate
                     End If
                 End If
-            Case 3, 4, 6, 7  'x軸移動
+            Case GRAPH_TYPE_IDX.RIGHT1, GRAPH_TYPE_IDX.RIGHT2, GRAPH_TYPE_IDX.LEFT1, GRAPH_TYPE_IDX.LEFT2  'x軸移動
                 ' Both ends shift by span times rate, so the span is kept. A negative rate shifts
                 ' toward earlier times.
                 dblMinDate = (ChartAI.ChartArea.AxisX.Min + ((ChartAI.ChartArea.AxisX.Max - ChartAI.ChartArea.AxisX.Min) * mGraphRate(intGraphType)))
@@ -240,7 +240,7 @@ Partial Public Class fWndTrend
                     ChartAI.ChartArea.AxisX.SetMinMax(dblMinDate, dblMaxDate)
                     ChartDO.ChartArea.AxisX.SetMinMax(dblMinDate, dblMaxDate)
                 End If
-            Case 8  'x軸を表示範囲
+            Case GRAPH_TYPE_IDX.LEFT3  'x軸を表示範囲
                 dblXInterval = GetTimeAxisInterval()
 
                 mblnGraphRateFlag = False
@@ -262,7 +262,7 @@ Partial Public Class fWndTrend
         Dim intLoopCount As Integer
 
         ' Each analog group has 16 channel series. Group 1 series 16 holds the shared time list.
-        For intLoopCount = 0 To 15
+        For intLoopCount = 0 To mTrendMemo.TREND_MAX_AIIDX
             ChartAI.ChartGroups(0).ChartData.SeriesList(intLoopCount).X.Clear()
             ChartAI.ChartGroups(0).ChartData.SeriesList(intLoopCount).Y.Clear()
             ChartAI.ChartGroups(1).ChartData.SeriesList(intLoopCount).X.Clear()
@@ -271,7 +271,7 @@ Partial Public Class fWndTrend
         ChartAI.ChartGroups(1).ChartData.SeriesList(16).X.Clear()
         ChartAI.ChartGroups(1).ChartData.SeriesList(16).Y.Clear()
 
-        For intLoopCount = 0 To 6
+        For intLoopCount = 0 To mTrendMemo.TREND_MAX_DOIDX
             ChartDO.ChartGroups(0).ChartData.SeriesList(intLoopCount).X.Clear()
             ChartDO.ChartGroups(0).ChartData.SeriesList(intLoopCount).Y.Clear()
         Next
@@ -294,7 +294,7 @@ Partial Public Class fWndTrend
         ' index and the buffer has wrapped, the tail up to 59999 is drawn first and drawing
         ' restarts from 0.
         If (mTrendMemo.gTrendInfo.intRealTimeDrawIndex > (lngIndex + 1)) AndAlso (mTrendMemo.gTrendInfo.blnDataOverMax = True) Then
-            mDrawMultiData(mTrendMemo.gTrendInfo.intRealTimeDrawIndex, 59999)
+            mDrawMultiData(mTrendMemo.gTrendInfo.intRealTimeDrawIndex, mTrendMemo.TREND_MAX_DATA)
             mTrendMemo.gTrendInfo.intRealTimeDrawIndex = 0
         End If
 
@@ -339,9 +339,9 @@ Partial Public Class fWndTrend
             ' dropped so the final length (intDataCount + 1) stays at most 60000. For example,
             ' 59999 old points plus indices 5 to 6 give intDataCount 60000, so 1 point is dropped
             ' and 60000 remain.
-            If (intDataCount > 59999) Then
+            If (intDataCount > mTrendMemo.TREND_MAX_DATA) Then
                 'データ数が59,999を超える場合はオーバーフローした分だけのデータをTIMEから削除する
-                intTempCnt = intDataCount - 59999
+                intTempCnt = intDataCount - mTrendMemo.TREND_MAX_DATA
 
                 ' The dropped times are kept so that each channel series can drop the same points.
                 ' A channel keeps only some of the times, so its drop count can be smaller than
@@ -372,7 +372,7 @@ Partial Public Class fWndTrend
             ChartAI.ChartGroups(1).ChartData.SeriesList(16).X.CopyDataIn(dblXArray)
             ChartDO.ChartGroups(1).ChartData.SeriesList(0).X.CopyDataIn(dblXArray)
 
-            For intDataArrayIndex = 0 To 15
+            For intDataArrayIndex = 0 To mTrendMemo.TREND_MAX_AIIDX
                 If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intSelIdx > 0 Then
                     'AI
                     intYAxis = mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intYAxis
@@ -417,28 +417,28 @@ Partial Public Class fWndTrend
                         ' code is skipped while the series has no point yet or its last point, kept
                         ' or written in this batch, is -100000, so a run of codes becomes at most one
                         ' -100000 point.
-                        If (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
-                          Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
-                          Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
+                        If (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NODATA) _
+                          Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NAK) _
+                          Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_ERROR) Then
                             If intOldDataArrayCount + intDataCount = 0 Then
                                 Continue For
                             Else
-                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = -100000 Then
+                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = mTrendMemo.CHART_HOLE Then
                                     Continue For
                                 Else
-                                    dblVal = -100000
+                                    dblVal = mTrendMemo.CHART_HOLE
                                 End If
                             End If
                         Else
                             dblVal = mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex)
-                            ' G_SUB values are rescaled before clamping.
+                            ' TIM values (TREND_TYPE_TIME) are rescaled before clamping.
                             If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intType = mTrendMemo.TREND_TYPE_TIME Then
                                 dblVal = convGdata(dblVal, intYAxis)
                             End If
 
                             'グラフ表示範囲を超える集録データをマシン限界値に収まる範囲まで変換する
-                            If dblVal < -19999 Then dblVal = -19999
-                            If dblVal > 29999 Then dblVal = 29999
+                            If dblVal < mTrendMemo.TREND_AXISMIN Then dblVal = mTrendMemo.TREND_AXISMIN
+                            If dblVal > mTrendMemo.TREND_AXISMAX Then dblVal = mTrendMemo.TREND_AXISMAX
                         End If
 
                         dblXArray(intOldDataArrayCount + intDataCount) = dblTimeArray(intTimeArrayIndex - intSIdx)
@@ -464,7 +464,7 @@ Partial Public Class fWndTrend
             ' On/off series always go into group 0 of ChartDO. Group 1 series 0 holds only the
             ' shared time list.
             intYAxis = 0
-            For intDataArrayIndex = 0 To 6
+            For intDataArrayIndex = 0 To mTrendMemo.TREND_MAX_DOIDX
                 If mTrendMemo.gTrendSetting.DOSet(intDataArrayIndex).intSelIdx > 0 Then
                     'DO
                     ChartDO.ChartGroups(intYAxis).ChartData.SeriesList(intDataArrayIndex).X.DataType = m_dblTypeDouble
@@ -502,16 +502,16 @@ Partial Public Class fWndTrend
 
                     intDataCount = 0
                     For intTimeArrayIndex = intSIdx To intEIdx
-                        If (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
-                          Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
-                          Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
+                        If (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NODATA) _
+                          Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NAK) _
+                          Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_ERROR) Then
                             If intOldDataArrayCount + intDataCount = 0 Then
                                 Continue For
                             Else
-                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = -100000 Then
+                                If dblYArray(intOldDataArrayCount + intDataCount - 1) = mTrendMemo.CHART_HOLE Then
                                     Continue For
                                 Else
-                                    dblVal = -100000
+                                    dblVal = mTrendMemo.CHART_HOLE
                                 End If
                             End If
                         Else
@@ -550,7 +550,7 @@ Partial Public Class fWndTrend
     Private Function convTimeData(ByVal intData As Integer) As Integer
         ' The hundreds are read as units of 60, so 1230 gives 12 * 60 + 30 = 750. Fix and Mod both
         ' keep the sign for negative input.
-        convTimeData = CDbl(Fix(intData / 100)) * 60 + intData Mod 100
+        convTimeData = Fix(intData / 100) * 60 + intData Mod 100
     End Function
 
     ''' <summary>
@@ -558,14 +558,13 @@ Partial Public Class fWndTrend
     ''' With an axis of 0 to 200, the converted range is 0 to 120, so input 130 (90) gives 150.
     ''' </summary>
     Private Function convGdata(ByVal dblTIA As Double, ByVal intYAxisIdx As Integer) As Double
-        Dim dblOutput As Double
         Dim dblRate As Double
         Dim intGmaxvalue As Integer
         Dim intGminvalue As Integer
         Dim intmaxvalue As Integer
         Dim intminvalue As Integer
 
-        If (intYAxisIdx = 0) Then
+        If (intYAxisIdx = mTrendMemo.YAXIS.AXISLEFT) Then
             intGminvalue = CInt(mTrendMemo.gTrendSetting.dblYLeftMin)
             intGmaxvalue = CInt(mTrendMemo.gTrendSetting.dblYLeftMax)
         Else
@@ -577,8 +576,7 @@ Partial Public Class fWndTrend
         ' If the axis min and max convert to the same number, this is 0/0, which gives NaN.
         dblRate = ((intGmaxvalue - intGminvalue) / (intmaxvalue - intminvalue))
         dblTIA = convTimeData((CInt(dblTIA)))
-        dblOutput = intGminvalue + ((dblTIA - intminvalue) * dblRate)
-        convGdata = dblOutput
+        convGdata = intGminvalue + ((dblTIA - intminvalue) * dblRate)
     End Function
 
     Private Sub mDrawGraphUseFileData()
@@ -603,7 +601,7 @@ Partial Public Class fWndTrend
         Next intTimeArrayIndex
         ChartAI.ChartGroups(1).ChartData.SeriesList(16).X.CopyDataIn(dblTimeArray)
 
-        For intDataArrayIndex = 0 To 15
+        For intDataArrayIndex = 0 To mTrendMemo.TREND_MAX_AIIDX
             If mTrendMemo.gTrendSetting.AISet(intDataArrayIndex).intSelIdx > 0 Then
                 'AI
                 ReDim dblXArray(mTrendMemo.gTrendInfo.intDataIndex)
@@ -611,16 +609,16 @@ Partial Public Class fWndTrend
 
                 intDrawDataArrayIndex = 0
                 For intTimeArrayIndex = 0 To mTrendMemo.gTrendInfo.intDataIndex
-                    If (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
-                        Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
-                        Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
+                    If (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NODATA) _
+                        Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NAK) _
+                        Or (mTrendMemo.gTrendInfo.AIData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_ERROR) Then
                         If intDrawDataArrayIndex = 0 Then
                             Continue For
                         Else
-                            If dblYArray(intDrawDataArrayIndex - 1) = -100000 Then
+                            If dblYArray(intDrawDataArrayIndex - 1) = mTrendMemo.CHART_HOLE Then
                                 Continue For
                             Else
-                                dblVal = -100000
+                                dblVal = mTrendMemo.CHART_HOLE
                             End If
                         End If
                     Else
@@ -630,8 +628,8 @@ Partial Public Class fWndTrend
                         End If
 
                         'グラフ表示範囲を超える集録データをマシン限界値に収まる範囲まで変換する
-                        If dblVal < -19999 Then dblVal = -19999
-                        If dblVal > 29999 Then dblVal = 29999
+                        If dblVal < mTrendMemo.TREND_AXISMIN Then dblVal = mTrendMemo.TREND_AXISMIN
+                        If dblVal > mTrendMemo.TREND_AXISMAX Then dblVal = mTrendMemo.TREND_AXISMAX
                     End If
 
                     dblXArray(intDrawDataArrayIndex) = dblTimeArray(intTimeArrayIndex)
@@ -652,7 +650,7 @@ Partial Public Class fWndTrend
 
         ChartDO.ChartGroups(1).ChartData.SeriesList(0).X.CopyDataIn(dblTimeArray)
 
-        For intDataArrayIndex = 0 To 6
+        For intDataArrayIndex = 0 To mTrendMemo.TREND_MAX_DOIDX
             'DO
             If mTrendMemo.gTrendSetting.DOSet(intDataArrayIndex).intSelIdx > 0 Then
                 ReDim dblXArray(mTrendMemo.gTrendInfo.intDataIndex)
@@ -660,16 +658,16 @@ Partial Public Class fWndTrend
 
                 intDrawDataArrayIndex = 0
                 For intTimeArrayIndex = 0 To mTrendMemo.gTrendInfo.intDataIndex
-                    If (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000002) _
-                        Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000000) _
-                        Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = 1000001) Then
+                    If (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NODATA) _
+                        Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_NAK) _
+                        Or (mTrendMemo.gTrendInfo.DOData(intDataArrayIndex).decData(intTimeArrayIndex) = mTrendMemo.TREND_ERROR) Then
                         If intDrawDataArrayIndex = 0 Then
                             Continue For
                         Else
-                            If dblYArray(intDrawDataArrayIndex - 1) = -100000 Then
+                            If dblYArray(intDrawDataArrayIndex - 1) = mTrendMemo.CHART_HOLE Then
                                 Continue For
                             Else
-                                dblVal = -100000
+                                dblVal = mTrendMemo.CHART_HOLE
                             End If
                         End If
                     Else
@@ -732,16 +730,13 @@ Partial Public Class fWndTrend
 #Region "モニタ用の処理"
     'モニタオープンの処理
     Private Sub mnuMonitorOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnRead.Click, mnuMonitorOpen.Click
-        Dim fResult As DialogResult
-
         dlgOpen.InitialDirectory = System.Environment.CurrentDirectory
         dlgOpen.Filter = "All files (*.*)|*.*|Text Documents (*.CSV)|*.CSV"
         dlgOpen.FilterIndex = 2
         dlgOpen.FileName = ""
         dlgOpen.RestoreDirectory = True
 
-        fResult = dlgOpen.ShowDialog()
-        If fResult = Windows.Forms.DialogResult.OK Then
+        If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The toolbar and menu stay disabled during loading because DoEvents inside the redraw
             ' would otherwise let clicks run in between.
             pnlToolBar.Enabled = False
@@ -756,7 +751,7 @@ Partial Public Class fWndTrend
                 ' then draw.
                 mClearChartGraph()
                 SetDisplayParameter()
-                Call mChangeGraph(0)
+                Call mChangeGraph(GRAPH_TYPE_IDX.UNDO)
                 ' The draw index is moved past the loaded data so that later real-time drawing
                 ' does not append these points again.
                 mTrendMemo.gTrendInfo.intRealTimeDrawIndex = mTrendMemo.gTrendInfo.intDataIndex + 1
@@ -774,15 +769,12 @@ Partial Public Class fWndTrend
     End Sub
 
     Private Function mDataFileSaveProcess() As Boolean
-        Dim fResult As DialogResult
-
         dlgSave.InitialDirectory = System.Environment.CurrentDirectory
         dlgSave.Filter = "All files (*.*)|*.*|Text Documents (*.CSV)|*.CSV"
         dlgSave.FilterIndex = 2
         dlgSave.RestoreDirectory = True
 
-        fResult = dlgSave.ShowDialog()
-        If fResult = Windows.Forms.DialogResult.OK Then
+        If dlgSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
             '2重登録の抑制要求のため、ここでTREND終了時刻を設定
             If mTrendMemo.gTrendInfo.blnTrend = True Then mTrendMemo.gTrendInfo.dteTrendEnd = Format(Now, "yyyy/MM/dd HH:mm:ss")
 
